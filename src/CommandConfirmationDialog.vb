@@ -1,0 +1,18 @@
+''' <summary>
+''' Modal question. Escape or Cancel returns Cancel, and Enter or OK returns OK. There is no
+''' title-bar close.
+''' </summary>
+Public Class CommandConfirmationDialog
+
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.Close()
+    End Sub
+
+    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Close()
+    End Sub
+
+
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' Controls and layout come from InitializeComponent and the form's resources.
+''' </summary>
+Public Class dlgItpStatus
+
+End Class
