@@ -149,7 +149,7 @@ Public Class ComSettingsTypeControl
     ''' <remarks>
     ''' </remarks>
     ''' --------------------------------------------------------------------------------
-    Private Function GetValues(ByVal aValues As dMAP110.Common.CmdKeyValueDataSet) As Boolean Implements IComSettingsType.GetValues
+    Private Function GetValues(ByVal aValues As NORLANIA.dMAP110.Common.CmdKeyValueDataSet) As Boolean Implements IComSettingsType.GetValues
         ' UpdateModelRules runs even when GetTabData returns False; the result passed back is that
         ' of GetTabData alone.
         Dim oRes As Boolean = Me.GetTabData(aValues)
@@ -160,11 +160,11 @@ Public Class ComSettingsTypeControl
     ''' ByRef lets an override hand back a different data set, and that is the one GetValues then
     ''' passes to UpdateModelRules.
     ''' </summary>
-    Protected Overridable Function GetTabData(ByRef aValues As dMAP110.Common.CmdKeyValueDataSet) As Boolean
+    Protected Overridable Function GetTabData(ByRef aValues As NORLANIA.dMAP110.Common.CmdKeyValueDataSet) As Boolean
         Return True
     End Function
 
-    Protected Overridable Sub UpdateModelRules(ByVal aValues As dMAP110.Common.CmdKeyValueDataSet)
+    Protected Overridable Sub UpdateModelRules(ByVal aValues As NORLANIA.dMAP110.Common.CmdKeyValueDataSet)
     End Sub
     Protected Sub SetDeviceInfo(ByVal aDeviceInfo As NORLANIA.MAP.Common.IDeviceInformation) Implements IComSettingsType.SetDeviceInfo
         ' aDeviceInfo must not be Nothing, since its members are read right away.
@@ -227,7 +227,7 @@ Public Class ComSettingsTypeControl
     End Sub
     Protected Overridable Sub FillComboBoxes()
     End Sub
-    Protected Overridable Sub InitValues(ByRef aCmdKeyValueDataSet As dMAP110.Common.CmdKeyValueDataSet) Implements IComSettingsType.InitValues
+    Protected Overridable Sub InitValues(ByRef aCmdKeyValueDataSet As NORLANIA.dMAP110.Common.CmdKeyValueDataSet) Implements IComSettingsType.InitValues
         m_CmdValueKeyValue = aCmdKeyValueDataSet
     End Sub
 

@@ -311,6 +311,12 @@ Public Class ExecutionManager
            OpenAndClose
            StayOpen
            StayClosed
+           ' Names the commands use (NORLANIA.dMAP110.Server.ExecutionManager derives from this
+           ' class); appended so the values above stay unchanged.
+           EndPhase
+           OpenSession
+           CloseSession
+           EvaluateSignOnCmdPolicy
        End Enum
 
 

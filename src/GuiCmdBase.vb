@@ -28,6 +28,34 @@ Public MustInherit Class GuiCmdBase
         ExecuteCmd
 
         Text
+        ' Used by callers but missing from the first commit; appended so the values above stay unchanged.
+        None
+        Script
+        GUILayer
+        WriteCloseCmd
+        FolderCmd
+        SubMneuCmd
+        StateCmd
+        ReadWriteCmd
+        ReadFromDevice
+        ReadFromFile
+        PrivateReadCmd
+        ReadAttrCmd
+        ReadFieldCmd
+        TransitorWriteCmd
+        NumericWrite
+        TableWrite
+        WriteAttrCmd
+        WriteFieldCmd
+        ContinuousReadCmd
+        FastReadCmd
+        ReadStructCmd
+        ReadServerlistCmd
+        WriteStructCmd
+        Action
+        cmd_Dialog
+        Properties
+        Undefined
     End Enum
 
     Public Const HEADER_WIDTH As Integer = 20

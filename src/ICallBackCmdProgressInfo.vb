@@ -11,6 +11,15 @@ Imports NORLANIA.MAP.Common
 Public Interface ICallBackCmdProgressInfo
     Inherits IDlgProgressInfo
 
+    ''' <summary>
+    ''' Values GetStatus returns.
+    ''' </summary>
+    Enum Status
+        Idle
+        SendNewCmd
+        CloseDialog
+    End Enum
+
 
 #Region "Call Methods"
 

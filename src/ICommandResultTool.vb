@@ -37,4 +37,18 @@ Public Interface ICommandResultTool
 
 #End Region
 
+#Region "Interface Properties"
+
+  ReadOnly Property OpenCommandSupported As Boolean
+
+  ReadOnly Property SaveAsCommandSupported As Boolean
+
+  ReadOnly Property OpenWithExcelCommandSupported As Boolean
+
+  ReadOnly Property PrintCommandSupported As Boolean
+
+  ReadOnly Property CopyToClipboardCommandSupported As Boolean
+
+#End Region
+
 End Interface

@@ -12,6 +12,7 @@ Public Class clsAppEventLog
         LogCommandOutput
         LogModem
         LogStartupShutdown
+        AccessGranted
     End Enum
 
     Private Const EVENT_LOG_SOURCE_NAME As String = "MAP110"

@@ -620,7 +620,7 @@ Partial Public Class dMAP110
                     cmdPrintResult.Enabled = False
                     cmdCopyClipboard.Enabled = False
                 Else
-                    Dim oResultTool As ICommandResultTool = CType(Me.m_NewChildDialog, NORLANIA.dMAP110.Common.ICommandResultTool)
+                    Dim oResultTool As ICommandResultTool = CType(Me.m_NewChildDialog, ICommandResultTool)
 
                     ' Save needs both the result's support and the permission.
                     cmdSaveResultAs.Enabled = oResultTool.SaveAsCommandSupported AndAlso SaveDocumentAllowed

@@ -26,10 +26,6 @@ Partial Public Class dMAP110
 #Region "del Declarations"
 
     ''' <summary>
-    ''' These delegate types are Private, so only code inside this class can name them.
-    ''' </summary>
-    Private Delegate Sub SimpleInvokedSub()
-    ''' <summary>
     ''' The owner parameter is the System.Windows.Interop IWin32Window. It is a different interface
     ''' from the Windows Forms one of the same name.
     ''' </summary>

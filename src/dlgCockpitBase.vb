@@ -32,31 +32,31 @@ Public Class dlgCockpitBase
     ''' <summary>
     ''' All command-support flags are False here; derived classes override those they provide.
     ''' </summary>
-    Protected Overridable ReadOnly Property CopyToClipboardCommandSupported As Boolean
+    Protected Overridable ReadOnly Property CopyToClipboardCommandSupported As Boolean Implements ICommandResultTool.CopyToClipboardCommandSupported
         Get
             Return False
         End Get
     End Property
 
-    Protected Overridable ReadOnly Property OpenCommandSupported As Boolean
+    Protected Overridable ReadOnly Property OpenCommandSupported As Boolean Implements ICommandResultTool.OpenCommandSupported
         Get
             Return False
         End Get
     End Property
 
-    Protected Overridable ReadOnly Property OpenWithExcelCommandSupported As Boolean
+    Protected Overridable ReadOnly Property OpenWithExcelCommandSupported As Boolean Implements ICommandResultTool.OpenWithExcelCommandSupported
         Get
             Return False
         End Get
     End Property
 
-    Protected Overridable ReadOnly Property PrintCommandSupported As Boolean
+    Protected Overridable ReadOnly Property PrintCommandSupported As Boolean Implements ICommandResultTool.PrintCommandSupported
         Get
             Return False
         End Get
     End Property
 
-    Protected Overridable ReadOnly Property SaveAsCommandSupported As Boolean
+    Protected Overridable ReadOnly Property SaveAsCommandSupported As Boolean Implements ICommandResultTool.SaveAsCommandSupported
         Get
             Return False
         End Get

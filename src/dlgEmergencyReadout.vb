@@ -27,7 +27,7 @@ Public Class dlgEmergencyReadout
     End Sub
 
     Public Sub New(ByVal aActiveCalendar As Globalization.Calendar, _
-                   ByVal aDefaultSelector1ParameterOption As dMAP110.Common.CmdHeaderProfileClassDataSet.BufferSelector1Options, _
+                   ByVal aDefaultSelector1ParameterOption As NORLANIA.dMAP110.Common.CmdHeaderProfileClassDataSet.BufferSelector1Options, _
                    ByVal aCurrentWorkingFolder As String, _
                    ByVal aEmergencyReadoutDataSet As EmergencyReadoutDataSet)
         ' This call is required by the designer.
@@ -163,7 +163,7 @@ Public Class dlgEmergencyReadout
         End Get
     End Property
 
-    Private ReadOnly Property DefaultSelector1ParameterOption() As dMAP110.Common.CmdHeaderProfileClassDataSet.BufferSelector1Options
+    Private ReadOnly Property DefaultSelector1ParameterOption() As NORLANIA.dMAP110.Common.CmdHeaderProfileClassDataSet.BufferSelector1Options
         Get
             Return m_DefaultSelector1ParameterOption
         End Get
@@ -172,7 +172,7 @@ Public Class dlgEmergencyReadout
     ''' <summary>
     ''' Returns All when no radio button is checked.
     ''' </summary>
-    Public ReadOnly Property BufferSelector1Option() As dMAP110.Common.CmdHeaderProfileClassDataSet.BufferSelector1Options
+    Public ReadOnly Property BufferSelector1Option() As NORLANIA.dMAP110.Common.CmdHeaderProfileClassDataSet.BufferSelector1Options
         Get
             If ctrlProfileBufferSelector1.ctrlDateSelector.RadioButtonAll_Checked Then
                 Return CmdHeaderProfileClassDataSet.BufferSelector1Options.All

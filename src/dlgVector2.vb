@@ -242,7 +242,7 @@ Public Class dlgVector2
     ''' sobald das Datenladen abgeschlossen ist.
     ''' </summary>
     Public Overrides Sub DisplayData()
-        Dim dt As dMAP110.Common.CmdVectorDataSet.VectorsDataTable = VectorsData.Vectors
+        Dim dt As NORLANIA.dMAP110.Common.CmdVectorDataSet.VectorsDataTable = VectorsData.Vectors
 
         ctrlVector.Title = GetChartTitle()
 
@@ -345,7 +345,7 @@ Public Class dlgVector2
 
     Private Property Translator As Translation = Nothing
     Private Property GuiCmd As GuiCmdReadVector2 = Nothing
-    Private Property GuiCmdHeader As dMAP110.Common.CmdDataSet = Nothing
+    Private Property GuiCmdHeader As NORLANIA.dMAP110.Common.CmdDataSet = Nothing
     Private Property CommandLabel As String = Nothing
     Private m_Tracer As TracingClass = Nothing
 #End Region

@@ -81,7 +81,7 @@ Partial Public Class frmChild
     End Sub
 
     ''' <exclude/>
-    Public Sub LoadXML(ByRef rReader As XmlTextReader, ByVal aDeviceInfo As MAP.Common.IDeviceInformation)
+    Public Overloads Sub LoadXML(ByRef rReader As XmlTextReader, ByVal aDeviceInfo As MAP.Common.IDeviceInformation)
 
         Dim dsHeader As New DataSet("Header")
         Dim dsData As New DataSet("Data")

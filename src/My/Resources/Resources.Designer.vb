@@ -2075,5 +2075,113 @@ Namespace My.Resources
                 Return ResourceManager.GetString("WMBus_DeviceType_Meter", resourceCulture)
             End Get
         End Property
+        Friend ReadOnly Property IDS_COM_SETTINGS_SECURITY_LEVEL_0() As String
+            Get
+                Return ResourceManager.GetString("IDS_COM_SETTINGS_SECURITY_LEVEL_0", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_COM_SETTINGS_SECURITY_LEVEL_1() As String
+            Get
+                Return ResourceManager.GetString("IDS_COM_SETTINGS_SECURITY_LEVEL_1", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_COM_SETTINGS_SECURITY_LEVEL_2() As String
+            Get
+                Return ResourceManager.GetString("IDS_COM_SETTINGS_SECURITY_LEVEL_2", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_COM_SETTINGS_SECURITY_LEVEL_3() As String
+            Get
+                Return ResourceManager.GetString("IDS_COM_SETTINGS_SECURITY_LEVEL_3", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_COM_SETTINGS_SECURITY_LEVEL_4() As String
+            Get
+                Return ResourceManager.GetString("IDS_COM_SETTINGS_SECURITY_LEVEL_4", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_COM_SETTINGS_SECURITY_LEVEL_5() As String
+            Get
+                Return ResourceManager.GetString("IDS_COM_SETTINGS_SECURITY_LEVEL_5", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_COM_SETTINGS_SECURITY_LEVEL_6() As String
+            Get
+                Return ResourceManager.GetString("IDS_COM_SETTINGS_SECURITY_LEVEL_6", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_COM_SETTINGS_SECURITY_LEVEL_7() As String
+            Get
+                Return ResourceManager.GetString("IDS_COM_SETTINGS_SECURITY_LEVEL_7", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_COM_SETTINGS_SECURITY_LEVEL_F() As String
+            Get
+                Return ResourceManager.GetString("IDS_COM_SETTINGS_SECURITY_LEVEL_F", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_FUP_FILE_DOES_NOT_EXIST() As String
+            Get
+                Return ResourceManager.GetString("IDS_FUP_FILE_DOES_NOT_EXIST", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_FUP_FILE_INVALID() As String
+            Get
+                Return ResourceManager.GetString("IDS_FUP_FILE_INVALID", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_FUP_FILE_NO_HASH_DEFINED() As String
+            Get
+                Return ResourceManager.GetString("IDS_FUP_FILE_NO_HASH_DEFINED", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_FUP_IMG_FILES() As String
+            Get
+                Return ResourceManager.GetString("IDS_FUP_IMG_FILES", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_FUP_SELECT_IMAGE() As String
+            Get
+                Return ResourceManager.GetString("IDS_FUP_SELECT_IMAGE", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_LIC_NOT_REGISTERED() As String
+            Get
+                Return ResourceManager.GetString("IDS_LIC_NOT_REGISTERED", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_PROGRESS_SPLASH_DEFAULT_TITLE() As String
+            Get
+                Return ResourceManager.GetString("IDS_PROGRESS_SPLASH_DEFAULT_TITLE", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Integration_Period_For_Demand() As String
+            Get
+                Return ResourceManager.GetString("Integration_Period_For_Demand", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Unit_Voltage() As String
+            Get
+                Return ResourceManager.GetString("Unit_Voltage", resourceCulture)
+            End Get
+        End Property
+
     End Module
 End Namespace
