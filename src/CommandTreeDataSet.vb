@@ -74,7 +74,7 @@ Partial Class CommandTreeDataSet
       RootTreeItemsRow = NewTreeItemsRow()
       ' NewTreeItemID is still "0" here. The detached parent row has a DBNull TreeItemID, so the
       ' root has a null ParentTreeItem.
-      Me.AddTreeItemsRow(NewTreeItemID, RootTreeItemsRow, 0, s_RootUserGroupsRow, "Root", Common.GuiCmdBase.CommandTypes.Folder.ToString, "+++Development Root Folder", 0, "Dummy Root Tree Item for Navigation and Constraint Consistency")
+      Me.AddTreeItemsRow(NewTreeItemID, RootTreeItemsRow, 0, s_RootUserGroupsRow, "Root", GuiCmdBase.CommandTypes.Folder.ToString, "+++Development Root Folder", 0, "Dummy Root Tree Item for Navigation and Constraint Consistency")
     End Sub
 
     ''' <summary>

@@ -1075,14 +1075,14 @@ Partial Public Class CommandTreeDataSetV1
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "15.0.0.0")> _
-    Public Overloads Function AddUserGroupCommandsRow(ByVal ID As String, ByVal parentCommandsRowByFK_Commands_UserGroupCommands As CommandsRow, ByVal parentUserGroupsRowByFK_UserGroups_UserGroupCommands As UserGroupsRow) As UserGroupCommandsRow
+    Public Overloads Function AddUserGroupCommandsRow(ByVal ID As String, ByVal parentUserGroupsRowByFK_UserGroups_UserGroupCommands As UserGroupsRow, ByVal parentCommandsRowByFK_Commands_UserGroupCommands As CommandsRow) As UserGroupCommandsRow
       Dim rowUserGroupCommandsRow As UserGroupCommandsRow = CType(Me.NewRow, UserGroupCommandsRow)
       Dim columnValuesArray() As Object = New Object() {ID, Nothing, Nothing}
-      If (Not (parentCommandsRowByFK_Commands_UserGroupCommands) Is Nothing) Then
-        columnValuesArray(1) = parentCommandsRowByFK_Commands_UserGroupCommands(0)
-      End If
       If (Not (parentUserGroupsRowByFK_UserGroups_UserGroupCommands) Is Nothing) Then
-        columnValuesArray(2) = parentUserGroupsRowByFK_UserGroups_UserGroupCommands(0)
+        columnValuesArray(1) = parentUserGroupsRowByFK_UserGroups_UserGroupCommands(0)
+      End If
+      If (Not (parentCommandsRowByFK_Commands_UserGroupCommands) Is Nothing) Then
+        columnValuesArray(2) = parentCommandsRowByFK_Commands_UserGroupCommands(0)
       End If
       rowUserGroupCommandsRow.ItemArray = columnValuesArray
       Me.Rows.Add(rowUserGroupCommandsRow)
@@ -1122,10 +1122,10 @@ Partial Public Class CommandTreeDataSetV1
     Private Sub InitClass()
       Me.columnID = New Global.System.Data.DataColumn("ID", GetType(String), Nothing, Global.System.Data.MappingType.Element)
       MyBase.Columns.Add(Me.columnID)
-      Me.columnCommand = New Global.System.Data.DataColumn("Command", GetType(String), Nothing, Global.System.Data.MappingType.Element)
-      MyBase.Columns.Add(Me.columnCommand)
       Me.columnUserGroup = New Global.System.Data.DataColumn("UserGroup", GetType(String), Nothing, Global.System.Data.MappingType.Element)
       MyBase.Columns.Add(Me.columnUserGroup)
+      Me.columnCommand = New Global.System.Data.DataColumn("Command", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+      MyBase.Columns.Add(Me.columnCommand)
       Me.Constraints.Add(New Global.System.Data.UniqueConstraint("Constraint1", New Global.System.Data.DataColumn() {Me.columnID}, True))
       Me.columnID.AllowDBNull = False
       Me.columnCommand.AllowDBNull = False
@@ -1369,14 +1369,14 @@ Partial Public Class CommandTreeDataSetV1
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
      Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Data.Design.TypedDataSetGenerator", "15.0.0.0")> _
-    Public Overloads Function AddDeviceSerieCommandsRow(ByVal ID As String, ByVal parentCommandsRowByFK_Commands_DeviceSerieCommands As CommandsRow, ByVal parentDeviceSeriesRowByFK_DeviceSeries_DeviceSerieCommands As DeviceSeriesRow) As DeviceSerieCommandsRow
+    Public Overloads Function AddDeviceSerieCommandsRow(ByVal ID As String, ByVal parentDeviceSeriesRowByFK_DeviceSeries_DeviceSerieCommands As DeviceSeriesRow, ByVal parentCommandsRowByFK_Commands_DeviceSerieCommands As CommandsRow) As DeviceSerieCommandsRow
       Dim rowDeviceSerieCommandsRow As DeviceSerieCommandsRow = CType(Me.NewRow, DeviceSerieCommandsRow)
       Dim columnValuesArray() As Object = New Object() {ID, Nothing, Nothing}
-      If (Not (parentCommandsRowByFK_Commands_DeviceSerieCommands) Is Nothing) Then
-        columnValuesArray(1) = parentCommandsRowByFK_Commands_DeviceSerieCommands(0)
-      End If
       If (Not (parentDeviceSeriesRowByFK_DeviceSeries_DeviceSerieCommands) Is Nothing) Then
-        columnValuesArray(2) = parentDeviceSeriesRowByFK_DeviceSeries_DeviceSerieCommands(0)
+        columnValuesArray(1) = parentDeviceSeriesRowByFK_DeviceSeries_DeviceSerieCommands(0)
+      End If
+      If (Not (parentCommandsRowByFK_Commands_DeviceSerieCommands) Is Nothing) Then
+        columnValuesArray(2) = parentCommandsRowByFK_Commands_DeviceSerieCommands(0)
       End If
       rowDeviceSerieCommandsRow.ItemArray = columnValuesArray
       Me.Rows.Add(rowDeviceSerieCommandsRow)
@@ -1416,10 +1416,10 @@ Partial Public Class CommandTreeDataSetV1
     Private Sub InitClass()
       Me.columnID = New Global.System.Data.DataColumn("ID", GetType(String), Nothing, Global.System.Data.MappingType.Element)
       MyBase.Columns.Add(Me.columnID)
-      Me.columnCommand = New Global.System.Data.DataColumn("Command", GetType(String), Nothing, Global.System.Data.MappingType.Element)
-      MyBase.Columns.Add(Me.columnCommand)
       Me.columnDeviceSerie = New Global.System.Data.DataColumn("DeviceSerie", GetType(String), Nothing, Global.System.Data.MappingType.Element)
       MyBase.Columns.Add(Me.columnDeviceSerie)
+      Me.columnCommand = New Global.System.Data.DataColumn("Command", GetType(String), Nothing, Global.System.Data.MappingType.Element)
+      MyBase.Columns.Add(Me.columnCommand)
       Me.Constraints.Add(New Global.System.Data.UniqueConstraint("Constraint1", New Global.System.Data.DataColumn() {Me.columnID}, True))
       Me.columnID.AllowDBNull = False
       Me.columnCommand.AllowDBNull = False
@@ -5825,6 +5825,28 @@ Partial Public Class CommandTreeDataSetV1
   End Class
 
   Partial Public Class CommandsDataTable
+
+    ''' <summary>
+    ''' BeginLoadData of the table; with aAcceptPendingChanges the changes made before are
+    ''' accepted first, so that afterwards only the loaded rows count as changed.
+    ''' </summary>
+    Public Overloads Sub BeginLoadData(ByVal aAcceptPendingChanges As Boolean)
+      If aAcceptPendingChanges Then
+        Me.AcceptChanges()
+      End If
+      Me.BeginLoadData()
+    End Sub
+
+    ''' <summary>
+    ''' EndLoadData of the table; with aAcceptChanges the loaded rows are accepted (unchanged
+    ''' afterwards), otherwise they keep their row state.
+    ''' </summary>
+    Public Overloads Sub EndLoadData(ByVal aAcceptChanges As Boolean)
+      Me.EndLoadData()
+      If aAcceptChanges Then
+        Me.AcceptChanges()
+      End If
+    End Sub
 
     ' Firmwares (model IDs) of the editor's device function specification, each with the name of
     ' its device series. Not stored.

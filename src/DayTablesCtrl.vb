@@ -273,7 +273,7 @@ Public Class DayTablesCtrl
         setDayTableTabsSquareAndAllowNewAndDelete()
     End Sub
 
-    Public Property dataSource(ByVal initialType As TOUGlobal.TOUTypes) As TOUData
+    Default Public Property dataSource(ByVal initialType As TOUGlobal.TOUTypes) As TOUData
         Get
             Return m_TOUData
         End Get

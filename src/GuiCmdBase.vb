@@ -211,7 +211,7 @@ Public MustInherit Class GuiCmdBase
         Get
             Return Me.m_NewChild
         End Get
-        Protected Set(ByVal value As frmChildBase)
+        Protected Friend Set(ByVal value As frmChildBase)
             Me.m_NewChild = value
         End Set
     End Property
@@ -219,7 +219,7 @@ Public MustInherit Class GuiCmdBase
         Get
             Return m_NewChildDialog
         End Get
-        Protected Set(value As System.Windows.Forms.Form)
+        Protected Friend Set(value As System.Windows.Forms.Form)
             m_NewChildDialog = value
 
             ' Assigning the WithEvents field moves the ContextMenuOpenCommandClick handler to

@@ -12,7 +12,7 @@ Public Class GuiCmdCancelledException : Inherits Exception
 
   Public Overrides ReadOnly Property Message() As String
     Get
-      Return Common.My.Resources.MAPMessages.IDS_CANCELLED()
+      Return My.Resources.MAPMessages.IDS_CANCELLED()
     End Get
   End Property
 

@@ -276,7 +276,7 @@ Public Class GuiCmdDisplayList
     ' mit Werten aus der Datei initialisieren
     Feature.LoadFeatureControl()
 
-    DirectCast(newDialog.WPFElementHost, System.Windows.Forms.Integration.ElementHost).Child = Feature.FeatureControl
+    CType(newDialog.WPFElementHost, System.Windows.Forms.Integration.ElementHost).Child = Feature.FeatureControl
 
     ' Der Button Übertragen wird in den anderen Editoren durch den Code des Basisdialogs eingeblendet.
     ' Dieser Code wird aktuell nicht benötigt.
@@ -324,12 +324,12 @@ Public Class GuiCmdDeviceDescription
         view.TransmissionCommandsAllowed = False
         ' The read variant uses StayClosed, while the execute variant and all re-reads use
         ' OpenAndClose.
-        DoExecute(NORLANIA.dMAP110.Client.ExecutionManager.SessionActions.StayClosed, CmdDataSet.CmdTypes.ReadDeviceDescription)
+        DoExecute(ExecutionManager.SessionActions.StayClosed, CmdDataSet.CmdTypes.ReadDeviceDescription)
 
       Case CommandTypes.ExecuteCmd
         view.DataReadOnly = False
         view.TransmissionCommandsAllowed = True
-        DoExecute(NORLANIA.dMAP110.Client.ExecutionManager.SessionActions.OpenAndClose, CmdDataSet.CmdTypes.ReadDeviceDescription)
+        DoExecute(ExecutionManager.SessionActions.OpenAndClose, CmdDataSet.CmdTypes.ReadDeviceDescription)
 
       Case Else
         ' Unsupported command types only set a message; no dialog is shown.
@@ -356,13 +356,13 @@ Public Class GuiCmdDeviceDescription
           If result = DialogResult.Retry Then
             Select Case view.DialogCommand
               Case DeviceDescriptionExplorerForm.DialogCommands.Sl2Sign
-                Me.DoExecute(NORLANIA.dMAP110.Client.ExecutionManager.SessionActions.OpenAndClose, CmdDataSet.CmdTypes.ReadSL2SignDeviceDescription)
+                Me.DoExecute(ExecutionManager.SessionActions.OpenAndClose, CmdDataSet.CmdTypes.ReadSL2SignDeviceDescription)
 
               Case DeviceDescriptionExplorerForm.DialogCommands.NoSecret
-                Me.DoExecute(NORLANIA.dMAP110.Client.ExecutionManager.SessionActions.OpenAndClose, CmdDataSet.CmdTypes.ReadNoSecretDeviceDescription)
+                Me.DoExecute(ExecutionManager.SessionActions.OpenAndClose, CmdDataSet.CmdTypes.ReadNoSecretDeviceDescription)
 
               Case DeviceDescriptionExplorerForm.DialogCommands.NoSecretSl2Sign
-                Me.DoExecute(NORLANIA.dMAP110.Client.ExecutionManager.SessionActions.OpenAndClose, CmdDataSet.CmdTypes.ReadNoSecretSl2SignDeviceDescription)
+                Me.DoExecute(ExecutionManager.SessionActions.OpenAndClose, CmdDataSet.CmdTypes.ReadNoSecretSl2SignDeviceDescription)
             End Select
           End If
         End Using

@@ -337,8 +337,8 @@ Public Class GuiCmdReadProfileBuffer2
                                               ByRef aErrorPrompt As String, ByRef aErrorTitle As String) As Boolean
     Dim successful As Boolean = False
     If (aCommandDataLoader Is Nothing) Then
-      aErrorPrompt = Common.My.Resources.MAPMessages.IDS_INVALID_FILE_DATA
-      aErrorTitle = Common.My.Resources.MAPMessages.IDS_FILEOPEN_ERROR
+      aErrorPrompt = My.Resources.MAPMessages.IDS_INVALID_FILE_DATA
+      aErrorTitle = My.Resources.MAPMessages.IDS_FILEOPEN_ERROR
 
       Return False
     Else
@@ -349,7 +349,7 @@ Public Class GuiCmdReadProfileBuffer2
         If (String.IsNullOrEmpty(aCommandDataLoader.ErrorTitle) = False) Then
           aErrorTitle = aCommandDataLoader.ErrorTitle
         Else
-          aErrorTitle = Common.My.Resources.MAPMessages.IDS_FILEOPEN_ERROR
+          aErrorTitle = My.Resources.MAPMessages.IDS_FILEOPEN_ERROR
         End If
       End If
 

@@ -238,7 +238,7 @@ Public Class GuiCmdTariffTable
 
                     logicalID = CmdHeader.ModelMapping.Item(i).LogicalID
                     id = DDName & "." & CmdHeader.ModelMapping.Item(i).ModelID
-                    m = CmdData.Attributes.FindByAttributeName(id)
+                    m = CType(CmdData, DeviceDescriptionDataSet).Attributes.FindByAttributeName(id)
 
                     ' StartsWith matches prefixes, so a logical ID with a suffix still takes its
                     ' branch, and the first matching branch wins. These branches must stay in step
@@ -326,7 +326,7 @@ Public Class GuiCmdTariffTable
 
                 ' Any exception in this loop ends it, and entries after the failing one are not
                 ' loaded.
-                Dim childfields As DeviceDescriptionDataSet.FieldsRow() = CmdData.Attributes.FindByAttributeName(id).ChildFields
+                Dim childfields As DeviceDescriptionDataSet.FieldsRow() = CType(CmdData, DeviceDescriptionDataSet).Attributes.FindByAttributeName(id).ChildFields
                 Dim tempBindingSource As BindingSource
                 ' Each branch mirrors one in GetDlgData. A logical ID with no branch is neither
                 ' shown nor written back.
@@ -455,7 +455,7 @@ Public Class GuiCmdTariffTable
             If Not modelMapping Is Nothing Then
 
                 id = DDName & "." & modelMapping.ModelID
-                m = CmdData.Attributes.FindByAttributeName(id)
+                m = CType(CmdData, DeviceDescriptionDataSet).Attributes.FindByAttributeName(id)
                 Select Case m.ChildFields(0).FieldTypeValue
 
                     Case CosemTypes.CosemDataTypes.CdtDateTime, CosemTypes.CosemDataTypes.CdtDate

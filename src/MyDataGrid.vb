@@ -224,6 +224,21 @@ Public Class MyDataGrid
         End If
     End Sub
 
+    ''' <summary>
+    ''' A click on the header of a MyDataGridTextBoxColumn whose Sortable is False does not sort.
+    ''' </summary>
+    Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        Dim lHit As DataGrid.HitTestInfo = Me.HitTest(e.X, e.Y)
+        If lHit.Type = DataGrid.HitTestType.ColumnHeader AndAlso Me.TableStyles.Count > 0 AndAlso _
+           lHit.Column >= 0 AndAlso lHit.Column < Me.TableStyles(0).GridColumnStyles.Count Then
+            Dim lColumn As MyDataGridTextBoxColumn = TryCast(Me.TableStyles(0).GridColumnStyles(lHit.Column), MyDataGridTextBoxColumn)
+            If Not IsNothing(lColumn) AndAlso Not lColumn.Sortable Then
+                Return
+            End If
+        End If
+        MyBase.OnMouseDown(e)
+    End Sub
+
     Private Shared Function SplitGroup(ByVal aGroup As String) As List(Of String)
         Dim lResult As New List(Of String)
         If Not String.IsNullOrEmpty(aGroup) Then

@@ -229,7 +229,7 @@ Public Class SeasonTableCtrl
         End Set
     End Property
 
-    Public Property dataSource(ByVal type As TOUGlobal.TOUTypes) As TOUData
+    Default Public Property dataSource(ByVal type As TOUGlobal.TOUTypes) As TOUData
         '------------------------------------------------------------------------------
         '   get datasource
         '------------------------------------------------------------------------------

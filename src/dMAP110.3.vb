@@ -637,7 +637,7 @@ Partial Public Class dMAP110
 
     End Sub
 
-    Private Sub SetChildProperties(ByRef aChild As Form)
+    Private Sub SetChildProperties(ByVal aChild As Form)
         ' TopLevel must be cleared before Parent is set, because WinForms refuses to add a
         ' top-level form to another control's collection.
         aChild.TopLevel = False

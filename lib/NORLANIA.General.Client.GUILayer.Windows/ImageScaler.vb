@@ -56,6 +56,17 @@ Namespace NORLANIA.General.Client.GUILayer.Windows
             Return result
         End Function
 
+        ''' <summary>
+        ''' Replaces the icon by one of aSize x aSize pixels times the scaler (a property passed
+        ''' ByRef, such as ErrorProvider.Icon, gets the new icon back).
+        ''' </summary>
+        Public Sub ScaleIcon(ByRef rIcon As Icon, ByVal aSize As Integer)
+            If rIcon Is Nothing Then Return
+            Dim size As Size = TargetSize(rIcon.Size, aSize, aSize)
+            If size = rIcon.Size Then Return
+            rIcon = New Icon(rIcon, size)
+        End Sub
+
         Public Sub ScaleToolStripImages(ByVal aToolStrip As ToolStrip, ByVal aWidth As Integer, ByVal aHeight As Integer)
             If aToolStrip Is Nothing OrElse m_Scaler <= 1 Then Return
             aToolStrip.ImageScalingSize = TargetSize(aToolStrip.ImageScalingSize, aWidth, aHeight)

@@ -55,16 +55,16 @@ Namespace NORLANIA.General.Common
             End Get
         End Property
 
-        Public Shared ReadOnly Property Version As Version
+        Public Shared ReadOnly Property Version As String
             Get
-                Return ProgramAssembly.GetName().Version
+                Return ProgramAssembly.GetName().Version.ToString()
             End Get
         End Property
 
         ''' <summary>"major.minor" of the program, the version part of the per-user folders.</summary>
         Public Shared ReadOnly Property PackageVersion As String
             Get
-                Dim lVersion As Version = Version
+                Dim lVersion As Version = ProgramAssembly.GetName().Version
                 Return String.Format(Globalization.CultureInfo.InvariantCulture, "{0}.{1}", lVersion.Major, lVersion.Minor)
             End Get
         End Property

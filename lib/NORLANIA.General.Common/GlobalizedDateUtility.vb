@@ -30,6 +30,13 @@ Namespace NORLANIA.General.Common
             Return lCulture.DateTimeFormat.GetDayName(lDay)
         End Function
 
+        ''' <summary>Short label (abbreviated name) of a COSEM day of week (1 = Monday .. 7 = Sunday).</summary>
+        Public Shared Function GetDayLabel(ByVal aDay As Integer, ByVal aCalendar As Calendar, ByVal aCulture As CultureInfo) As String
+            Dim lCulture As CultureInfo = If(aCulture, CultureInfo.CurrentUICulture)
+            Dim lDay As DayOfWeek = CType(((aDay Mod 7) + 7) Mod 7, DayOfWeek)
+            Return lCulture.DateTimeFormat.GetAbbreviatedDayName(lDay)
+        End Function
+
         ''' <summary>Name of month <paramref name="aMonth"/> (1-based) of the calendar in <paramref name="aCulture"/>.</summary>
         Public Shared Function GetMonthName(ByVal aMonth As Integer, ByVal aCalendar As Calendar, ByVal aCulture As CultureInfo) As String
             Dim lCulture As CultureInfo = If(aCulture, CultureInfo.CurrentUICulture)

@@ -44,6 +44,7 @@ Namespace NORLANIA.General.Common
             Info = 4
             Information = 4
             Medium = 4
+            Release_normal = 4
             High = 5
             ControlFlow = 6
             [Function] = 6
@@ -74,7 +75,7 @@ Namespace NORLANIA.General.Common
         Private Shared s_TraceFileName As String = Nothing
         Private Shared s_DefaultMaxLevel As TracingDataSet.VerboseLevels = TracingDataSet.VerboseLevels.Normal
 
-        Private ReadOnly m_Name As String
+        Private m_Name As String
         Private ReadOnly m_Owner As TracingDataSet.Owners
         Private ReadOnly m_TraceToDebug As Boolean
         Private ReadOnly m_TraceToFile As Boolean
@@ -119,10 +120,13 @@ Namespace NORLANIA.General.Common
             End Set
         End Property
 
-        Public ReadOnly Property Name As String
+        Public Property Name As String
             Get
                 Return m_Name
             End Get
+            Set(ByVal value As String)
+                m_Name = value
+            End Set
         End Property
 
         Public ReadOnly Property Owner As TracingDataSet.Owners

@@ -53,6 +53,14 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             Return CType(result, MsgBoxResult)
         End Function
 
+        ''' <summary>
+        ''' Like <see cref="MsgBox(Object, MsgBoxStyle, Object)"/>, for button styles added together
+        ''' (MsgBoxStyle.OkOnly + MsgBoxStyle.Information gives an Integer).
+        ''' </summary>
+        Public Shared Function MsgBox(ByVal aPrompt As Object, ByVal aButtons As Integer, Optional ByVal aTitle As Object = Nothing) As MsgBoxResult
+            Return MsgBox(aPrompt, CType(aButtons, MsgBoxStyle), aTitle)
+        End Function
+
     End Class
 
 End Namespace

@@ -730,12 +730,13 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
         End Sub
 
         Private Sub ToolBarToolStripMenuItem_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ToolBarToolStripMenuItem.CheckedChanged
-            pnlFirstMainToolBar.Visible = ToolBarToolStripMenuItem.Checked
-            pnlSecondMainToolBar.Visible = ToolBarToolStripMenuItem.Checked
+            ' Checked is first set while the base controls are built, before the panels exist.
+            If pnlFirstMainToolBar IsNot Nothing Then pnlFirstMainToolBar.Visible = ToolBarToolStripMenuItem.Checked
+            If pnlSecondMainToolBar IsNot Nothing Then pnlSecondMainToolBar.Visible = ToolBarToolStripMenuItem.Checked
         End Sub
 
         Private Sub StatusBarToolStripMenuItem_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles StatusBarToolStripMenuItem.CheckedChanged
-            MDIParentStatusStrip.Visible = StatusBarToolStripMenuItem.Checked
+            If MDIParentStatusStrip IsNot Nothing Then MDIParentStatusStrip.Visible = StatusBarToolStripMenuItem.Checked
         End Sub
 
         Private Sub CommunicationLogToolStripMenuItem_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CommunicationLogToolStripMenuItem.CheckedChanged

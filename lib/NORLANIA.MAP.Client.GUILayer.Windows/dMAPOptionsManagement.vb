@@ -8,6 +8,7 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
     ''' it to add its own options and to keep them in its settings (GetAppSettings/SetAppSettings).
     ''' </summary>
     Public Class dMAPOptionsManagement
+        Inherits DeviceConnectionOptions
 
         Private m_Culture As CultureInfo
         Private m_UserCultureSupported As Boolean = False
@@ -57,7 +58,6 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             End Set
         End Property
 
-        Public Property ObjectListSource As DeviceConnectionOptions.ObjectListSources
         Public Property ReconnectCondition As ILocalDeviceConnection.ObjectListSyncConditions
         Public Property DataTypeDefinition As DeviceConnectionOptions.AttributeTypeDefinitionSources
         Public Property ShowInactiveObjects As Boolean

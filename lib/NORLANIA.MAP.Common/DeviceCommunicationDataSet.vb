@@ -208,7 +208,7 @@ Namespace NORLANIA.MAP.Common
                 TableName = aName
                 Dim lKey As DataColumn = Columns.Add(aKey, GetType(Integer))
                 lKey.AutoIncrement = True : lKey.AutoIncrementSeed = 1 : lKey.AllowDBNull = False
-                PrimaryKey = New DataColumn() {lKey}
+                Constraints.Add(New UniqueConstraint(aName & "Key", lKey, True))
             End Sub
 
             Default Public ReadOnly Property Item(ByVal aIndex As Integer) As TRow

@@ -25,6 +25,9 @@ Namespace NORLANIA.MAP.Common
         Public Property ObjectListSource As ObjectListSources = ObjectListSources.FromDScModule
         Public Property AttributeTypeDefinitionSource As AttributeTypeDefinitionSources = AttributeTypeDefinitionSources.DeviceDescription
 
+        ''' <summary>Calendar in which dates of the connected devices are shown and entered.</summary>
+        Public Property CalendarBase As Globalization.Calendar = New Globalization.GregorianCalendar()
+
     End Class
 
     ''' <summary>

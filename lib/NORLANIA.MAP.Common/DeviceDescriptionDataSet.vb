@@ -282,7 +282,7 @@ Namespace NORLANIA.MAP.Common
                 Columns.Add("DDCalendar", GetType(String))
                 Columns.Add("DDSubset", GetType(Long))
                 Columns.Add("DDCmdApi", GetType(String))
-                PrimaryKey = New DataColumn() {lId}
+                Constraints.Add(New UniqueConstraint(TableName & "Key", lId, True))
             End Sub
 
             Default Public ReadOnly Property Item(ByVal aIndex As Integer) As DDsRow
@@ -470,7 +470,7 @@ Namespace NORLANIA.MAP.Common
                 Columns.Add("ObjectLogicalName", GetType(String))
                 Columns.Add("ObjectName", GetType(String))
                 Columns.Add("ObjectVisibleName", GetType(String))
-                PrimaryKey = New DataColumn() {lId}
+                Constraints.Add(New UniqueConstraint(TableName & "Key", lId, True))
             End Sub
 
             Default Public ReadOnly Property Item(ByVal aIndex As Integer) As ObjectsRow
@@ -728,7 +728,7 @@ Namespace NORLANIA.MAP.Common
                 Columns.Add("AccessRight", GetType(String))
                 Columns.Add("AttributeAccessSelector", GetType(Integer))
                 Columns.Add("Selected", GetType(Boolean))
-                PrimaryKey = New DataColumn() {lId}
+                Constraints.Add(New UniqueConstraint(TableName & "Key", lId, True))
             End Sub
 
             Default Public ReadOnly Property Item(ByVal aIndex As Integer) As AttributesRow
@@ -926,7 +926,7 @@ Namespace NORLANIA.MAP.Common
                 Columns.Add("FieldUnit", GetType(String))
                 Columns.Add("FieldMultiplicator", GetType(Double))
                 Columns.Add("FieldHasDynamicType", GetType(Boolean))
-                PrimaryKey = New DataColumn() {lId}
+                Constraints.Add(New UniqueConstraint(TableName & "Key", lId, True))
             End Sub
 
             Default Public ReadOnly Property Item(ByVal aIndex As Integer) As FieldsRow

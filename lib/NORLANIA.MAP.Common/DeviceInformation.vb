@@ -60,8 +60,9 @@ Namespace NORLANIA.MAP.Common
         Private ReadOnly m_TransmittingContacts As String
         Private m_Calendar As Calendar = New GregorianCalendar()
 
-        Public Sub New(ByVal aDlmsDeviceId As String, ByVal aModelId As String, ByVal aFirmware As String,
-                       ByVal aConfigId As String, ByVal aSoftwareConfigId As String, ByVal aTransmittingContacts As String)
+        Public Sub New(ByVal aDlmsDeviceId As String, ByVal aModelId As String, Optional ByVal aFirmware As String = Nothing,
+                       Optional ByVal aConfigId As String = Nothing, Optional ByVal aSoftwareConfigId As String = Nothing,
+                       Optional ByVal aTransmittingContacts As String = Nothing)
             m_DlmsDeviceId = aDlmsDeviceId
             m_ModelId = aModelId
             m_Firmware = aFirmware

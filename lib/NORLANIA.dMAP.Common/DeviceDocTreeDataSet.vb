@@ -46,7 +46,7 @@ Namespace NORLANIA.dMAP.Common
             lItems.Columns.Add("ParentID", GetType(Integer))
             lItems.Columns.Add("Name", GetType(String))
             lItems.Columns.Add("Visibility", GetType(String))
-            lItems.PrimaryKey = New DataColumn() {lId}
+            lItems.Constraints.Add(New UniqueConstraint("TreeItemsKey", lId, True))
             Tables.Add(lItems)
             Relations.Add(New DataRelation("TreeItems_TreeItems", lId, lItems.Columns("ParentID"), False))
         End Sub

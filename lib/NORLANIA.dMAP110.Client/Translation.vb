@@ -67,6 +67,18 @@ Namespace NORLANIA.dMAP110.Client
             Translator.Load(aDeviceMappingFileName)
         End Sub
 
+#Region " Device mapping "
+
+        ''' <summary>
+        ''' How the values of a profile column are coded for a device model (see
+        ''' Translator.GetErrorLookupTableCodingAtDlmsSelectType).
+        ''' </summary>
+        Public Function GetErrorLookupTableCodingAtDlmsSelectType(ByVal aObisCode As String, ByVal aAttributeIndex As Integer, ByVal aModelId As String) As ErrorLookupTableCodings
+            Return Translator.GetErrorLookupTableCodingAtDlmsSelectType(aObisCode, aAttributeIndex, aModelId)
+        End Function
+
+#End Region
+
 #Region " Key/value tables "
 
         ''' <summary>
@@ -291,8 +303,14 @@ Namespace NORLANIA.dMAP110.Client
             aComboBox.Items.Clear()
             aComboBox.DisplayMember = "Value"
             aComboBox.ValueMember = "Key"
+            ' A combo box that is not yet on a form has no binding context, and without one the
+            ' list would only be bound later: give it its own so that Items and SelectedValue work
+            ' at once.
+            If IsNothing(aComboBox.BindingContext) Then
+                aComboBox.BindingContext = New BindingContext()
+            End If
             aComboBox.DataSource = lList
-            If 0 < lList.Count Then
+            If 0 < aComboBox.Items.Count Then
                 aComboBox.SelectedIndex = 0
             End If
         End Sub

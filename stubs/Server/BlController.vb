@@ -415,7 +415,7 @@ Namespace NORLANIA.dMAP110.Server
             For Each lValue As KeyValuePair(Of String, String) In aValues
                 Dim lRefusal As String = CheckValue(aCommandName, lFields, lValue.Key, lValue.Value)
                 If lRefusal IsNot Nothing Then
-                    Return String.Format(CultureInfo.InvariantCulture, "The device refused the value '{0}' ({1}).", lValue.Value, lRefusal)
+                    Return String.Format(CultureInfo.InvariantCulture, "The device refused the value ({0}).", lRefusal)
                 End If
             Next
 

@@ -187,6 +187,14 @@ Namespace NORLANIA.dMAP.Client.WPF
     Public Property ActualWidth As Double
     Public Property ActualHeight As Double
 
+    ''' <summary>
+    ''' Where the program hands the control to WPF (element host, layout casts): fails, since
+    ''' there is no WPF.
+    ''' </summary>
+    Public Shared Widening Operator CType(ByVal aControl As FeatureControl) As System.Windows.Controls.UserControl
+      Throw WpfStandIn.NotAvailable("the feature control is no WPF control")
+    End Operator
+
   End Class
 
   ''' <summary>

@@ -67,6 +67,13 @@ Namespace NORLANIA.dMAP110.WPF
   ''' </summary>
   Public Class E355DeviceDescriptionProfileBufferView
     Public Property DataContext As Object
+
+    ''' <summary>
+    ''' Where the program hands the view to a WPF host: fails, since there is no WPF.
+    ''' </summary>
+    Public Shared Widening Operator CType(ByVal aView As E355DeviceDescriptionProfileBufferView) As System.Windows.Controls.UserControl
+      Throw NORLANIA.dMAP.Client.WPF.WpfStandIn.NotAvailable("the profile buffer view is no WPF control")
+    End Operator
   End Class
 
 End Namespace

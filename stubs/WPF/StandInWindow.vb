@@ -133,6 +133,14 @@ Namespace NORLANIA.dMAP.Client.WPF
       Throw WpfStandIn.NotAvailable(String.Format("{0} '{1}' cannot be shown", Me.GetType.Name, Title))
     End Function
 
+    ''' <summary>
+    ''' Where the program hands the window to a WPF API (owner helper, casts): fails, since there
+    ''' is no WPF.
+    ''' </summary>
+    Public Shared Widening Operator CType(ByVal aWindow As StandInWindow) As System.Windows.Window
+      Throw WpfStandIn.NotAvailable(String.Format("{0} '{1}' is no WPF window", If(aWindow Is Nothing, "window", aWindow.GetType.Name), If(aWindow Is Nothing, String.Empty, aWindow.Title)))
+    End Operator
+
   End Class
 
 End Namespace

@@ -197,6 +197,13 @@ Namespace NORLANIA.dMAP110.Common
       End Set
     End Property
 
+    ''' <summary>
+    ''' Where the program uses the host as a real ElementHost: fails, since there is no WPF.
+    ''' </summary>
+    Public Shared Widening Operator CType(ByVal aHost As ElementHostMultiElementControl) As System.Windows.Forms.Integration.ElementHost
+      Throw NORLANIA.dMAP.Client.WPF.WpfStandIn.NotAvailable("the WPF element host cannot be used")
+    End Operator
+
   End Class
 
   ''' <summary>

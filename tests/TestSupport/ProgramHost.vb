@@ -1,0 +1,47 @@
+Imports NORLANIA.MAP.Licensing
+
+''' <summary>
+''' Test helper: starts the main window through the program's own path (its Load runs
+''' HandleFormLoad: licence check, data files, command tree) and, behind the licence check, puts
+''' the user into a group by the test's own call, as a licence of that group would.
+''' </summary>
+Public Module ProgramHost
+
+    ''' <summary>Shows a new main window; the watcher answers the licence message box.</summary>
+    Public Function StartMainWindow(ByVal aWatcher As ModalFormWatcher) As dMAP110
+        Dim main As New dMAP110()
+        main.Show()
+        Application.DoEvents()
+        aWatcher.Ignore(main)
+        Return main
+    End Function
+
+    Public Sub SetUserGroup(ByVal aMain As dMAP110, ByVal aGroup As LicenseClass.UserGroups)
+        Assert.True(aMain.License.SetUserGroup(aGroup))
+        aMain.License.UpdateLicensedApplicationConfiguration(aMain)
+        aMain.UpdateActiveUserGroup(aGroup)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Every node of the command tree, depth first.</summary>
+    Public Function TreeNodes(ByVal aMain As dMAP110) As List(Of CommandTreeNodeV1)
+        Dim result As New List(Of CommandTreeNodeV1)
+        Dim pending As New Stack(Of TreeNode)(aMain.CmdTreeViewControl.CommandTreeView.Nodes.Cast(Of TreeNode)().Reverse())
+        While pending.Count > 0
+            Dim node As TreeNode = pending.Pop()
+            Dim cmdNode As CommandTreeNodeV1 = TryCast(node, CommandTreeNodeV1)
+            If cmdNode IsNot Nothing Then result.Add(cmdNode)
+            For Each child As TreeNode In node.Nodes.Cast(Of TreeNode)().Reverse()
+                pending.Push(child)
+            Next
+        End While
+        Return result
+    End Function
+
+    Public Sub CloseMainWindow(ByVal aMain As dMAP110)
+        aMain.Close()
+        aMain.Dispose()
+        Application.DoEvents()
+    End Sub
+
+End Module
