@@ -27,14 +27,10 @@ Namespace NORLANIA.General.Common
             End Get
         End Property
 
-        ''' <summary>The folder of the running executable (data files lie beside it).</summary>
+        ''' <summary>The folder of the program: its data files and this framework library lie beside it.</summary>
         Public Shared ReadOnly Property LocalToProgramFiles As String
             Get
-                Dim lEntry As Assembly = Assembly.GetEntryAssembly()
-                If lEntry IsNot Nothing AndAlso Not String.IsNullOrEmpty(lEntry.Location) Then
-                    Return Path.GetDirectoryName(lEntry.Location)
-                End If
-                Return AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar, Path.AltDirectorySeparatorChar)
+                Return Path.GetDirectoryName(GetType(AppDataPath).Assembly.Location)
             End Get
         End Property
 

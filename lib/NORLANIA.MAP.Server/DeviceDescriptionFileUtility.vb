@@ -104,7 +104,7 @@ Namespace NORLANIA.MAP.Server
         End Function
 
         Private Shared Iterator Function ModelFolders() As IEnumerable(Of String)
-            Yield Path.Combine(AppDomain.CurrentDomain.BaseDirectory, MODEL_FOLDER)
+            Yield Path.Combine(NORLANIA.General.Common.AppDataPath.LocalToProgramFiles, MODEL_FOLDER)
             Dim lUserFolder As String = Nothing
             Try
                 lUserFolder = AppDataPath.VersionedLocalUserApplicationData

@@ -42,6 +42,18 @@ Namespace NORLANIA.dMAP110.Server
         Private m_AssociationObjectList As Object = Nothing
         Private m_Disposed As Boolean = False
 
+        ''' <summary>The command handlers of this assembly (IMeterCommandHandler), one instance each.</summary>
+        Private Shared ReadOnly s_Handlers As List(Of IMeterCommandHandler) =
+            GetType(BlController).Assembly.GetTypes().
+                Where(Function(t) GetType(IMeterCommandHandler).IsAssignableFrom(t) AndAlso t.IsClass AndAlso Not t.IsAbstract).
+                Select(Function(t) CType(Activator.CreateInstance(t), IMeterCommandHandler)).ToList()
+
+        ''' <summary>The XML command handlers of this assembly (IMeterXmlCommandHandler), one instance each.</summary>
+        Private Shared ReadOnly s_XmlHandlers As List(Of IMeterXmlCommandHandler) =
+            GetType(BlController).Assembly.GetTypes().
+                Where(Function(t) GetType(IMeterXmlCommandHandler).IsAssignableFrom(t) AndAlso t.IsClass AndAlso Not t.IsAbstract).
+                Select(Function(t) CType(Activator.CreateInstance(t), IMeterXmlCommandHandler)).ToList()
+
 #Region "Constructors"
 
         ''' <summary>
@@ -172,8 +184,18 @@ Namespace NORLANIA.dMAP110.Server
             Dim lErrors As New List(Of KeyValuePair(Of String, String))
             Dim lAnswerValues As New List(Of KeyValuePair(Of String, String))
 
+            Dim lContent As String = Nothing
+            Dim lXmlHandler As IMeterXmlCommandHandler = Nothing
             If Not ParseRequest(aXml, lCommandName, lCommandType, lRequestValues) Then
                 lErrors.Add(New KeyValuePair(Of String, String)("MAP", "The request could not be read."))
+            ElseIf s_XmlHandlers.Exists(Function(h) h.CanHandle(lCommandName)) Then
+                ' A command with its own handler answers with the content that handler writes.
+                lXmlHandler = s_XmlHandlers.First(Function(h) h.CanHandle(lCommandName))
+                Dim lBuilder As New System.Text.StringBuilder()
+                Using lContentWriter As XmlWriter = XmlWriter.Create(lBuilder, New XmlWriterSettings With {.ConformanceLevel = ConformanceLevel.Fragment, .OmitXmlDeclaration = True})
+                    lXmlHandler.Execute(m_Meter, lCommandName, lCommandType, lRequestValues, lErrors, lContentWriter)
+                End Using
+                lContent = lBuilder.ToString()
             Else
                 Select Case GetRequestKind(lCommandType)
                     Case RequestKinds.Read
@@ -187,7 +209,7 @@ Namespace NORLANIA.dMAP110.Server
                 End Select
             End If
 
-            Dim lAnswer As String = BuildAnswer(lCommandName, lCommandType, lErrors, lAnswerValues)
+            Dim lAnswer As String = BuildAnswer(lCommandName, lCommandType, lErrors, lAnswerValues, lContent)
             TraceCommand("BL->GUI " & lAnswer)
             Return lAnswer
         End Function
@@ -221,7 +243,7 @@ Namespace NORLANIA.dMAP110.Server
             End Try
         End Function
 
-        Private Function BuildAnswer(ByVal aCommandName As String, ByVal aCommandType As String, ByVal aErrors As List(Of KeyValuePair(Of String, String)), ByVal aValues As List(Of KeyValuePair(Of String, String))) As String
+        Private Function BuildAnswer(ByVal aCommandName As String, ByVal aCommandType As String, ByVal aErrors As List(Of KeyValuePair(Of String, String)), ByVal aValues As List(Of KeyValuePair(Of String, String)), Optional ByVal aContent As String = Nothing) As String
             Using lStringWriter As New StringWriter(CultureInfo.InvariantCulture)
                 Using lWriter As New XmlTextWriter(lStringWriter)
                     lWriter.WriteStartElement(ANSWER_ELEMENT)
@@ -252,6 +274,7 @@ Namespace NORLANIA.dMAP110.Server
                             Dim lName As String = lValue.Key.Substring(lValue.Key.LastIndexOf("/"c) + 1)
                             WriteFullElement(lWriter, lName, lValue.Value)
                         Next
+                        If Not String.IsNullOrEmpty(aContent) Then lWriter.WriteRaw(aContent)
                         lWriter.WriteFullEndElement()
                     End If
 
@@ -290,6 +313,12 @@ Namespace NORLANIA.dMAP110.Server
             Dim lCommandName As String = lCommand.CommandName
             Dim lCommandType As String = lCommand.CommandType
             TraceCommand("GUI->BL " & lCommandType & " " & lCommandName)
+
+            Dim lHandler As IMeterCommandHandler = s_Handlers.FirstOrDefault(Function(h) h.CanHandle(lCommandName))
+            If lHandler IsNot Nothing Then
+                lHandler.Execute(m_Meter, lCommandType, aCmdHeader, aCmdData)
+                Return
+            End If
 
             Select Case GetRequestKind(lCommandType)
                 Case RequestKinds.Read

@@ -38,7 +38,7 @@ Namespace NORLANIA.dMAP110.Server
         Private m_Document As XmlDocument = Nothing
 
         Public Sub New()
-            Me.New(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, FILE_NAME))
+            Me.New(Path.Combine(NORLANIA.General.Common.AppDataPath.LocalToProgramFiles, FILE_NAME))
         End Sub
 
         Public Sub New(ByVal aFileName As String)

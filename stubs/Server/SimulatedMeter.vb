@@ -66,7 +66,7 @@ Namespace NORLANIA.dMAP110.Server
         Public Shared Function GetSettingsFileName() As String
             Dim lFile As String = Environment.GetEnvironmentVariable(SETTINGS_FILE_VARIABLE)
             If String.IsNullOrEmpty(lFile) Then
-                lFile = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, SETTINGS_FILE_NAME)
+                lFile = Path.Combine(NORLANIA.General.Common.AppDataPath.LocalToProgramFiles, SETTINGS_FILE_NAME)
             End If
             Return lFile
         End Function
