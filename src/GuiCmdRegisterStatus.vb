@@ -117,7 +117,7 @@ Public Class GuiCmdRegisterStatus
                 For ind As Integer = 0 To Me.CmdHeader.ModelMapping.Count - 1
                     Dim lDlgName As String = Me.CmdHeader.ModelMapping.Item(ind).LogicalID
                     lAttributeName = Me.DDName & "." & Me.CmdHeader.ModelMapping(ind).ModelID
-                    lAttribute = Me.CmdData.Attributes.FindByAttributeName(lAttributeName)
+                    lAttribute = CType(Me.CmdData, MAP.Common.DeviceDescriptionDataSet).Attributes.FindByAttributeName(lAttributeName)
                     If lDlgName.StartsWith("StatusValue") Then
 
                     End If
@@ -147,7 +147,7 @@ Public Class GuiCmdRegisterStatus
 
 
         lAttributeName = Me.DDName & "." & Me.CmdHeader.StatusValue.ModelID
-        lAttribute = Me.CmdData.Attributes.FindByAttributeName(lAttributeName)
+        lAttribute = CType(Me.CmdData, MAP.Common.DeviceDescriptionDataSet).Attributes.FindByAttributeName(lAttributeName)
         m_StatusValue = CUInt(lAttribute.ChildFields.Item(0).FieldValue)
 
     End Sub

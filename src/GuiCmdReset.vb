@@ -34,8 +34,8 @@ Public Class GuiCmdReset
 
     Protected Overrides Function CreateDlg(ByRef aCmdDataSet As System.Data.DataSet) As System.Windows.Forms.Form
         Tracer.Trace("CreateDlg", TracingDataSet.VerboseLevels.Verbose)
-        ' EnergySnapshot gets dlgDailyReset. Neither SetDlgData nor GetDlgData reads it, so
-        ' SetDlgData returns True and GetDlgData returns False for it.
+        ' EnergySnapshot gets dlgDailyReset; SetDlgData and GetDlgData fill and read it through
+        ' IBaseResetDlg.
         If CommandName = "EnergySnapshot" Then
             Return New dlgDailyReset(MAP110Client, CommandName, DeviceInfos.Firmware)
         Else
@@ -58,6 +58,9 @@ Public Class GuiCmdReset
                 If aDlg.DialogResult <> System.Windows.Forms.DialogResult.Cancel Then
                     SetOutputString()
                 End If
+            ElseIf TypeOf aDlg Is IBaseResetDlg Then
+                m_CmdValueKeyValue = TryCast(CmdData, CmdKeyValueDataSet)
+                CType(aDlg, IBaseResetDlg).SetValues(m_CmdValueKeyValue)
             End If
             Return True
         Catch ex As System.Exception
@@ -89,6 +92,9 @@ Public Class GuiCmdReset
                         SetOutputString()
                     End If
                 End If
+                Return True
+            ElseIf TypeOf aDlg Is IBaseResetDlg Then
+                CType(aDlg, IBaseResetDlg).GetValues(m_CmdValueKeyValue)
                 Return True
             End If
 

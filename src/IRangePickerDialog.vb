@@ -9,6 +9,9 @@ Public Interface IRangePickerBaseDialog
     Property Text As String
     Property DialogResult As DialogResult
     Function ShowDialog(owner As IWin32Window) As DialogResult
+    Property Calendar As System.Globalization.Calendar
+    Property UseFrom As Boolean
+    Property UseTo As Boolean
 End Interface
 
 ''' <summary>

@@ -17,7 +17,7 @@ Public Class RangePickerBaseDialog
 #End Region
 
 #Region "Public Property"
-    Protected Property Calendar() As System.Globalization.Calendar
+    Protected Property Calendar() As System.Globalization.Calendar Implements IRangePickerBaseDialog.Calendar
         Get
             Return m_Cal
         End Get
@@ -29,7 +29,7 @@ Public Class RangePickerBaseDialog
         End Set
     End Property
 
-    Protected Property UseFrom() As Boolean
+    Protected Property UseFrom() As Boolean Implements IRangePickerBaseDialog.UseFrom
         Get
             Return m_UseFrom
         End Get
@@ -38,7 +38,7 @@ Public Class RangePickerBaseDialog
         End Set
     End Property
 
-    Protected Property UseTo() As Boolean
+    Protected Property UseTo() As Boolean Implements IRangePickerBaseDialog.UseTo
         Get
             Return m_UseTo
         End Get

@@ -37,6 +37,18 @@ Public NotInheritable Class dMAP110SplashScreen
         lblVersion.Text = String.Format("Version {0}", info.Version.ToString())
         lblCopyright.Text = info.Copyright
         Me.Text = lblApplicationTitle.Text
+        FitTitleFont()
+    End Sub
+
+    ''' <summary>
+    ''' Shrinks the title's font until the title fits its label in one line.
+    ''' </summary>
+    Private Sub FitTitleFont()
+        Dim size As Single = lblApplicationTitle.Font.Size
+        While size > 8.0F AndAlso TextRenderer.MeasureText(lblApplicationTitle.Text, lblApplicationTitle.Font).Width > lblApplicationTitle.ClientSize.Width
+            size -= 1.0F
+            lblApplicationTitle.Font = New Font(lblApplicationTitle.Font.FontFamily, size, lblApplicationTitle.Font.Style)
+        End While
     End Sub
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)

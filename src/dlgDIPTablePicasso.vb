@@ -461,31 +461,31 @@ Partial Public Class dlgDIPTablePicasso
 #End Region
 
 #Region "Interface ICommandResultTool"
-    Public ReadOnly Property OpenCommandSupported As Boolean
+    Public ReadOnly Property OpenCommandSupported As Boolean Implements ICommandResultTool.OpenCommandSupported
         Get
             Return False
         End Get
     End Property
 
-    Public ReadOnly Property OpenWithExcelCommandSupported As Boolean
+    Public ReadOnly Property OpenWithExcelCommandSupported As Boolean Implements ICommandResultTool.OpenWithExcelCommandSupported
         Get
             Return False
         End Get
     End Property
 
-    Public ReadOnly Property SaveAsCommandSupported As Boolean
+    Public ReadOnly Property SaveAsCommandSupported As Boolean Implements ICommandResultTool.SaveAsCommandSupported
         Get
             Return True
         End Get
     End Property
 
-    Public ReadOnly Property PrintCommandSupported As Boolean
+    Public ReadOnly Property PrintCommandSupported As Boolean Implements ICommandResultTool.PrintCommandSupported
         Get
             Return True
         End Get
     End Property
 
-    Public ReadOnly Property CopyToClipboardCommandSupported As Boolean
+    Public ReadOnly Property CopyToClipboardCommandSupported As Boolean Implements ICommandResultTool.CopyToClipboardCommandSupported
         Get
             Return True
         End Get

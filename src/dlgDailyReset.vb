@@ -58,7 +58,7 @@ Public Class dlgDailyReset
         aKeyValueDataSet.SetValue("TimeDateArray_Time_0", Hour, False)
     End Sub
 
-    Public Function ShowResetDialog() As DialogResult
+    Public Function ShowResetDialog() As DialogResult Implements IBaseResetDlg.ShowResetDialog
         Return MyBase.ShowDialog()
     End Function
 

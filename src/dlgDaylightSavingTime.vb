@@ -130,7 +130,7 @@ Public Class dlgDaylightSavingTime
     Private Sub cboDSTDeviation_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboDSTDeviation.CheckedChanged
         ' Fields become editable only for write commands whose dialog result is still None; for
         ' other commands they stay as set in SetDlgData.
-        If Me.m_CmdDSTSettings.CommandType = NORLANIA.MAP.Client.GUILayer.GuiCmdBase.CommandTypes.WriteCmd And _
+        If Me.m_CmdDSTSettings.CommandType = GuiCmdBase.CommandTypes.WriteCmd And _
            Me.m_CmdDSTSettings.DlgResult = System.Windows.Forms.DialogResult.None Then
             Me.txtDSTDeviation.Enabled = Me.cboDSTDeviation.Checked
             Me.dteDateDSTStart.Enabled = Me.cboDSTDeviation.Checked

@@ -374,7 +374,7 @@ Partial Public Class dlgMeterReset : Implements IBaseResetDlg
     ''' Form already has ShowDialog, so the interface's ShowDialog is implemented under this name
     ''' and forwards to the form's own.
     ''' </summary>
-    Public Function ShowResetDialog() As DialogResult Implements IBaseResetDlg.ShowDialog
+    Public Function ShowResetDialog() As DialogResult Implements IBaseResetDlg.ShowResetDialog
         Return MyClass.ShowDialog()
     End Function
 

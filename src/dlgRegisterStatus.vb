@@ -29,7 +29,7 @@ Public Class dlgRegisterStatus
         m_CmdRegisterStatus = CType(rGuiCmd, GuiCmdRegisterStatus)
         ' The mapper depends on the device model taken from the command, so it is resolved once
         ' here. It may be Nothing, and GetBitDescription handles that case.
-        m_EventAndStatusMapper = NORLANIA.dMAP.ClientBase.WPF.dMAPEventAndStatusMapperFactory.GetEventMapper("0-0:96.3.0", Client.WPF.dMAPEventAndStatusMapperType.VDEProfileStati, m_CmdRegisterStatus.DeviceInfos.ModelId)
+        m_EventAndStatusMapper = NORLANIA.dMAP.ClientBase.WPF.dMAPEventAndStatusMapperFactory.GetEventMapper("0-0:96.3.0", NORLANIA.dMAP.Client.WPF.dMAPEventAndStatusMapperType.VDEProfileStati, m_CmdRegisterStatus.DeviceInfos.ModelId)
     End Sub
 
 #Region "Daten setzen"

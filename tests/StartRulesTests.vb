@@ -60,4 +60,32 @@ Public Class StartRulesTests
         File.Delete(lFile)
     End Sub
 
+    <Fact>
+    Public Sub GroupRightsFollowTheUserGroup()
+        Using watcher As New ModalFormWatcher()
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                Assert.True(main.SaveDocumentAllowed)
+                Assert.True(main.SwitchUserGroupAllowed)
+                Assert.True(main.ContinuousCommandExecutionAllowed)
+                Assert.True(main.ManufacturerClientAllowed)
+
+                SetUserGroup(main, LicenseClass.UserGroups.Reader)
+                Assert.True(main.SaveDocumentAllowed)
+                Assert.False(main.SwitchUserGroupAllowed)
+                Assert.False(main.ManufacturerClientAllowed)
+
+                SetUserGroup(main, LicenseClass.UserGroups.Demo)
+                Assert.False(main.DeviceSpecificTreesAllowed)
+
+                ' A group that the user group table disables can't be set.
+                Assert.False(main.License.SetUserGroup(LicenseClass.UserGroups.SalesSupport))
+                Assert.Equal(LicenseClass.UserGroups.Demo, main.License.UserGroup)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
 End Class

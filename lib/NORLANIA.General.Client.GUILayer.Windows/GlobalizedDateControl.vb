@@ -13,7 +13,7 @@ Namespace NORLANIA.General.Client.GUILayer.Windows
     Public Class GlobalizedDateControl
         Inherits UserControl
 
-        Public Event ValueChanged As EventHandler
+        Public Event ValueChanged(ByVal sender As Object)
 
         Protected WithEvents m_Day As NumericUpDown
         Protected WithEvents m_Month As ComboBox
@@ -245,7 +245,7 @@ Namespace NORLANIA.General.Client.GUILayer.Windows
         End Sub
 
         Protected Overridable Sub OnValueChanged(ByVal e As EventArgs)
-            RaiseEvent ValueChanged(Me, e)
+            RaiseEvent ValueChanged(Me)
             OnTextChanged(e)
         End Sub
 

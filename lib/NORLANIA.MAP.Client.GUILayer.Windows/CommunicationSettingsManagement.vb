@@ -175,37 +175,58 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             RaiseEvent SelectedConnectionChanged(Me, EventArgs.Empty)
         End Sub
 
+        ''' <summary>
+        ''' Lists the rows of the chosen table in the device combo box. The items are the typed rows
+        ''' themselves (not DataRowViews), as the clients cast SelectedItem to the row type; the list
+        ''' is built anew when the table changes.
+        ''' </summary>
         Private Sub BindDeviceComboBox(ByVal aBindingState As BindingStates)
             m_IsBindingStateChanging = True
             Try
                 Dim combo As BindableToolStripComboBox = m_Owner.DeviceToolStripComboBox
+                Dim selected As Object = combo.SelectedItem
                 combo.DataSource = Nothing
                 Select Case aBindingState
                     Case BindingStates.Devices
                         combo.DisplayMember = "DeviceName"
-                        combo.DataSource = New BindingSource(m_Settings, m_Settings.Devices.TableName)
+                        combo.DataSource = m_Settings.Devices.Rows.Cast(Of DeviceCommunicationDataSet.DevicesRow)().ToList()
                     Case BindingStates.DeviceCommunicationChannelRelations
-                        combo.DataSource = New BindingSource(m_Settings, m_Settings.DeviceCommunicationChannelRelations.TableName)
+                        combo.DisplayMember = String.Empty
+                        combo.DataSource = m_Settings.DeviceCommunicationChannelRelations.Rows.Cast(Of DeviceCommunicationDataSet.DeviceCommunicationChannelRelationsRow)().ToList()
                 End Select
+                If selected IsNot Nothing AndAlso combo.ComboBox.Items.Contains(selected) Then combo.SelectedItem = selected
+                If m_BindingState = BindingStates.None Then
+                    AddHandler m_Settings.Devices.RowChanged, AddressOf BoundTable_Changed
+                    AddHandler m_Settings.Devices.RowDeleted, AddressOf BoundTable_Changed
+                    AddHandler m_Settings.DeviceCommunicationChannelRelations.RowChanged, AddressOf BoundTable_Changed
+                    AddHandler m_Settings.DeviceCommunicationChannelRelations.RowDeleted, AddressOf BoundTable_Changed
+                End If
                 m_BindingState = aBindingState
             Finally
                 m_IsBindingStateChanging = False
             End Try
         End Sub
 
+        Private Sub BoundTable_Changed(ByVal sender As Object, ByVal e As DataRowChangeEventArgs)
+            If m_IsBindingStateChanging OrElse e.Action = DataRowAction.Nothing OrElse e.Action = DataRowAction.Commit Then Return
+            If e.Action = DataRowAction.Change AndAlso e.Row.RowState = DataRowState.Detached Then Return
+            BindDeviceComboBox(m_BindingState)
+        End Sub
+
         Private Sub DeviceToolStripComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
             If m_IsBindingStateChanging Then Return
-            Dim view As DataRowView = TryCast(m_Owner.DeviceToolStripComboBox.SelectedItem, DataRowView)
-            If view IsNot Nothing Then
-                Dim device As DeviceCommunicationDataSet.DevicesRow = TryCast(view.Row, DeviceCommunicationDataSet.DevicesRow)
-                If device IsNot Nothing Then
-                    For Each relation As DeviceCommunicationDataSet.DeviceCommunicationChannelRelationsRow In m_Settings.DeviceCommunicationChannelRelations.Rows
-                        If relation.DevicesRow Is device Then
-                            SelectedConnection = relation
-                            Exit For
-                        End If
-                    Next
-                End If
+            Dim item As Object = m_Owner.DeviceToolStripComboBox.SelectedItem
+            Dim device As DeviceCommunicationDataSet.DevicesRow = TryCast(item, DeviceCommunicationDataSet.DevicesRow)
+            Dim relationItem As DeviceCommunicationDataSet.DeviceCommunicationChannelRelationsRow = TryCast(item, DeviceCommunicationDataSet.DeviceCommunicationChannelRelationsRow)
+            If relationItem IsNot Nothing Then
+                SelectedConnection = relationItem
+            ElseIf device IsNot Nothing Then
+                For Each relation As DeviceCommunicationDataSet.DeviceCommunicationChannelRelationsRow In m_Settings.DeviceCommunicationChannelRelations.Rows
+                    If relation.DevicesRow Is device Then
+                        SelectedConnection = relation
+                        Exit For
+                    End If
+                Next
             End If
             RaiseEvent DeviceComboBoxSelectedIndexChanged()
         End Sub

@@ -700,6 +700,16 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             Session.UpdateGuiState(New Nullable(Of Boolean)())
         End Sub
 
+        ''' <summary>
+        ''' Once the window is shown, the data-bound lists (device series, devices) are filled, so
+        ''' the GUI state is brought up to date again.
+        ''' </summary>
+        Protected Overrides Sub OnShown(ByVal e As EventArgs)
+            MyBase.OnShown(e)
+            If Me.IsDisposed OrElse Me.Disposing Then Return
+            Session.UpdateGuiState(New Nullable(Of Boolean)())
+        End Sub
+
         Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
             MyBase.OnFormClosing(e)
             HandleFormClosing(e)
@@ -784,15 +794,28 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
         End Sub
 
         Private Sub mnuImageFileGeneratorToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuImageFileGeneratorToolStripMenuItem.Click
-            HandleMnuItemImageFileGeneratorClick()
+            RunMenuTool(mnuImageFileGeneratorToolStripMenuItem, AddressOf HandleMnuItemImageFileGeneratorClick)
         End Sub
 
         Private Sub FormGeneratorToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles FormGeneratorToolStripMenuItem.Click
-            HandleFormGeneratorClick()
+            RunMenuTool(FormGeneratorToolStripMenuItem, AddressOf HandleFormGeneratorClick)
         End Sub
 
         Private Sub EventAndControlBitAlayzerToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EventAndControlBitAlayzerToolStripMenuItem.Click
-            DoEventAlayser()
+            RunMenuTool(EventAndControlBitAlayzerToolStripMenuItem, AddressOf DoEventAlayser)
+        End Sub
+
+        ''' <summary>
+        ''' Runs the tool of a menu item. A tool that fails (for instance one whose window needs a
+        ''' library this system lacks) is reported in a message and traced; the client goes on.
+        ''' </summary>
+        Private Sub RunMenuTool(ByVal aItem As ToolStripItem, ByVal aTool As Action)
+            Try
+                aTool()
+            Catch ex As Exception
+                Tracer.Trace(String.Format("{0} failed: {1}", aItem.Name, ex), TracingDataSet.VerboseLevels.Fail)
+                MessageDialog.Show(Me, aItem.Text.Replace("&", "").TrimEnd("."c), ex, MessageDialog.ReportSeverityLevels.Error, FormStartPosition.CenterParent)
+            End Try
         End Sub
 
         Private Sub AboutToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AboutToolStripMenuItem.Click

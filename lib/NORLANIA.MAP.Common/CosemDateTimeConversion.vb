@@ -60,20 +60,22 @@ Namespace NORLANIA.MAP.Common
 
         Private m_Field As DeviceDescriptionDataSet.FieldsRow
         Private m_DataType As CosemDataType
-        Private m_ReadOnly As Boolean
+        Private m_IsPointInTime As Boolean
         Private m_StatusField As DeviceDescriptionDataSet.FieldsRow
         Private m_Disposed As Boolean
 
         ''' <param name="aField">The field that holds the octet string (hex).</param>
         ''' <param name="aDataType">The encoding; Nothing = the field's own type.</param>
-        ''' <param name="aReadOnly">True: the converter never writes the field.</param>
+        ''' <param name="aIsPointInTime">True: the value is one point in time (a clock), so a write
+        ''' must leave year, month, day, hour, minute and second specified; False: a recurring or
+        ''' partly specified date (daylight saving begin, tariff dates) may hold "not specified".</param>
         ''' <param name="aStatusField">Optional separate field that receives the clock status.</param>
         Protected Sub New(ByVal aField As DeviceDescriptionDataSet.FieldsRow, ByVal aDataType As CosemDataType,
-                          ByVal aReadOnly As Boolean, ByVal aStatusField As DeviceDescriptionDataSet.FieldsRow)
+                          ByVal aIsPointInTime As Boolean, ByVal aStatusField As DeviceDescriptionDataSet.FieldsRow)
             If aField Is Nothing Then Throw New ArgumentNullException(NameOf(aField))
             m_Field = aField
             m_DataType = If(aDataType, New CosemDataType(aField.FieldTypeValue))
-            m_ReadOnly = aReadOnly
+            m_IsPointInTime = aIsPointInTime
             m_StatusField = aStatusField
         End Sub
 
@@ -92,9 +94,9 @@ Namespace NORLANIA.MAP.Common
             End Get
         End Property
 
-        Public ReadOnly Property IsReadOnly As Boolean
+        Public ReadOnly Property IsPointInTime As Boolean
             Get
-                Return m_ReadOnly
+                Return m_IsPointInTime
             End Get
         End Property
 
@@ -115,7 +117,9 @@ Namespace NORLANIA.MAP.Common
 
         Protected Sub SetBytes(ByVal aBytes As Byte())
             CheckDisposed()
-            If m_ReadOnly Then Throw New InvalidOperationException("The date-time field is read-only.")
+            If m_IsPointInTime AndAlso Not DecodeDateTime(aBytes).HasValue Then
+                Throw New ArgumentException("The date and time is not a valid point in time.", NameOf(aBytes))
+            End If
             m_Field.FieldValue = BytesToHex(aBytes, 0, EncodedLength)
         End Sub
 
@@ -283,8 +287,8 @@ Namespace NORLANIA.MAP.Common
         Inherits CosemDateTimeConversionBase
 
         Public Sub New(ByVal aField As DeviceDescriptionDataSet.FieldsRow, ByVal aDataType As CosemDataType,
-                       ByVal aReadOnly As Boolean, ByVal aStatusField As DeviceDescriptionDataSet.FieldsRow)
-            MyBase.New(aField, aDataType, aReadOnly, aStatusField)
+                       ByVal aIsPointInTime As Boolean, ByVal aStatusField As DeviceDescriptionDataSet.FieldsRow)
+            MyBase.New(aField, aDataType, aIsPointInTime, aStatusField)
         End Sub
 
         Protected Overrides ReadOnly Property EncodedLength As Integer
@@ -306,8 +310,8 @@ Namespace NORLANIA.MAP.Common
         Inherits CosemStatuslessDateTimeConversion
 
         Public Sub New(ByVal aField As DeviceDescriptionDataSet.FieldsRow, ByVal aDataType As CosemDataType,
-                       ByVal aReadOnly As Boolean, ByVal aStatusField As DeviceDescriptionDataSet.FieldsRow)
-            MyBase.New(aField, aDataType, aReadOnly, aStatusField)
+                       ByVal aIsPointInTime As Boolean, ByVal aStatusField As DeviceDescriptionDataSet.FieldsRow)
+            MyBase.New(aField, aDataType, aIsPointInTime, aStatusField)
         End Sub
 
         Protected Overrides ReadOnly Property EncodedLength As Integer

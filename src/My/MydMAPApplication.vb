@@ -29,8 +29,11 @@ Namespace My
             If splash.InvokeRequired Then
                 splash.Invoke(New MethodInvoker(AddressOf SendSplashScreenToBack))
             Else
+                ' Without a window manager (Mono on a bare X server) lowering a window is not
+                ' enough to uncover a dialog, so the splash screen is also hidden.
                 splash.TopMost = False
                 splash.SendToBack()
+                splash.Visible = False
             End If
         End Sub
 
@@ -40,6 +43,7 @@ Namespace My
             If splash.InvokeRequired Then
                 splash.Invoke(New MethodInvoker(AddressOf BringSplashScreenToFront))
             Else
+                splash.Visible = True
                 splash.TopMost = True
                 splash.BringToFront()
             End If

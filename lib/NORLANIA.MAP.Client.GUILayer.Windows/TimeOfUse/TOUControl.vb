@@ -15,7 +15,9 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows.TimeOfUse
             MyBase.New()
             Dock = DockStyle.Fill
             AllowUserToResizeRows = False
-            AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
+            ' Fixed column widths: automatic sizing over all cells fails under Mono while an
+            ' editable grid (with its new-row line) is bound before it is shown.
+            AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
             SelectionMode = DataGridViewSelectionMode.CellSelect
             RowHeadersWidth = 24
         End Sub
@@ -103,12 +105,16 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows.TimeOfUse
             ResumeLayout(False)
         End Sub
 
-        ''' <summary>The calendar shown; setting it binds the grids to its tables.</summary>
+        ''' <summary>
+        ''' The calendar shown; setting it binds the grids to a copy of it, so that the caller's set
+        ''' stays as it was and can be compared with (and refilled from) the edited one.
+        ''' </summary>
         Public Property Data As TOUDataSet
             Get
                 Return m_Data
             End Get
             Set(ByVal value As TOUDataSet)
+                If value IsNot Nothing Then value = CType(value.Copy(), TOUDataSet)
                 m_Data = value
                 For Each lName As String In s_TableNames
                     Dim lGrid As TOUDataGridView = m_Grids(lName)
