@@ -41,6 +41,8 @@ Public NotInheritable Class ModalFormWatcher
     End Function
 
     Private Sub m_Timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_Timer.Tick
+        ' A form that was hidden is answered again when it is shown again.
+        m_Handled.RemoveWhere(Function(f) Not f.Visible)
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             If m_Ignored.Contains(f) OrElse m_Handled.Contains(f) OrElse Not f.Visible OrElse Not f.IsHandleCreated Then Continue For
             Dim text As String = MessageBoxText(f)

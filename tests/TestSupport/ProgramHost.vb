@@ -9,6 +9,9 @@ Public Module ProgramHost
 
     ''' <summary>Shows a new main window; the watcher answers the licence message box.</summary>
     Public Function StartMainWindow(ByVal aWatcher As ModalFormWatcher) As dMAP110
+        ' The program runs one main window per process, and the commands keep one execution
+        ' manager for it in a Shared field; a test's new window gets a new one.
+        GetType(GuiCmdBase).GetField("s_ThreadedCommandPartExecutionManager", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
         Dim main As New dMAP110()
         main.Show()
         Application.DoEvents()

@@ -1,0 +1,154 @@
+Imports NORLANIA.dMAP110.Common
+Imports NORLANIA.MAP.Common
+Imports NORLANIA.MAP.Licensing
+
+''' <summary>Running a command (issue 3): generic reads and writes through the main window and the rules they rest on.</summary>
+<Collection("Main window")>
+Public Class CommandTests
+
+    Private Const DLMS As DeviceCommunicationDataSet.SessionProtocolNames = DeviceCommunicationDataSet.SessionProtocolNames.DLMS
+
+    ''' <summary>
+    ''' Answers dlgSimple with aValue in its MyValue field and OK (once; shown again, the dialog is
+    ''' cancelled), and the write confirmation with OK or, when aConfirm is False, Cancel. The
+    ''' progress dialogs are left to close themselves.
+    ''' </summary>
+    Private Shared Function EnterValue(ByVal aValue As String, Optional ByVal aConfirm As Boolean = True) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   Dim dialog As dlgSimple = TryCast(f, dlgSimple)
+                   Dim confirmation As CommandConfirmationDialog = TryCast(f, CommandConfirmationDialog)
+                   If dialog IsNot Nothing AndAlso dialog.Tag Is Nothing Then
+                       dialog.Tag = "answered"
+                       dialog.pnlControls.Controls.Find("MyValue", True).Single().Text = aValue
+                       dialog.btnOk.PerformClick()
+                   ElseIf dialog IsNot Nothing Then
+                       dialog.btnCancel.PerformClick()
+                   ElseIf confirmation IsNot Nothing Then
+                       If aConfirm Then confirmation.OK_Button.PerformClick() Else confirmation.Cancel_Button.PerformClick()
+                   Else
+                       Return False
+                   End If
+                   Return True
+               End Function
+    End Function
+
+    Private Shared Function Run(ByVal aMain As dMAP110, ByVal aCommand As String, ByVal aType As GuiCmdBase.CommandTypes) As String
+        Dim before As Integer = aMain.rtbCommandLog.TextLength
+        aMain.ExecuteCommand(aCommand, DLMS, aType)
+        Application.DoEvents()
+        Return aMain.rtbCommandLog.Text.Substring(before)
+    End Function
+
+    <Fact>
+    Public Sub ReadShowsTheMetersValueInTheCommandLog()
+        Using watcher As New ModalFormWatcher()
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                Assert.Contains("MTR-4711", Run(main, "Identification", GuiCmdBase.CommandTypes.ReadCmd))
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WriteThroughTheDialogChangesWhatTheNextReadShows()
+        Using watcher As New ModalFormWatcher(EnterValue("NEW-42"))
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                Run(main, "Identification", GuiCmdBase.CommandTypes.WriteCmd)
+                Assert.Contains("dlgSimple", watcher.FormsSeen)
+                Assert.Contains("NEW-42", Run(main, "Identification", GuiCmdBase.CommandTypes.ReadCmd))
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AValueBreakingTheInputRuleIsRefusedAndTheMeterKeepsItsValue()
+        Using watcher As New ModalFormWatcher(EnterValue("12x"))
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                Run(main, "DemandThreshold", GuiCmdBase.CommandTypes.WriteCmd)
+                ' The rule's message is shown, then the dialog again, which the user cancels.
+                Assert.Contains(MessageCenter.GetMessage("IDS_RULE_MinValueInt"), watcher.Messages)
+                Assert.Contains("12500", Run(main, "DemandThreshold", GuiCmdBase.CommandTypes.ReadCmd))
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CancellingTheConfirmationChangesNothing()
+        Using watcher As New ModalFormWatcher(EnterValue("777", False))
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                main.Options.WriteCmdConfirmationEnabled = True
+                Run(main, "DemandThreshold", GuiCmdBase.CommandTypes.WriteCmd)
+                Assert.Contains("CommandConfirmationDialog", watcher.FormsSeen)
+                Dim read As String = Run(main, "DemandThreshold", GuiCmdBase.CommandTypes.ReadCmd)
+                Assert.Contains("12500", read)
+                Assert.DoesNotContain("777", read)
+            Finally
+                main.Options.WriteCmdConfirmationEnabled = False
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ACommandTheMeterDoesNotKnowEndsInItsErrorTextAndTheProgramGoesOn()
+        Using watcher As New ModalFormWatcher()
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                Dim logged As String = Run(main, "ManufacturerTestRegister", GuiCmdBase.CommandTypes.ReadCmd)
+                Assert.Contains(MessageCenter.GetMessage("IDS_UNKNOWN_COMMAND_ER23"), logged)
+                Assert.Contains("MTR-4711", Run(main, "Identification", GuiCmdBase.CommandTypes.ReadCmd))
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RuleCheckerReturnsTheFirstBrokenRulesMessage()
+        Dim rules As New Collection From {New KeyValueItem("minchars", "2"), New KeyValueItem("maxchars", "4"), New KeyValueItem("ishex", "")}
+        Assert.Equal("messageok", New RuleChecker().Check(rules, "A1F"))
+        Assert.Equal(MessageCenter.GetMessage("IDS_RULE_MinChars").Replace("XXX", "2"), New RuleChecker().Check(rules, "A"))
+        Assert.Equal(MessageCenter.GetMessage("IDS_RULE_MaxChars").Replace("XXX", "4"), New RuleChecker().Check(rules, "A1F00"))
+        Assert.Equal(MessageCenter.GetMessage("IDS_RULE_IsHEX"), New RuleChecker().Check(rules, "A1G"))
+        ' An override of the lengths replaces the rule's own limit.
+        Assert.Equal("messageok", New RuleChecker(-1, 6).Check(rules, "A1F00"))
+
+        Dim range As New Collection From {New KeyValueItem("minvalue", "10"), New KeyValueItem("maxvalue", "20")}
+        Assert.Equal(MessageCenter.GetMessage("IDS_RULE_MinValue") & " 10", New RuleChecker().Check(range, "9"))
+        Assert.Equal(MessageCenter.GetMessage("IDS_RULE_MaxValue") & " 20", New RuleChecker().Check(range, "21"))
+
+        Dim threshold As New Collection From {New KeyValueItem("pfthreshold", "")}
+        Dim value As String = (0.5).ToString()
+        Assert.Equal("messageok", New RuleChecker().Check(threshold, value))
+        Assert.Equal((0.5).ToString("F3"), value)
+        Assert.Equal(MessageCenter.GetMessage("IDS_RULE_PFThreshold"), New RuleChecker().Check(threshold, "1.5"))
+    End Sub
+
+    <Fact>
+    Public Sub CommandTypesMapToTheBusinessLayersTypesAndSessions()
+        Assert.Equal(CmdDataSet.CmdTypes.ReadGroup, GuiCmdBase.CBlCommandTypes(GuiCmdBase.CommandTypes.ReadCmd))
+        Assert.Equal(CmdDataSet.CmdTypes.WriteCommand, GuiCmdBase.CBlCommandTypes(GuiCmdBase.CommandTypes.WriteCmd))
+        Assert.Equal(CmdDataSet.CmdTypes.WriteCommand, GuiCmdBase.CBlCommandTypes(GuiCmdBase.CommandTypes.TraceableWriteCmd))
+        Assert.Equal(CmdDataSet.CmdTypes.ExecuteCommand, GuiCmdBase.CBlCommandTypes(GuiCmdBase.CommandTypes.ExecuteCmd))
+        Assert.Equal(CmdDataSet.CmdTypes.InternalCommand, GuiCmdBase.CBlCommandTypes(GuiCmdBase.CommandTypes.InternalCmd))
+        Assert.Equal("Read", GuiCmdBase.GetCommandTypeLabel(GuiCmdBase.CommandTypes.ReadCmd))
+        Assert.Equal("Write", GuiCmdBase.GetCommandTypeLabel(GuiCmdBase.CommandTypes.TraceableWriteCmd))
+        ' A folder never reaches the business layer.
+        Assert.Throws(Of NotSupportedException)(Function() GuiCmdBase.CBlCommandTypes(GuiCmdBase.CommandTypes.Folder))
+    End Sub
+
+End Class
