@@ -6,8 +6,6 @@ Imports NORLANIA.MAP.Licensing
 <Collection("Main window")>
 Public Class CommandTests
 
-    Private Const DLMS As DeviceCommunicationDataSet.SessionProtocolNames = DeviceCommunicationDataSet.SessionProtocolNames.DLMS
-
     ''' <summary>
     ''' Answers dlgSimple with aValue in its MyValue field and OK (once; shown again, the dialog is
     ''' cancelled), and the write confirmation with OK or, when aConfirm is False, Cancel. The
@@ -32,20 +30,13 @@ Public Class CommandTests
                End Function
     End Function
 
-    Private Shared Function Run(ByVal aMain As dMAP110, ByVal aCommand As String, ByVal aType As GuiCmdBase.CommandTypes) As String
-        Dim before As Integer = aMain.rtbCommandLog.TextLength
-        aMain.ExecuteCommand(aCommand, DLMS, aType)
-        Application.DoEvents()
-        Return aMain.rtbCommandLog.Text.Substring(before)
-    End Function
-
     <Fact>
     Public Sub ReadShowsTheMetersValueInTheCommandLog()
         Using watcher As New ModalFormWatcher()
             Dim main As dMAP110 = StartMainWindow(watcher)
             Try
                 SetUserGroup(main, LicenseClass.UserGroups.Professional)
-                Assert.Contains("MTR-4711", Run(main, "Identification", GuiCmdBase.CommandTypes.ReadCmd))
+                Assert.Contains("MTR-4711", RunCommand(main, "Identification", GuiCmdBase.CommandTypes.ReadCmd))
             Finally
                 CloseMainWindow(main)
             End Try
@@ -58,9 +49,9 @@ Public Class CommandTests
             Dim main As dMAP110 = StartMainWindow(watcher)
             Try
                 SetUserGroup(main, LicenseClass.UserGroups.Professional)
-                Run(main, "Identification", GuiCmdBase.CommandTypes.WriteCmd)
+                RunCommand(main, "Identification", GuiCmdBase.CommandTypes.WriteCmd)
                 Assert.Contains("dlgSimple", watcher.FormsSeen)
-                Assert.Contains("NEW-42", Run(main, "Identification", GuiCmdBase.CommandTypes.ReadCmd))
+                Assert.Contains("NEW-42", RunCommand(main, "Identification", GuiCmdBase.CommandTypes.ReadCmd))
             Finally
                 CloseMainWindow(main)
             End Try
@@ -73,10 +64,10 @@ Public Class CommandTests
             Dim main As dMAP110 = StartMainWindow(watcher)
             Try
                 SetUserGroup(main, LicenseClass.UserGroups.Professional)
-                Run(main, "DemandThreshold", GuiCmdBase.CommandTypes.WriteCmd)
+                RunCommand(main, "DemandThreshold", GuiCmdBase.CommandTypes.WriteCmd)
                 ' The rule's message is shown, then the dialog again, which the user cancels.
                 Assert.Contains(MessageCenter.GetMessage("IDS_RULE_MinValueInt"), watcher.Messages)
-                Assert.Contains("12500", Run(main, "DemandThreshold", GuiCmdBase.CommandTypes.ReadCmd))
+                Assert.Contains("12500", RunCommand(main, "DemandThreshold", GuiCmdBase.CommandTypes.ReadCmd))
             Finally
                 CloseMainWindow(main)
             End Try
@@ -90,9 +81,9 @@ Public Class CommandTests
             Try
                 SetUserGroup(main, LicenseClass.UserGroups.Professional)
                 main.Options.WriteCmdConfirmationEnabled = True
-                Run(main, "DemandThreshold", GuiCmdBase.CommandTypes.WriteCmd)
+                RunCommand(main, "DemandThreshold", GuiCmdBase.CommandTypes.WriteCmd)
                 Assert.Contains("CommandConfirmationDialog", watcher.FormsSeen)
-                Dim read As String = Run(main, "DemandThreshold", GuiCmdBase.CommandTypes.ReadCmd)
+                Dim read As String = RunCommand(main, "DemandThreshold", GuiCmdBase.CommandTypes.ReadCmd)
                 Assert.Contains("12500", read)
                 Assert.DoesNotContain("777", read)
             Finally
@@ -108,9 +99,9 @@ Public Class CommandTests
             Dim main As dMAP110 = StartMainWindow(watcher)
             Try
                 SetUserGroup(main, LicenseClass.UserGroups.Professional)
-                Dim logged As String = Run(main, "ManufacturerTestRegister", GuiCmdBase.CommandTypes.ReadCmd)
+                Dim logged As String = RunCommand(main, "ManufacturerTestRegister", GuiCmdBase.CommandTypes.ReadCmd)
                 Assert.Contains(MessageCenter.GetMessage("IDS_UNKNOWN_COMMAND_ER23"), logged)
-                Assert.Contains("MTR-4711", Run(main, "Identification", GuiCmdBase.CommandTypes.ReadCmd))
+                Assert.Contains("MTR-4711", RunCommand(main, "Identification", GuiCmdBase.CommandTypes.ReadCmd))
             Finally
                 CloseMainWindow(main)
             End Try

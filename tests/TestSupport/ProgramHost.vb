@@ -1,3 +1,4 @@
+Imports NORLANIA.MAP.Common
 Imports NORLANIA.MAP.Licensing
 
 ''' <summary>
@@ -39,6 +40,20 @@ Public Module ProgramHost
             Next
         End While
         Return result
+    End Function
+
+    ''' <summary>Runs a command as the tree does; returns the text it added to the command log.</summary>
+    Public Function RunCommand(ByVal aMain As dMAP110, ByVal aCommand As String, ByVal aType As GuiCmdBase.CommandTypes, Optional ByVal aProtocol As DeviceCommunicationDataSet.SessionProtocolNames = DeviceCommunicationDataSet.SessionProtocolNames.DLMS) As String
+        Dim before As Integer = aMain.rtbCommandLog.TextLength
+        aMain.ExecuteCommand(aCommand, aProtocol, aType)
+        Application.DoEvents()
+        Return aMain.rtbCommandLog.Text.Substring(Math.Min(before, aMain.rtbCommandLog.TextLength))
+    End Function
+
+    ''' <summary>The result window that the last command put into the result pane, if any.</summary>
+    Public Function ResultWindow(ByVal aMain As dMAP110) As Form
+        If aMain.pnlCmdResult.Controls.Count = 0 Then Return Nothing
+        Return TryCast(aMain.pnlCmdResult.Controls(0), Form)
     End Function
 
     Public Sub CloseMainWindow(ByVal aMain As dMAP110)
