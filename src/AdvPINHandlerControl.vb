@@ -12,7 +12,7 @@ Public Class AdvPINHandlerControl
 
     End Sub
 
-    Public Overrides Sub InitType(ByRef rDynTabPage As DynTabPage, ByRef rTranslation As VT3.Translation, ByRef rDlg As System.Windows.Forms.Form)
+    Public Overrides Sub InitType(ByRef rDynTabPage As DynTabPage, ByRef rTranslation As Translation, ByRef rDlg As System.Windows.Forms.Form)
         ' Setzen aller benötigten Referenzen 
         SetType(rDynTabPage, rTranslation, rDlg)
 

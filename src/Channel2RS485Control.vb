@@ -7,7 +7,7 @@ Public Class Channel2RS485Control
 #Region "Public Methods"
 
     Public Overrides Sub InitType(ByRef rDynTabPage As DynTabPage, _
-                         ByRef rTranslation As NORLANIA.MAP.Client.GUILayer.Windows.Language.Translation, _
+                         ByRef rTranslation As Translation, _
                          ByRef rDlg As System.Windows.Forms.Form)
         setType(rDynTabPage, rTranslation, rDlg)
         Me.InitControls()

@@ -54,7 +54,7 @@ Public Class GuiCmdADxGSettings
                         tabPage.Init(iIndexCounter, CardadType)
                         tabPage.Text = My.Resources.CUStringResource.GeneralSettings
                         m_dlg.tabCUSettings.Controls.Add(tabPage)
-                        CardadType.InitType(tabPage, objTranslation, m_dlg)
+                        CardadType.InitType(tabPage, MAP110Client.objTranslation, m_dlg)
                         CardadType.SetDeviceInfo(DeviceInfos)
 
                         iIndexCounter += 10
@@ -63,7 +63,7 @@ Public Class GuiCmdADxGSettings
                         tabPage.Init(iIndexCounter, CardadType)
                         tabPage.Text = My.Resources.CUStringResource.Initialisation
                         m_dlg.tabCUSettings.Controls.Add(tabPage)
-                        CardadType.InitType(tabPage, objTranslation, m_dlg)
+                        CardadType.InitType(tabPage, MAP110Client.objTranslation, m_dlg)
                         CardadType.SetDeviceInfo(DeviceInfos)
 
                         ' this control is screwed (demands and settings are mixed)
@@ -73,7 +73,7 @@ Public Class GuiCmdADxGSettings
                         tabPage.Init(iIndexCounter, CardadType)
                         tabPage.Text = My.Resources.CUStringResource.AdvPINHandling
                         m_dlg.tabCUSettings.Controls.Add(tabPage)
-                        CardadType.InitType(tabPage, objTranslation, m_dlg)
+                        CardadType.InitType(tabPage, MAP110Client.objTranslation, m_dlg)
                         CardadType.SetDeviceInfo(DeviceInfos)
 
                     Case "GSMMODEM"
@@ -84,7 +84,7 @@ Public Class GuiCmdADxGSettings
                         tabPage.Text = My.Resources.CUStringResource.ModemConfig
                         CType(CardadType, AdvModemConfigurationControl).ModemType = ComSettingsTypeControl.ModemTypes.GSM
                         m_dlg.tabCUSettings.Controls.Add(tabPage)
-                        CardadType.InitType(tabPage, objTranslation, m_dlg)
+                        CardadType.InitType(tabPage, MAP110Client.objTranslation, m_dlg)
                         CardadType.SetDeviceInfo(DeviceInfos)
 
                         ' Index 20 is left unused in this case, so call identification gets 30.
@@ -96,7 +96,7 @@ Public Class GuiCmdADxGSettings
                         tabPage.Init(iIndexCounter, CardadType)
                         tabPage.Text = My.Resources.CUStringResource.AdvCalIdentification
                         m_dlg.tabCUSettings.Controls.Add(tabPage)
-                        CardadType.InitType(tabPage, objTranslation, m_dlg)
+                        CardadType.InitType(tabPage, MAP110Client.objTranslation, m_dlg)
                         CardadType.SetDeviceInfo(DeviceInfos)
                     Case "GPRSMODEM"
                         ' GPRS numbering starts at 12: on a T24+ the time windows get 22, 32, 42
@@ -109,7 +109,7 @@ Public Class GuiCmdADxGSettings
                         tabPage.Text = My.Resources.CUStringResource.GPRSConfiguration
                         CardadType.SetDeviceInfo(DeviceInfos)
                         m_dlg.tabCUSettings.Controls.Add(tabPage)
-                        CardadType.InitType(tabPage, objTranslation, m_dlg)
+                        CardadType.InitType(tabPage, MAP110Client.objTranslation, m_dlg)
 
                         iIndexCounter += 10
 
@@ -122,7 +122,7 @@ Public Class GuiCmdADxGSettings
                                 tabPage.Text = My.Resources.CUStringResource.GPRSTimeWindow & " " & (i + 1).ToString
                                 CardadType.SetDeviceInfo(DeviceInfos)
                                 m_dlg.tabCUSettings.Controls.Add(tabPage)
-                                CardadType.InitType(tabPage, objTranslation, m_dlg)
+                                CardadType.InitType(tabPage, MAP110Client.objTranslation, m_dlg)
                                 iIndexCounter += 10
                             Next
                         Else
@@ -132,7 +132,7 @@ Public Class GuiCmdADxGSettings
                             tabPage.Text = My.Resources.CUStringResource.GPRSTimeWindow
                             CardadType.SetDeviceInfo(DeviceInfos)
                             m_dlg.tabCUSettings.Controls.Add(tabPage)
-                            CardadType.InitType(tabPage, objTranslation, m_dlg)
+                            CardadType.InitType(tabPage, MAP110Client.objTranslation, m_dlg)
                             iIndexCounter += 10
                         End If
 
@@ -142,7 +142,7 @@ Public Class GuiCmdADxGSettings
                         tabPage.Text = My.Resources.CUStringResource.GPRSInternetConnectionSetup
                         CardadType.SetDeviceInfo(DeviceInfos)
                         m_dlg.tabCUSettings.Controls.Add(tabPage)
-                        CardadType.InitType(tabPage, objTranslation, m_dlg)
+                        CardadType.InitType(tabPage, MAP110Client.objTranslation, m_dlg)
 
                     Case Else
 
@@ -206,7 +206,7 @@ Public Class GuiCmdADxGSettings
             CardadType.SetDeviceInfo(DeviceInfos)
             ' create Now the right pages
             m_dlg.tabCUSettings.Controls.Add(tabPage)
-            CardadType.InitType(tabPage, objTranslation, m_dlg)
+            CardadType.InitType(tabPage, MAP110Client.objTranslation, m_dlg)
             CardadType.SetGroupBoxText(sModem)
         End If
     End Sub

@@ -12,7 +12,7 @@ Public Class GuiCmdCUInitStrings
     Private m_sOption As String
     Private m_sCUChannel2 As String
 
-    Public Sub New(ByRef aMainFrame As dMAP110, ByVal aCommandName As String, ByVal aCommandType As NORLANIA.dMAP110.GuiCmdBase.CommandTypes)
+    Public Sub New(ByRef aMainFrame As dMAP110, ByVal aCommandName As String, ByVal aCommandType As GuiCmdBase.CommandTypes)
         MyBase.New(aMainFrame, aCommandName, aCommandType)
     End Sub
 
@@ -150,7 +150,7 @@ Public Class GuiCmdCUSettings
     Private m_sOption As String
     Private m_sCUChannel2 As String
 
-    Public Sub New(ByRef aMainFrame As dMAP110, ByVal aCommandName As String, ByVal aCommandType As NORLANIA.dMAP110.GuiCmdBase.CommandTypes)
+    Public Sub New(ByRef aMainFrame As dMAP110, ByVal aCommandName As String, ByVal aCommandType As GuiCmdBase.CommandTypes)
         MyBase.New(aMainFrame, aCommandName, aCommandType)
     End Sub
 

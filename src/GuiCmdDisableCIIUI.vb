@@ -93,7 +93,7 @@ Public Class GuiCmdDisableCIIUI
 
             ' When the session action is Close, the session is only closed; otherwise it is
             ' opened and closed around the write.
-            If (SessionActions.Close = m_SessionAction) Then
+            If (ExecutionManager.SessionActions.Close = m_SessionAction) Then
                 ' close session
                 DoExecute(ExecutionManager.SessionActions.Close, CmdDataSet.CmdTypes.CmdWrite)
             Else

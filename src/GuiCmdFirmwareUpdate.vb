@@ -142,15 +142,15 @@ Public Class GuiCmdFirmwareUpdate
                     If Me.DlgEventWaitHandle.WaitOne(10000) Then
                         Tracer.Trace("SubProcedureToExecute DlgEventType: " & Me.DlgEventType.ToString, TracingDataSet.VerboseLevels.ControlFlow)
                         Select Case Me.DlgEventType
-                            Case Forms.FirmwareUpdateDlgComponents.IFirmwareUpdateDialogManager.EventTypes.Cancel
+                            Case IFirmwareUpdateDialogManager.EventTypes.Cancel
                                 Tracer.Trace("SubProcedureToExecute: Disconnect", TracingDataSet.VerboseLevels.ControlFlow)
                                 Me.Disconnect()
                                 Exit Do
-                            Case Forms.FirmwareUpdateDlgComponents.IFirmwareUpdateDialogManager.EventTypes.Finish
+                            Case IFirmwareUpdateDialogManager.EventTypes.Finish
                                 Tracer.Trace("SubProcedureToExecute: Disconnect", TracingDataSet.VerboseLevels.ControlFlow)
                                 Me.Disconnect()
                                 Exit Do
-                            Case Forms.FirmwareUpdateDlgComponents.IFirmwareUpdateDialogManager.EventTypes.NextDialog
+                            Case IFirmwareUpdateDialogManager.EventTypes.NextDialog
                                 ' ActiveDialog is still the page the user is leaving, because
                                 ' LogicHandler moves it on only after that page has been hidden.
                                 Select Case Me.ActiveDialog.DlgType
@@ -231,20 +231,20 @@ Public Class GuiCmdFirmwareUpdate
                                 ' updates have finished.
                                 CloseDialog(Me.ActiveDialog)
 
-                            Case Forms.FirmwareUpdateDlgComponents.IFirmwareUpdateDialogManager.EventTypes.Download
+                            Case IFirmwareUpdateDialogManager.EventTypes.Download
                                 Tracer.Trace("SubProcedureToExecute: Dowload", TracingDataSet.VerboseLevels.ControlFlow)
                                 ExecuteDownload()
 
-                            Case Forms.FirmwareUpdateDlgComponents.IFirmwareUpdateDialogManager.EventTypes.DownloadNext
+                            Case IFirmwareUpdateDialogManager.EventTypes.DownloadNext
                                 Tracer.Trace("SubProcedureToExecute: DowloadNext", TracingDataSet.VerboseLevels.ControlFlow)
                                 ExecuteDownloadFirstMissingBlock()
                                 Me.UpdateDownloadDialogEnables()
 
-                            Case Forms.FirmwareUpdateDlgComponents.IFirmwareUpdateDialogManager.EventTypes.DownloadAll
+                            Case IFirmwareUpdateDialogManager.EventTypes.DownloadAll
                                 Tracer.Trace("SubProcedureToExecute: DowloadAll", TracingDataSet.VerboseLevels.ControlFlow)
                                 ExecuteDownloadAll()
 
-                            Case Forms.FirmwareUpdateDlgComponents.IFirmwareUpdateDialogManager.EventTypes.Back
+                            Case IFirmwareUpdateDialogManager.EventTypes.Back
                                 Tracer.Trace("SubProcedureToExecute: Back", TracingDataSet.VerboseLevels.ControlFlow)
                                 Me.CloseDialog(Me.ActiveDialog)
 
@@ -1166,7 +1166,7 @@ Public Class GuiCmdFirmwareUpdate
                     Me.FirmwareUpdateError = FirmwareUpdateErrorEnum.ActivationFailed
                 End If
             End If
-            Me.DlgEventType = Forms.FirmwareUpdateDlgComponents.IFirmwareUpdateDialogManager.EventTypes.NextDialog
+            Me.DlgEventType = IFirmwareUpdateDialogManager.EventTypes.NextDialog
             Me.DlgEventWaitHandle.Set()
             Me.CloseDialog(Me.ActiveDialog)
 

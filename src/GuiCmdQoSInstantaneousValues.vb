@@ -22,7 +22,7 @@ Public Class GuiCmdQoSInstantaneousValues
     GetParameters(CmdHeader.Parameters)
     ' Devices whose model ID is in the list below get the V2 feature. Every other model gets the
     ' original feature.
-    Dim NewFeature As Client.WPF.DeviceDocFeature
+    Dim NewFeature As NORLANIA.dMAP.Client.WPF.DeviceDocFeature
     Dim InputModel As String = Me.DeviceModelID
 
     ' Equals is an exact, case-sensitive match, so any other spelling or suffix falls through to

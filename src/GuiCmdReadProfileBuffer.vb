@@ -97,7 +97,7 @@ Public Class GuiCmdReadProfileBuffer
         Tracer.Trace(String.Format("ExecuteCommand: execute action '{0}'", Me.CmdHeader.ActiveBlCommandAction.ToString()), NORLANIA.General.Common.TracingDataSet.VerboseLevels.All)
         ' The OpenSession branch of SubProcedureToExecute sets m_BufferAttribute and, if the
         ' selector is used, m_dlgBufferSelector. The code below reads both.
-        Me.DoExecute(Me.ExecutionManager.SessionActions.Open)
+        Me.DoExecute(ExecutionManager.SessionActions.Open)
 
         If String.IsNullOrEmpty(Me.CommandErrorMessage) Then
             ' show the selector selection dialog
@@ -135,7 +135,7 @@ Public Class GuiCmdReadProfileBuffer
                             ' so the chosen selector is sent and the session closed here.
                             Me.CmdHeader.ActiveBlCommandAction = Common.CmdHeaderReadProfileBufferDataSet.BlCommandActions.GuiLayer1
                             Tracer.Trace(String.Format("ExecuteCommand: execute action '{0}'", Me.CmdHeader.ActiveBlCommandAction.ToString()), NORLANIA.General.Common.TracingDataSet.VerboseLevels.All)
-                            Me.DoExecute(Me.ExecutionManager.SessionActions.Close)
+                            Me.DoExecute(ExecutionManager.SessionActions.Close)
                         Else
                             ' cancel: exit
                             Dim mSeparator As Integer = 0
@@ -192,7 +192,7 @@ Public Class GuiCmdReadProfileBuffer
                 Case Common.CmdHeaderReadProfileBufferDataSet.BlCommandActions.OpenSession
                     ' Resolves the buffer attribute in the device model; both branches below
                     ' depend on it.
-                    Me.m_BufferAttribute = Me.CmdHeader.GetModelObjectReference(Me.CmdData, DirectCast(Me.CmdHeader.CosemAttributeReferences, Common.CosemGenericProfileBaseReference).Buffer)
+                    Me.m_BufferAttribute = Me.CmdHeader.GetModelObjectReference(Me.CmdData, Me.CmdHeader.CosemAttributeReferences.Buffer)
 
                     ' BufferSelector1
                     If Me.CmdHeader.BufferSelector1Supported AndAlso Me.CommandManager.GetBufferSelector1Enabled(Me.CommandName) Then
@@ -207,7 +207,7 @@ Public Class GuiCmdReadProfileBuffer
                         ' ExecuteCommand closes it afterwards.
                         Me.CmdHeader.ActiveBlCommandAction = Common.CmdHeaderReadProfileBufferDataSet.BlCommandActions.SetSelector
                         Tracer.Trace(String.Format("SubProcedureToExecute: execute action '{0}'", Me.CmdHeader.ActiveBlCommandAction.ToString()), NORLANIA.General.Common.TracingDataSet.VerboseLevels.All)
-                        Me.ThreadedCommandPartExecutionManager.SessionAction = Me.ExecutionManager.SessionActions.StayOpen
+                        Me.ThreadedCommandPartExecutionManager.SessionAction = ExecutionManager.SessionActions.StayOpen
                         Me.GUI2BL(Nothing, Me.BlCommandType)
                     Else
                         ' no GuiLayer is involved: show the data directly
@@ -224,7 +224,7 @@ Public Class GuiCmdReadProfileBuffer
                         Me.CmdHeader.ActiveBlCommandAction = Common.CmdHeaderReadProfileBufferDataSet.BlCommandActions.CloseSession
                         Tracer.Trace(String.Format("SubProcedureToExecute: execute action '{0}'", Me.CmdHeader.ActiveBlCommandAction.ToString()), NORLANIA.General.Common.TracingDataSet.VerboseLevels.All)
                         ' Without a dialog, this step closes the session itself.
-                        Me.ThreadedCommandPartExecutionManager.SessionAction = Me.ExecutionManager.SessionActions.Close
+                        Me.ThreadedCommandPartExecutionManager.SessionAction = ExecutionManager.SessionActions.Close
                         Me.GUI2BL(Nothing, Me.BlCommandType)
                     End If
             End Select
@@ -237,7 +237,7 @@ Public Class GuiCmdReadProfileBuffer
     ''' </summary>
     Protected Sub ChildDialog_Load(ByVal sender As Object, ByVal e As System.EventArgs)
         If Not HasAllCapturedObjectInfos(CType(sender, System.Windows.Forms.Form)) Then
-            CommandMessage &= vbNewLine & Common.My.Resources.MAPMessages.IDS_PROFILE_BUFFER_INCOMPLETE_COLUMN_INFOS
+            CommandMessage &= vbNewLine & My.Resources.MAPMessages.IDS_PROFILE_BUFFER_INCOMPLETE_COLUMN_INFOS
         End If
         ' display error report (test code)
         If MAP110Client.ReportTestInfoAllowed AndAlso CmdData.HasErrors Then

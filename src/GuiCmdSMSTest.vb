@@ -56,9 +56,9 @@ Public Class GuiCmdSMSTest
     Private Sub DoDlg()
         ' Marshals onto the dialog's UI thread and returns, so the body only ever runs on that
         ' thread.
-        If Me.m_dlg.InvokeRequired Then
+        If CType(Me.m_dlg, Control).InvokeRequired Then
             Dim DoDlg As New DoDlgInvokedMethod(AddressOf Me.DoDlg)
-            Me.m_dlg.Invoke(DoDlg)
+            CType(Me.m_dlg, Control).Invoke(DoDlg)
             Exit Sub
         End If
 
@@ -181,7 +181,7 @@ Public Class GuiCmdSMSTest
     End Sub
 
     Private Sub ClearSmsStatus()
-        Me.DlgSMSTest.SetStatusText(GetMessage("IDS_STATUS_COMMUNICATING"))
+        Me.DlgSMSTest.SetStatusText(MessageCenter.GetMessage("IDS_STATUS_COMMUNICATING"))
         Me.DlgSMSTest.SetStatusImageVisibility(False)
     End Sub
 
@@ -237,7 +237,7 @@ Public Class GuiCmdSMSTest
                 Dim gipErrorMsg As New System.Text.StringBuilder
                 gipErrorMsg.Append(CommandAndTreeTextManager.GetCommandText(Me.CommandName, Me.CommandType, dMAP110CommandAndTreeTextManager.TextTypes.TREE_TEXT))
                 gipErrorMsg.Append(ControlChars.Tab)
-                gipErrorMsg.Append(GetMessage("IDS_SMS_DISABLED"))
+                gipErrorMsg.Append(MessageCenter.GetMessage("IDS_SMS_DISABLED"))
                 Me.HasGuiLayerError = True
                 Me.CommandErrorMessage = gipErrorMsg.ToString
                 Throw New GUIException(Me, Me.CommandErrorMessage)
@@ -262,7 +262,7 @@ Public Class GuiCmdSMSTest
             sReturn = MyBase.GetCommandOutputText(aCommandName, aCommandType, aException, True)
             ' A cancelled command yields no output and clears the exception, so cancelling is
             ' not reported as an error.
-            If Not IsNothing(TryCast(aException, NORLANIA.dMAP110.Client.GuiCmdCancelledException)) Then
+            If Not IsNothing(TryCast(aException, GuiCmdCancelledException)) Then
                 sReturn = String.Empty
                 aException = Nothing
             End If

@@ -18,7 +18,7 @@ Public Class GuiCmdVoltageUnbalanceMonitorThresholds
 #Region "Methods"
   Protected Overrides Function InitFeature(ByVal aFeatureTitle As String) As Boolean
     GetParameters(CmdHeader.Parameters)
-    Dim NewFeature As Client.WPF.DeviceDocFeature
+    Dim NewFeature As NORLANIA.dMAP.Client.WPF.DeviceDocFeature
     ' The feature is looked up by this literal name, so a renamed feature class would no longer
     ' be found.
     NewFeature = InitFeatureBase(aFeatureTitle, "VoltageUnbalanceMonitoringFeature")

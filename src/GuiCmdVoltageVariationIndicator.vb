@@ -16,7 +16,7 @@ Public Class GuiCmdVoltageVariationIndicator
 
 #Region "Methods"
   Protected Overrides Function InitFeature(ByVal aFeatureTitle As String) As Boolean
-    Dim NewFeature As WPF.DeviceDocFeature
+    Dim NewFeature As NORLANIA.dMAP.Client.WPF.DeviceDocFeature
     ' The lookup name comes from the type itself, so renaming the class keeps it in step. If
     ' nothing is found, Feature becomes Nothing.
     NewFeature = InitFeatureBase(aFeatureTitle, GetType(WPF.VoltageVariationIndicatorFeature).Name)

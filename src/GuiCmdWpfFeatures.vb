@@ -12,7 +12,7 @@ Public Class GuiCmdRelayState
 
 #Region " Overrides/ Implements "
 
-  Public Sub New(ByRef aMainFrame As NORLANIA.dMAP110.dMAP110, ByVal aCommandName As String, ByVal aCommandType As CommandTypes)
+  Public Sub New(ByRef aMainFrame As dMAP110, ByVal aCommandName As String, ByVal aCommandType As CommandTypes)
     MyBase.New(aMainFrame, aCommandName, aCommandType)
     Me.m_CommandType = aCommandType
     Me.m_CommandParameters = Me.GetParameters(Me.CmdHeader.Parameters)

@@ -463,6 +463,7 @@ Partial Public Class dMAP110
                         Case 1
                             'Load XML File
                             Call LoadXmlFile(objOpenFileDialog.FileName)
+                            If Not IsNothing(m_NewChildDialog) Then AddToMRUList(objOpenFileDialog.FileName)
                             Me.MySaveAsDataPath = System.IO.Path.GetDirectoryName(objOpenFileDialog.FileName)
 
                         Case Else

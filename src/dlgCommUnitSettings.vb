@@ -62,6 +62,22 @@ Public Class dlgCommUnitSettings
         cmdOk.Enabled = Not lHasError
     End Sub
 
+    ''' <summary>
+    ''' Orders the pages of tabCUSettings by their TabIndex (set by DynTabPage.Init), so that the
+    ''' tabs appear in the same order whatever order the command added them in. Equal indices keep
+    ''' their order of adding.
+    ''' </summary>
+    Public Sub sortTabs()
+        Dim lPages As New List(Of TabPage)(tabCUSettings.TabPages.Cast(Of TabPage)())
+        Dim lOrdered As List(Of TabPage) = lPages.Select(Function(p, i) New With {.Page = p, .Pos = i}).
+            OrderBy(Function(x) x.Page.TabIndex).ThenBy(Function(x) x.Pos).Select(Function(x) x.Page).ToList()
+        If lOrdered.SequenceEqual(lPages) Then Exit Sub
+        tabCUSettings.SuspendLayout()
+        tabCUSettings.TabPages.Clear()
+        tabCUSettings.TabPages.AddRange(lOrdered.ToArray())
+        tabCUSettings.ResumeLayout()
+    End Sub
+
     ''' <summary>A red disc with a white bar, the mark of a page with an error.</summary>
     Private Shared Function CreateErrorMark() As Bitmap
         Dim lImage As New Bitmap(16, 16)

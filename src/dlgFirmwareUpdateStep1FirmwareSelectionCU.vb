@@ -144,7 +144,7 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelectionCU
             ' The full file path is stored, not just its folder, and it is passed to
             ' FetchExistingImageFiles next time.
             My.MySettings.Default.Tool_FirmwareFileSelection = sSelectedFile
-            ApplicationSettings.Save()
+            NORLANIA.General.Client.GUILayer.Windows.ApplicationSettings.Save()
         End If
 
         If File.Exists(Me.ImageFileName) Then

@@ -25,13 +25,13 @@ Partial Public Class dlgProfileBuffer
 #End Region
 #Region "Not Supported Command"
 
-    ReadOnly Property PrintCommandSupported As Boolean
+    ReadOnly Property PrintCommandSupported As Boolean Implements ICommandResultTool.PrintCommandSupported
         Get
             Return False
         End Get
     End Property
 
-    ReadOnly Property CopyToClipboardCommandSupported As Boolean
+    ReadOnly Property CopyToClipboardCommandSupported As Boolean Implements ICommandResultTool.CopyToClipboardCommandSupported
         Get
             Return False
         End Get
@@ -41,20 +41,20 @@ Partial Public Class dlgProfileBuffer
 
 #Region "Supported Command"
 
-    ReadOnly Property OpenCommandSupported As Boolean
+    ReadOnly Property OpenCommandSupported As Boolean Implements ICommandResultTool.OpenCommandSupported
         Get
             Return True
         End Get
     End Property
 
-    ReadOnly Property SaveAsCommandSupported As Boolean
+    ReadOnly Property SaveAsCommandSupported As Boolean Implements ICommandResultTool.SaveAsCommandSupported
         Get
             Return True
         End Get
     End Property
 
 
-    ReadOnly Property OpenWithExcelCommandSupported As Boolean
+    ReadOnly Property OpenWithExcelCommandSupported As Boolean Implements ICommandResultTool.OpenWithExcelCommandSupported
         Get
             Return True
         End Get

@@ -51,9 +51,13 @@ Namespace NORLANIA.General.Common
             End Get
         End Property
 
+        ''' <summary>
+        ''' Version of the program as "major.minor" (e.g. "1.0"): the tree editor compares it, read as a
+        ''' number, with the version cells of a device-function sheet.
+        ''' </summary>
         Public Shared ReadOnly Property Version As String
             Get
-                Return ProgramAssembly.GetName().Version.ToString()
+                Return PackageVersion
             End Get
         End Property
 

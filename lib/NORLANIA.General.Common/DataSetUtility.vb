@@ -85,9 +85,39 @@ Namespace NORLANIA.General.Common
             End If
             Dim lContent As XmlElement = lItem.ChildNodes.OfType(Of XmlElement)().FirstOrDefault()
             If lContent Is Nothing OrElse aDataSet Is Nothing Then Return
+            ' An inline schema (written with WriteSchema) is merged first, so that tables the data
+            ' set already holds without their columns (grids with columns made at run time) get them.
+            Dim lSchema As XmlElement = lContent.ChildNodes.OfType(Of XmlElement)().FirstOrDefault(Function(e) e.LocalName = "schema" AndAlso e.NamespaceURI = "http://www.w3.org/2001/XMLSchema")
+            If lSchema IsNot Nothing Then
+                MergeSchema(aDataSet, lSchema)
+                lContent.RemoveChild(lSchema)
+            End If
             Using lReader As New XmlNodeReader(lContent)
-                aDataSet.ReadXml(lReader)
+                aDataSet.ReadXml(lReader, If(lSchema IsNot Nothing, XmlReadMode.IgnoreSchema, XmlReadMode.Auto))
             End Using
+        End Sub
+
+        ''' <summary>
+        ''' Adds the tables and columns of an inline schema that the data set lacks (Mono's
+        ''' ReadXmlSchema adds no columns to a table the data set already has).
+        ''' </summary>
+        Private Shared Sub MergeSchema(ByVal aDataSet As DataSet, ByVal aSchema As XmlElement)
+            Dim lSchemaSet As New DataSet()
+            Using lSchemaReader As New XmlNodeReader(aSchema)
+                lSchemaSet.ReadXmlSchema(lSchemaReader)
+            End Using
+            For Each lTable As DataTable In lSchemaSet.Tables
+                Dim lTarget As DataTable = aDataSet.Tables(lTable.TableName)
+                If lTarget Is Nothing Then
+                    aDataSet.Tables.Add(lTable.Clone())
+                    Continue For
+                End If
+                For Each lColumn As DataColumn In lTable.Columns
+                    If Not lTarget.Columns.Contains(lColumn.ColumnName) Then
+                        lTarget.Columns.Add(New DataColumn(lColumn.ColumnName, lColumn.DataType) With {.Caption = lColumn.Caption, .ColumnMapping = lColumn.ColumnMapping, .ReadOnly = lColumn.ReadOnly})
+                    End If
+                Next
+            Next
         End Sub
 
     End Class

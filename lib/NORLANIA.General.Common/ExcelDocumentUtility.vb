@@ -7,9 +7,10 @@ Namespace NORLANIA.General.Common
 
     ''' <summary>
     ''' Reads a worksheet of an .xlsx workbook (Open XML, through the DocumentFormat.OpenXml
-    ''' package) into m_SheetTable: one table column per sheet column (named by its letters), one
-    ''' row per sheet row from row 1 on, each with its one-based outline (grouping) level. Empty rows
-    ''' in between are kept as empty rows, so the row index is the sheet row number minus one.
+    ''' package) into m_SheetTable: column 0 holds the row's one-based outline (grouping) level,
+    ''' table column n holds sheet column n (A = 1, named by its letters); one row per sheet row from
+    ''' row 1 on. Empty rows in between are kept as empty rows, so the row index is the sheet row
+    ''' number minus one.
     ''' </summary>
     Public Class ExcelDocumentUtility
 
@@ -90,9 +91,8 @@ Namespace NORLANIA.General.Common
 
         Private Sub FillTable(ByVal aRows As List(Of Tuple(Of Integer, Integer, Dictionary(Of Integer, String))), ByVal aColumnCount As Integer)
             m_SheetTable.Clear()
-            For lColumn As Integer = m_SheetTable.Columns.Count + 1 To aColumnCount
-                m_SheetTable.Columns.Add(ColumnName(lColumn), GetType(String))
-            Next
+            ' Column 0 is the outline level; sheet column n (A = 1) is table column n.
+            m_SheetTable.EnsureColumns(aColumnCount)
             Dim lNextRow As Integer = 1
             For Each lEntry In aRows
                 ' Rows the sheet leaves out are added empty, so the row index stays the sheet row - 1.
@@ -103,7 +103,7 @@ Namespace NORLANIA.General.Common
                 Dim lRow As ExcelDocumentDataSet.SheetRow = CType(m_SheetTable.NewRow(), ExcelDocumentDataSet.SheetRow)
                 lRow.OneBasedOutlineLevel = lEntry.Item2
                 For Each lCell As KeyValuePair(Of Integer, String) In lEntry.Item3
-                    lRow(lCell.Key - 1) = lCell.Value
+                    lRow(lCell.Key) = lCell.Value
                 Next
                 m_SheetTable.Rows.Add(lRow)
                 lNextRow += 1
@@ -141,18 +141,6 @@ Namespace NORLANIA.General.Common
                 lNumber = lNumber * 26 + (AscW(lChar) - AscW("A"c) + 1)
             Next
             Return lNumber
-        End Function
-
-        ''' <summary>3 gives "C", 27 gives "AA".</summary>
-        Private Shared Function ColumnName(ByVal aNumber As Integer) As String
-            Dim lName As String = String.Empty
-            Dim lNumber As Integer = aNumber
-            While lNumber > 0
-                Dim lRest As Integer = (lNumber - 1) Mod 26
-                lName = ChrW(AscW("A"c) + lRest) & lName
-                lNumber = (lNumber - 1) \ 26
-            End While
-            Return lName
         End Function
 
     End Class

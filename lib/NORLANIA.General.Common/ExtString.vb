@@ -21,6 +21,9 @@ Namespace NORLANIA.General.Common
     Fractional
     CVT
     StringToIdentifier
+    CVT_DIGIT
+    CVT_ALPHADIGIT
+    CVT_Integer
   End Enum
 
   ''' <summary>String helpers: hex streams, validation, splitting.</summary>

@@ -32,7 +32,7 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             MaximizeBox = False
             MinimizeBox = False
             ShowInTaskbar = False
-            StartPosition = FormStartPosition.CenterParent
+            StartPosition = FormStartPosition.Manual
             ClientSize = New Size(520, 250)
 
             Dim lTable As New TableLayoutPanel() With {.Dock = DockStyle.Fill, .ColumnCount = 3, .RowCount = 5, .Padding = New Padding(8)}
@@ -68,6 +68,19 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             lTable.SetColumnSpan(lButtons, 3)
             Controls.Add(lTable)
             CancelButton = btnClose
+        End Sub
+
+        ''' <summary>
+        ''' The dialog opens centred over its owner, or over the client it belongs to when shown
+        ''' without an owner.
+        ''' </summary>
+        Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+            MyBase.OnLoad(e)
+            Dim lParent As Form = If(Owner, m_Owner)
+            If lParent IsNot Nothing AndAlso lParent.Visible Then
+                Dim lBounds As Rectangle = lParent.Bounds
+                Location = New Point(lBounds.Left + Math.Max(0, (lBounds.Width - Width) \ 2), lBounds.Top + Math.Max(0, (lBounds.Height - Height) \ 2))
+            End If
         End Sub
 
         Private Shared Sub AddRow(ByVal aTable As TableLayoutPanel, ByVal aRow As Integer, ByVal aLabel As String, ByVal aControl As Control, ByVal aButton As Button)

@@ -62,9 +62,10 @@ Namespace NORLANIA.dMAP.Common
             End Get
         End Property
 
-        Public ReadOnly Property ChildFields As DeviceDescriptionDataSet.FieldsRow()
+        ''' <summary>The fields below this one (of a structure or array), each as a reference.</summary>
+        Public ReadOnly Property ChildFields As FieldsRowReference()
             Get
-                Return Row.ChildFields
+                Return Row.ChildFields.Select(Function(f) New FieldsRowReference(f)).ToArray()
             End Get
         End Property
 

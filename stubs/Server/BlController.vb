@@ -566,11 +566,12 @@ Namespace NORLANIA.dMAP110.Server
         End Sub
 
         ''' <summary>
-        ''' The models the business layer serves: the simulated meter's.
+        ''' The models the business layer serves: the simulated meter's, each keyed by itself (callers
+        ''' ask Contains(modelId)).
         ''' </summary>
         Public Function GetDeviceModelIdList() As Collection Implements IBlController.GetDeviceModelIdList
             Dim lList As New Collection
-            If Not String.IsNullOrEmpty(m_Meter.ModelId) Then lList.Add(m_Meter.ModelId)
+            If Not String.IsNullOrEmpty(m_Meter.ModelId) Then lList.Add(m_Meter.ModelId, m_Meter.ModelId)
             Return lList
         End Function
 

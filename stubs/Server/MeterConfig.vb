@@ -173,4 +173,99 @@ Namespace NORLANIA.dMAP110.Server
 
     End Class
 
+    ''' <summary>
+    ''' Prepare meter: a read lists the actions the meter offers, each "0"; a write runs every
+    ''' action sent as "1" on the simulated meter and answers its key with an empty value when it
+    ''' was done, or with the reason it was not; keys sent as "0" stay "0".
+    ''' Actions: TimeDate sets the meter's clock to the PC clock; every other action is a key
+    ''' "Param.&lt;action&gt;" of the meter's PrepareMeter values listing commands (comma
+    ''' separated) whose values go back to their "Initial.&lt;key&gt;" values; the resets are
+    ''' counted under "&lt;action&gt;.Count".
+    ''' </summary>
+    Public Class MeterPrepareMeterHandler
+        Implements IMeterCommandHandler
+
+        Public Const COMMAND_NAME As String = "PrepareMeter"
+        Public Const TIME_DATE As String = "TimeDate"
+        Private Const COUNT_SUFFIX As String = ".Count"
+        Private Const INITIAL_PREFIX As String = "Initial."
+
+        Public Function CanHandle(ByVal aCommandName As String) As Boolean Implements IMeterCommandHandler.CanHandle
+            Return COMMAND_NAME = aCommandName
+        End Function
+
+        Public Sub Execute(ByVal aMeter As SimulatedMeter, ByVal aCommandType As String, ByVal aCmdHeader As CmdDataSet, ByRef aCmdData As DataSet) Implements IMeterCommandHandler.Execute
+            If Not aMeter.KnowsCommand(COMMAND_NAME) Then
+                aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", COMMAND_NAME, BlController.READ_ERROR_UNKNOWN))
+                Return
+            End If
+
+            Dim lType As String = If(aCommandType, "").ToUpperInvariant()
+            If Not (lType.Contains("SET") OrElse lType.Contains("WRITE") OrElse lType.Contains("EXECUTE")) Then
+                Dim lList As New CmdKeyValueDataSet
+                For Each lKey As String In GetActions(aMeter)
+                    lList.KeyValueList.AddKeyValueListRow(lKey, "0")
+                Next
+                lList.AcceptChanges()
+                aCmdData = lList
+                Return
+            End If
+
+            Dim lRequest As CmdKeyValueDataSet = TryCast(aCmdData, CmdKeyValueDataSet)
+            If lRequest Is Nothing Then
+                aCmdHeader.Errors.AddErrorsRow("MAP", "", COMMAND_NAME & ": no data")
+                Return
+            End If
+            Dim lActions As List(Of String) = GetActions(aMeter)
+            For Each lRow As CmdKeyValueDataSet.KeyValueListRow In lRequest.KeyValueList
+                If lRow.RowState = DataRowState.Deleted Then Continue For
+                If lRow.IsValueNull() OrElse lRow.Value <> "1" Then Continue For
+                If Not lActions.Contains(lRow.Key) Then
+                    lRow.Value = "The device does not offer this action."
+                Else
+                    lRow.Value = RunAction(aMeter, lRow.Key)
+                End If
+            Next
+        End Sub
+
+        ''' <summary>The actions: TimeDate and the keys with a "Param." list of commands.</summary>
+        Private Shared Function GetActions(ByVal aMeter As SimulatedMeter) As List(Of String)
+            Dim lActions As New List(Of String)
+            For Each lValue As KeyValuePair(Of String, String) In aMeter.GetValues(COMMAND_NAME)
+                If lValue.Key = TIME_DATE Then
+                    lActions.Add(TIME_DATE)
+                ElseIf lValue.Key.StartsWith(MeterConfigDeviceDescriptionHandler.PARAMETER_PREFIX, StringComparison.Ordinal) Then
+                    lActions.Add(lValue.Key.Substring(MeterConfigDeviceDescriptionHandler.PARAMETER_PREFIX.Length))
+                End If
+            Next
+            Return lActions
+        End Function
+
+        ''' <summary>Runs one action; "" when done, else why not.</summary>
+        Private Shared Function RunAction(ByVal aMeter As SimulatedMeter, ByVal aKey As String) As String
+            If aKey = TIME_DATE Then
+                aMeter.Clock = DateTime.Now
+                Return ""
+            End If
+
+            Dim lCommands As String = aMeter.GetValue(COMMAND_NAME, MeterConfigDeviceDescriptionHandler.PARAMETER_PREFIX & aKey)
+            For Each lCommand As String In If(lCommands, "").Split(","c)
+                Dim lName As String = lCommand.Trim()
+                If lName.Length = 0 Then Continue For
+                If Not aMeter.KnowsCommand(lName) Then Return String.Format(CultureInfo.InvariantCulture, "The device has no {0}.", lName)
+                For Each lValue As KeyValuePair(Of String, String) In aMeter.GetValues(lName)
+                    If lValue.Key.StartsWith(INITIAL_PREFIX, StringComparison.Ordinal) Then
+                        aMeter.SetValue(lName, lValue.Key.Substring(INITIAL_PREFIX.Length), lValue.Value)
+                    End If
+                Next
+            Next
+
+            Dim lCount As Double = 0
+            CommandDefinitions.TryParseNumber(aMeter.GetValue(COMMAND_NAME, aKey & COUNT_SUFFIX), lCount)
+            aMeter.SetValue(COMMAND_NAME, aKey & COUNT_SUFFIX, (lCount + 1).ToString(CultureInfo.InvariantCulture))
+            Return ""
+        End Function
+
+    End Class
+
 End Namespace

@@ -1,6 +1,8 @@
 ' Stand-in for the business layer's profile and log buffers of the meter (part of the meter simulation, see README): the load profiles, event logs and other buffers are generated for the range a request asks for, one entry per capture period, from the simulated meter's clock.
 Imports System.Globalization
 Imports System.Xml
+Imports NORLANIA.dMAP110.Common
+Imports NORLANIA.MAP.Common
 
 Namespace NORLANIA.dMAP110.Server
 
@@ -306,6 +308,182 @@ Namespace NORLANIA.dMAP110.Server
                 Loop
             End If
             aContent.WriteElementString("MyValue", lText.ToString())
+        End Sub
+
+    End Class
+
+End Namespace
+
+Namespace NORLANIA.dMAP110.Server
+
+    ''' <summary>
+    ''' Answers the profile-buffer reads of the DataSet transport (GuiCmdReadProfileBuffer and the
+    ''' logs built on it), step by step as the header's ActiveBlCommandAction names it:
+    ''' OpenSession describes the profile object (device description with the buffer attribute,
+    ''' its selector parameter and response fields) and maps it as "Buffer"; SetSelector keeps the
+    ''' session; GuiLayer1 / CloseSession / ReadBuffer fill the buffer field, in place, with the
+    ''' entries of the range the header's BufferSelector1 values name (all entries for ShowAllData).
+    ''' </summary>
+    Public Class MeterProfileBufferHandler
+        Implements IMeterCommandHandler
+
+        Private Shared ReadOnly s_Commands As String() = {"ProfileBuffer", "BreakerLog", "CUFirmwareTransferLog", "CUSignalStrengthLog", "FirmwareUpdateLog"}
+
+        Public Const TIME_STAMP_LOGICAL_NAME As String = "0-0:1.0.0"
+        Public Const STATUS_LOGICAL_NAME As String = "0-0:96.10.1"
+        Public Const EVENT_CODE_LOGICAL_NAME As String = "0-0:96.11.0"
+
+        Public Function CanHandle(ByVal aCommandName As String) As Boolean Implements IMeterCommandHandler.CanHandle
+            Return Array.IndexOf(s_Commands, aCommandName) >= 0
+        End Function
+
+        Public Sub Execute(ByVal aMeter As SimulatedMeter, ByVal aCommandType As String, ByVal aCmdHeader As CmdDataSet, ByRef aCmdData As DataSet) Implements IMeterCommandHandler.Execute
+            Dim lName As String = aCmdHeader.Command.CommandName
+            Dim lHeader As CmdHeaderReadProfileBufferDataSet = TryCast(aCmdHeader, CmdHeaderReadProfileBufferDataSet)
+            Dim lBuffer As MeterBuffer = MeterBuffer.ForCommand(aMeter, lName)
+            If lHeader Is Nothing OrElse lBuffer Is Nothing Then
+                aCmdHeader.Errors.AddErrorsRow("READERROR", "", String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", lName, BlController.READ_ERROR_UNKNOWN))
+                Return
+            End If
+
+            ' The program sends the steps of a profile-buffer read without a command type; the
+            ' answer names the request a read (group), as the result windows expect.
+            If lHeader.Command.CommandTypeValue = CmdDataSet.CmdTypes.Undefined Then lHeader.Command.CommandTypeValue = CmdDataSet.CmdTypes.ReadGroup
+
+            Select Case lHeader.ActiveBlCommandAction
+                Case CmdHeaderReadProfileBufferDataSet.BlCommandActions.OpenSession, CmdHeaderReadProfileBufferDataSet.BlCommandActions.ReadBufferAttributes
+                    aCmdData = Describe(lBuffer, lHeader)
+                    lHeader.BufferSelector1Supported = True
+                    lHeader.TimeBaseEnabled = False
+                Case CmdHeaderReadProfileBufferDataSet.BlCommandActions.GuiLayer1, CmdHeaderReadProfileBufferDataSet.BlCommandActions.CloseSession,
+                     CmdHeaderReadProfileBufferDataSet.BlCommandActions.ReadBuffer
+                    Dim lRefusal As String = Fill(aMeter, lBuffer, lHeader, TryCast(aCmdData, DeviceDescriptionDataSet))
+                    If lRefusal IsNot Nothing Then aCmdHeader.Errors.AddErrorsRow("MAP", "", lRefusal)
+                Case Else
+                    ' The selector steps only keep the session open.
+            End Select
+        End Sub
+
+        ''' <summary>The profile object's logical name (class 7) of a buffer.</summary>
+        Private Shared Function ProfileLogicalName(ByVal aBuffer As MeterBuffer) As String
+            Return If(aBuffer.IsEventBuffer, "0-0:99.98.0", "1-0:99.1.0")
+        End Function
+
+        Private Shared Function ModelId(ByVal aLogicalName As String, ByVal aClassId As Integer) As String
+            Return aClassId.ToString(CultureInfo.InvariantCulture) & "_" & aLogicalName.Replace("-", "_").Replace(":", "_").Replace(".", "_")
+        End Function
+
+        ''' <summary>
+        ''' The device description of the profile: its object with the buffer (attribute 2, field
+        ''' 0 the entries, field 1 the selector parameter with from/to, field 2 the selector
+        ''' response), the capture objects (attribute 3) and capture period (attribute 4); one
+        ''' object per captured column.
+        ''' </summary>
+        Private Shared Function Describe(ByVal aBuffer As MeterBuffer, ByVal aHeader As CmdHeaderReadProfileBufferDataSet) As DeviceDescriptionDataSet
+            Dim lData As New DeviceDescriptionDataSet()
+            Dim lLogicalName As String = ProfileLogicalName(aBuffer)
+            Dim lModelId As String = ModelId(lLogicalName, 7)
+            Dim lProfile As DeviceDescriptionDataSet.ObjectsRow = lData.Objects.AddObjectsRow(7, lLogicalName, aBuffer.Name)
+            Dim lAttribute As DeviceDescriptionDataSet.AttributesRow = lData.Attributes.AddAttributesRow(lProfile, 2, "DD." & lModelId & ".2", "buffer")
+            lData.Fields.AddFieldsRow(lAttribute, Nothing, 0, "Buffer", CosemTypes.CosemDataTypes.Array, Nothing)
+            Dim lSelector As DeviceDescriptionDataSet.FieldsRow = lData.Fields.AddFieldsRow(lAttribute, Nothing, 1, lAttribute.AttributeName & ".Selector1", CosemTypes.CosemDataTypes.Structure, Nothing)
+            lData.Fields.AddFieldsRow(Nothing, lSelector, 0, TIME_STAMP_LOGICAL_NAME & ";2", CosemTypes.CosemDataTypes.OctetString, Nothing)
+            lData.Fields.AddFieldsRow(Nothing, lSelector, 1, lSelector.FieldName & ".FromValue", CosemTypes.CosemDataTypes.DATE_TIME, Nothing)
+            lData.Fields.AddFieldsRow(Nothing, lSelector, 2, lSelector.FieldName & ".ToValue", CosemTypes.CosemDataTypes.DATE_TIME, Nothing)
+            lData.Fields.AddFieldsRow(lAttribute, Nothing, 2, lAttribute.AttributeName & ".Selector1Response", CosemTypes.CosemDataTypes.Array, Nothing)
+
+            Dim lCaptureObjects As DeviceDescriptionDataSet.AttributesRow = lData.Attributes.AddAttributesRow(lProfile, 3, "DD." & lModelId & ".3", "capture_objects")
+            Dim lCapturePeriod As DeviceDescriptionDataSet.AttributesRow = lData.Attributes.AddAttributesRow(lProfile, 4, "DD." & lModelId & ".4", "capture_period")
+            lData.Fields.AddFieldsRow(lCapturePeriod, Nothing, 0, "capture_period", CosemTypes.CosemDataTypes.DOUBLE_LONG_UNSIGNED, CInt(aBuffer.CapturePeriod.TotalSeconds).ToString(CultureInfo.InvariantCulture))
+            Dim lIndex As Integer = 0
+            For Each lColumn As String In ColumnNames(aBuffer)
+                lData.Fields.AddFieldsRow(lCaptureObjects, Nothing, lIndex, lColumn, CosemTypes.CosemDataTypes.Structure, lColumn)
+                Dim lColumnName As String = lColumn.Split(";"c)(0)
+                If lData.Objects.FindByObjectLogicalName(lColumnName) Is Nothing Then
+                    lData.Objects.AddObjectsRow(If(lColumnName = TIME_STAMP_LOGICAL_NAME, 8, If(lColumnName.StartsWith("0-0:96", StringComparison.Ordinal), 1, 3)), lColumnName, lColumnName)
+                End If
+                lIndex += 1
+            Next
+
+            For Each lReference As String In {"Buffer", "CaptureObjects", "CapturePeriod"}
+                Dim lIndexText As String = If(lReference = "Buffer", ".2", If(lReference = "CaptureObjects", ".3", ".4"))
+                Dim lRow As CmdDataSet.ModelMappingRow = aHeader.ModelMapping.FindByLogicalID(lReference)
+                If lRow Is Nothing Then
+                    aHeader.ModelMapping.AddModelMappingRow(lReference, lModelId & lIndexText, "R", "")
+                Else
+                    lRow.ModelID = lModelId & lIndexText
+                End If
+            Next
+            aHeader.InitializeModelObjectMappings(lData)
+            Return lData
+        End Function
+
+        ''' <summary>The captured columns: "logical name;attribute".</summary>
+        Private Shared Function ColumnNames(ByVal aBuffer As MeterBuffer) As List(Of String)
+            Dim lNames As New List(Of String) From {TIME_STAMP_LOGICAL_NAME & ";2", STATUS_LOGICAL_NAME & ";2"}
+            If aBuffer.IsEventBuffer Then
+                lNames.Add(EVENT_CODE_LOGICAL_NAME & ";2")
+            Else
+                For Each lChannel As MeterBufferChannel In aBuffer.Channels
+                    lNames.Add("1-1:" & lChannel.Name & ";2")
+                Next
+            End If
+            Return lNames
+        End Function
+
+        ''' <summary>
+        ''' Fills the buffer field of the device description passed with the entries of the range
+        ''' asked for; Nothing, or the reason the meter refuses the request.
+        ''' </summary>
+        Private Shared Function Fill(ByVal aMeter As SimulatedMeter, ByVal aBuffer As MeterBuffer, ByVal aHeader As CmdHeaderReadProfileBufferDataSet, ByVal aData As DeviceDescriptionDataSet) As String
+            If aData Is Nothing Then Return "The profile was not opened before it was read."
+            Dim lAttribute As DeviceDescriptionDataSet.AttributesRow = aHeader.GetModelObjectReference(aData, CmdHeaderProfileClassDataSet.CosemAttributeReferences.Buffer)
+            If lAttribute Is Nothing Then Return "The profile was not opened before it was read."
+
+            Dim lFrom As DateTime? = Nothing
+            Dim lTo As DateTime? = Nothing
+            Dim lTarget As DeviceDescriptionDataSet.FieldsRow
+            If aHeader.BufferSelector1Option = CmdHeaderProfileClassDataSet.BufferSelector1Options.All Then
+                lTarget = lAttribute.ChildFields(0)
+            Else
+                lFrom = MeterBuffer.ParseBound(aHeader.BufferSelector1FromVisibleValue)
+                lTo = MeterBuffer.ParseBound(aHeader.BufferSelector1ToVisibleValue)
+                If Not lFrom.HasValue OrElse Not lTo.HasValue Then Return "The device refused the range (no date and time)."
+                If lTo.Value < lFrom.Value Then Return "The device refused the range (its end lies before its start)."
+                lTarget = aData.Fields.GetSelectorResponseFieldAt(lAttribute, 1)
+            End If
+
+            For Each lOld As DeviceDescriptionDataSet.FieldsRow In lTarget.ChildFields.ToArray()
+                DeleteField(lOld)
+            Next
+            Dim lColumns As List(Of String) = ColumnNames(aBuffer)
+            Dim lEntryIndex As Integer = 0
+            For Each lEntry As MeterBufferEntry In aBuffer.GetEntries(aMeter, lFrom, lTo)
+                Dim lStructure As DeviceDescriptionDataSet.FieldsRow = aData.Fields.AddFieldsRow(Nothing, lTarget, lEntryIndex, "Entry", CosemTypes.CosemDataTypes.Structure, Nothing)
+                aData.Fields.AddFieldsRow(Nothing, lStructure, 0, lColumns(0), CosemTypes.CosemDataTypes.DATE_TIME, MeterBuffer.FormatTime(lEntry.TimeStamp))
+                aData.Fields.AddFieldsRow(Nothing, lStructure, 1, lColumns(1), CosemTypes.CosemDataTypes.UNSIGNED, lEntry.Status.ToString(CultureInfo.InvariantCulture))
+                For lValue As Integer = 0 To lEntry.Values.Length - 1
+                    Dim lField As DeviceDescriptionDataSet.FieldsRow
+                    If aBuffer.IsEventBuffer Then
+                        lField = aData.Fields.AddFieldsRow(Nothing, lStructure, 2 + lValue, lColumns(2 + lValue), CosemTypes.CosemDataTypes.LONG_UNSIGNED, lEntry.Values(lValue))
+                    Else
+                        ' The register counts Wh; the grid shows kWh (multiplicator 0.001).
+                        Dim lWh As Long = CLng(Math.Round(Double.Parse(lEntry.Values(lValue), CultureInfo.InvariantCulture) * 1000))
+                        lField = aData.Fields.AddFieldsRow(Nothing, lStructure, 2 + lValue, lColumns(2 + lValue), CosemTypes.CosemDataTypes.DOUBLE_LONG_UNSIGNED, lWh.ToString(CultureInfo.InvariantCulture))
+                        lField.FieldUnit = aBuffer.Channels(lValue).Unit
+                        lField.FieldMultiplicator = 0.001
+                    End If
+                Next
+                lEntryIndex += 1
+            Next
+            Return Nothing
+        End Function
+
+        Private Shared Sub DeleteField(ByVal aField As DeviceDescriptionDataSet.FieldsRow)
+            For Each lChild As DeviceDescriptionDataSet.FieldsRow In aField.ChildFields.ToArray()
+                DeleteField(lChild)
+            Next
+            aField.Table.Rows.Remove(aField)
         End Sub
 
     End Class

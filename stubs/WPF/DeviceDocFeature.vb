@@ -186,6 +186,9 @@ Namespace NORLANIA.dMAP.Client.WPF
     Public Property VerticalContentAlignment As Object
     Public Property ActualWidth As Double
     Public Property ActualHeight As Double
+    ' Sizes the commands read to size their feature dialog.
+    Public Property MinWidth As Double
+    Public Property MinHeight As Double
 
     ''' <summary>
     ''' Where the program hands the control to WPF (element host, layout casts): fails, since

@@ -187,6 +187,7 @@ Namespace NORLANIA.dMAP110.WPF
       Idle
       ContinuousReadRunning
       ExecuteMemoryResetReadRunning
+      READ
     End Enum
 
     Protected Sub New(ByVal aFeature As DeviceDocFeature)

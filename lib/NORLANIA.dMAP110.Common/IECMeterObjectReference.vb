@@ -2,7 +2,7 @@ Option Strict On
 
 Imports System.ComponentModel
 
-Namespace NORLANIA.MAP.Common
+Namespace NORLANIA.dMAP110.Common
 
     ''' <summary>
     ''' One object of an IEC meter's display / readout list: its position, virtual name, ID

@@ -1,0 +1,61 @@
+Imports NORLANIA.MAP.Client.GUILayer.Windows
+
+''' <summary>
+''' Wizard page with an information panel (pnlInfo: image on the left, the page's text in
+''' lblInfo); base of the start and finish pages.
+''' </summary>
+Public Class dlgFirmwareUpdateBaseVertical
+    Inherits dlgFirmwareUpdateBase
+
+    Public Sub New()
+        MyBase.New()
+        InitializeInfoPanel()
+    End Sub
+
+    Public Sub New(ByVal aFUPDialogType As FUPDialogTypes, ByVal aSession As dMAPClientSession, ByRef aGuiCmd As GuiCmdBase)
+        MyBase.New(aFUPDialogType, aSession, aGuiCmd)
+        InitializeInfoPanel()
+        ' The command's worker updates pages before they are first shown (Invoke needs a handle).
+        Me.CreateHandle()
+    End Sub
+
+    ''' <summary>
+    ''' A page is hidden and shown again while the wizard runs, and the worker keeps updating it
+    ''' through Invoke: a page whose window is destroyed while it still lives gets a new one.
+    ''' </summary>
+    Protected Overrides Sub OnHandleDestroyed(ByVal e As EventArgs)
+        MyBase.OnHandleDestroyed(e)
+        If Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not Me.RecreatingHandle Then Me.CreateHandle()
+    End Sub
+
+    Private Sub InitializeInfoPanel()
+        Me.pnlInfo = New System.Windows.Forms.Panel()
+        Me.imgInfo = New System.Windows.Forms.PictureBox()
+        Me.lblInfo = New System.Windows.Forms.Label()
+        Me.pnlInfo.SuspendLayout()
+        Me.SuspendLayout()
+
+        Me.imgInfo.Dock = System.Windows.Forms.DockStyle.Left
+        Me.imgInfo.Width = 96
+        Me.imgInfo.SizeMode = System.Windows.Forms.PictureBoxSizeMode.CenterImage
+        Me.imgInfo.Name = "imgInfo"
+
+        Me.lblInfo.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lblInfo.Padding = New System.Windows.Forms.Padding(8)
+        Me.lblInfo.Name = "lblInfo"
+
+        Me.pnlInfo.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlInfo.Name = "pnlInfo"
+        Me.pnlInfo.Controls.Add(Me.lblInfo)
+        Me.pnlInfo.Controls.Add(Me.imgInfo)
+
+        Me.Controls.Add(Me.pnlInfo)
+        Me.pnlInfo.BringToFront()
+        Me.pnlInfo.ResumeLayout(False)
+        Me.ResumeLayout(False)
+    End Sub
+
+    Friend WithEvents pnlInfo As System.Windows.Forms.Panel
+    Friend WithEvents imgInfo As System.Windows.Forms.PictureBox
+    Friend WithEvents lblInfo As System.Windows.Forms.Label
+End Class

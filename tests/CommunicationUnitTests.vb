@@ -1,0 +1,163 @@
+Imports NORLANIA.MAP.Common
+Imports NORLANIA.MAP.Licensing
+
+''' <summary>Communication-unit settings, GSM installation and SMS test (issue 9), through the main window against the meter stand-in.</summary>
+<Collection("Main window")>
+Public Class CommunicationUnitTests
+
+    Private Shared Function Professional(ByVal aWatcher As ModalFormWatcher) As dMAP110
+        Dim main As dMAP110 = StartMainWindow(aWatcher)
+        SetUserGroup(main, LicenseClass.UserGroups.Professional)
+        Return main
+    End Function
+
+    ''' <summary>The settings control of the first tab of aDialog that is a T.</summary>
+    Private Shared Function TabOf(Of T As Class)(ByVal aDialog As dlgCommUnitSettings) As T
+        Return aDialog.tabCUSettings.TabPages.Cast(Of DynTabPage)().Select(Function(p) TryCast(p.m_ComSettingsType, T)).FirstOrDefault(Function(c) c IsNot Nothing)
+    End Function
+
+    Private Shared Function TabTypes(ByVal aDialog As dlgCommUnitSettings) As List(Of String)
+        Return aDialog.tabCUSettings.TabPages.Cast(Of DynTabPage)().Select(Function(p) p.m_ComSettingsType.GetType().Name).ToList()
+    End Function
+
+    <Fact>
+    Public Sub ModemSettingsShowTheGsmTabsAndAChangeOnTwoTabsIsWrittenAndReadBack()
+        Dim opened As Integer = 0
+        Dim tabs As List(Of String) = Nothing
+        Dim first As String = Nothing
+        Dim again As String = Nothing
+        Dim refused As String = Nothing
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim dialog As dlgCommUnitSettings = TryCast(f, dlgCommUnitSettings)
+                If dialog Is Nothing Then Return False
+                opened += 1
+                Dim modem As ModemConfigurationControl = TabOf(Of ModemConfigurationControl)(dialog)
+                Dim pin As PINHandlerControl = TabOf(Of PINHandlerControl)(dialog)
+                If opened = 1 Then
+                    tabs = TabTypes(dialog)
+                    first = modem.tboMaxConnTime.Text & "/" & pin.tboAnswerProtectedPIN.Text
+                    ' A connection time above 255 s is refused on its tab: error mark, no OK.
+                    modem.tboMaxConnTime.Text = "300"
+                    refused = dialog.tabCUSettings.TabPages(0).ImageIndex & "/" & dialog.cmdOk.Enabled & "/" & (modem.tboMaxConnTime.GetError() <> "")
+                    modem.tboMaxConnTime.Text = "90"
+                    pin.tboAnswerProtectedPIN.Text = "PIN REQUIRED"
+                    dialog.cmdOk.PerformClick()
+                Else
+                    again = modem.tboMaxConnTime.Text & "/" & pin.tboAnswerProtectedPIN.Text & "/" & dialog.cmdOk.Enabled
+                    dialog.cmdCancel.PerformClick()
+                End If
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                ' The unit of the stand-in has a GSM modem on channel 1: modem, PIN and caller-ID tabs.
+                Dim logged As String = RunCommand(main, "CUSettingsModem", GuiCmdBase.CommandTypes.WriteCmd)
+                Assert.Equal({"ModemConfigurationControl", "PINHandlerControl", "CallIdentificationStringsControl"}, tabs)
+                Assert.Equal("60/SIM PIN", first)
+                Assert.Equal("0/False/True", refused)
+                Assert.Contains("CU modem settings written.", logged)
+                RunCommand(main, "CUSettingsModem", GuiCmdBase.CommandTypes.WriteCmd)
+                Assert.Equal("90/PIN REQUIRED/True", again)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GsmInstallationShowsTheCellsAndTheirSignalUntilClosed()
+        Dim plmn0 As String = Nothing
+        Dim level0 As String = Nothing
+        Dim bar0 As Integer = -1
+        Dim neighbours As Integer = 0
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim dialog As dlgGsmInstallation = TryCast(f, dlgGsmInstallation)
+                If dialog Is Nothing OrElse String.IsNullOrEmpty(dialog.lblPlmn3.Text) OrElse Not dialog.lblCell3.Text.EndsWith("[dBm]") Then Return False
+                plmn0 = dialog.lblPlmn0.Text
+                level0 = dialog.lblCell0.Text
+                bar0 = dialog.ProgressBar0.Value
+                neighbours = {dialog.lblPlmn1, dialog.lblPlmn2, dialog.lblPlmn3}.Count(Function(l) l.Text.StartsWith("228"))
+                dialog.cmdClose.PerformClick()
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "CU_GSMInstallation", GuiCmdBase.CommandTypes.ReadCmd)
+                Assert.Equal("22801", plmn0)
+                Assert.Equal(3, neighbours)
+                ' The serving cell is about -71 dBm (±6 dB fading): its bar stands at 110 + level.
+                Dim level As Integer = CInt(level0.Replace(" [dBm]", ""))
+                Assert.InRange(level, -77, -65)
+                Assert.Equal(110 + level, bar0)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmsTestSendsTheMessageAndShowsTheStatusAsItMovesOn()
+        Dim phase As Integer = 0
+        Dim statuses As New List(Of String)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim dialog As dlgSMSTest = TryCast(f, dlgSMSTest)
+                If dialog Is Nothing Then Return False
+                Select Case phase
+                    Case 0
+                        If Not dialog.txtPhoneNumber.Enabled OrElse Not dialog.btnStatus.Enabled Then Return False
+                        dialog.txtPhoneNumber.Text = "+41410000001"
+                        dialog.txtMsgText.Text = "Hello"
+                        dialog.btnSend.PerformClick()
+                        phase = 1
+                    Case 1
+                        If Not dialog.btnStatus.Enabled Then Return False
+                        If statuses.Count = 0 OrElse statuses.Last() <> dialog.lbStatus.Text Then statuses.Add(dialog.lbStatus.Text)
+                        If dialog.lbStatus.Text = Global.NORLANIA.dMAP110.Client.Forms.My.Resources.SMS_Transmission_ok Then
+                            phase = 2
+                            dialog.btnClose.PerformClick()
+                            Return True
+                        End If
+                        dialog.btnStatus.PerformClick()
+                End Select
+                Return False
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                ' No pause between sending and the first status read (an option of the user).
+                main.Options.SmsTest_DelayBeforeStatusRead = 0
+                RunCommand(main, "SMSTest", GuiCmdBase.CommandTypes.ExecuteCmd)
+                Assert.Equal(2, phase)
+                ' Sent: processing while it is polled, then transmitted.
+                Assert.Equal(Global.NORLANIA.dMAP110.Client.Forms.My.Resources.Processing_SMS, statuses.First())
+                Assert.Equal(Global.NORLANIA.dMAP110.Client.Forms.My.Resources.SMS_Transmission_ok, statuses.Last())
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProtocolConverterTellsTheProtocolOfAChannelFromClassAndLogicalName()
+        Dim device As New DeviceInformation("NLA0012345678901", "D12", "D12.03", "0102030405")
+        Dim channel1 As New clsProtocolConverter("CHANNEL1", device)
+        channel1.SetData("23", "0001160000FF")
+        Assert.Equal("Dlms", channel1.GetProtocol().ToString())
+        channel1.SetData("1", "0000F01301FF")
+        Assert.Equal("Autodetect", channel1.GetProtocol().ToString())
+        ' The DLMS object of channel 2 is not a protocol of channel 1.
+        channel1.SetData("23", "0002160000FF")
+        Assert.Equal("None", channel1.GetProtocol().ToString())
+        ' The coded channel list of the unit: GSM modem on channel 1, RS232 on channel 2.
+        Assert.Equal("GSM", device.getCUChannel(1))
+        Assert.Equal("RS232", device.getCUChannel(2))
+        Assert.Equal("03100112", device.getCodedCUChannelInfo())
+        Assert.Equal("", New DeviceInformation("X", "D12", "D12.03", "9902030405").getCUChannel(1))
+    End Sub
+
+End Class

@@ -1,0 +1,195 @@
+Imports NORLANIA.dMAP110.Common
+Imports NORLANIA.MAP.Common
+Imports NORLANIA.MAP.Licensing
+
+''' <summary>
+''' Meter configuration dialogs (issue 8): each job through the main window (the dialog opens
+''' with the meter's values; a change written with OK is read back; a wrong entry is refused and
+''' nothing is written), then the rules they rest on.
+''' </summary>
+<Collection("Main window")>
+Public Class ConfigTests
+
+    ''' <summary>
+    ''' Answers the n-th dialog of type T with the n-th of aAnswers (which clicks its button or
+    ''' closes it), a dialog beyond them with Cancel, and the write confirmation with OK.
+    ''' </summary>
+    Private Shared Function Answer(Of T As Form)(ByVal ParamArray aAnswers As Action(Of T)()) As Func(Of Form, Boolean)
+        Dim count As Integer = 0
+        Return Function(f As Form)
+                   Dim dialog As T = TryCast(f, T)
+                   Dim confirmation As CommandConfirmationDialog = TryCast(f, CommandConfirmationDialog)
+                   If dialog IsNot Nothing Then
+                       count += 1
+                       If count <= aAnswers.Length Then aAnswers(count - 1)(dialog) Else dialog.DialogResult = DialogResult.Cancel
+                   ElseIf confirmation IsNot Nothing Then
+                       confirmation.OK_Button.PerformClick()
+                   Else
+                       Return False
+                   End If
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Starts the main window as a professional user, runs aJob and closes the window.</summary>
+    Private Shared Sub WithMainWindow(ByVal aWatcher As ModalFormWatcher, ByVal aJob As Action(Of dMAP110))
+        Dim main As dMAP110 = StartMainWindow(aWatcher)
+        Try
+            SetUserGroup(main, LicenseClass.UserGroups.Professional)
+            aJob(main)
+        Finally
+            CloseMainWindow(main)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub IntegrationPeriodOpensWithTheMetersValuesAndAChangedPeriodIsReadBack()
+        Dim shown As New List(Of String)
+        Using watcher As New ModalFormWatcher(Answer(Of dlgIntegrationPeriod)(
+            Sub(d)
+                shown.Add(d.PeriodLength.Text & "|" & d.DetentTime.Text)
+                d.PeriodLength.SelectedValue = 30
+                d.cmdOk.PerformClick()
+            End Sub,
+            Sub(d)
+                shown.Add(d.PeriodLength.Text & "|" & d.DetentTime.Text)
+                d.cmdCancel.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        Assert.Contains("Integration period written.", RunCommand(main, "IntegrationPeriod", GuiCmdBase.CommandTypes.WriteCmd))
+                                        RunCommand(main, "IntegrationPeriod", GuiCmdBase.CommandTypes.WriteCmd)
+                                    End Sub)
+        End Using
+        ' The detent time follows the period while it is locked (three fifths of it).
+        Assert.Equal({"15 min|9", "30 min|18"}, shown)
+    End Sub
+
+    <Fact>
+    Public Sub IntegrationPeriodRefusesADetentTimeOutside1To60AndWritesNothing()
+        Dim okEnabled As New List(Of Boolean)
+        Dim shown As String = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgIntegrationPeriod)(
+            Sub(d)
+                d.cbLockDetentTime.Checked = False
+                For Each value As String In {"61", "0", "x", "60"}
+                    d.DetentTime.Text = value
+                    okEnabled.Add(d.cmdOk.Enabled)
+                Next
+                d.DetentTime.Text = "61"
+                d.PeriodLength.SelectedValue = 30
+                d.cmdCancel.PerformClick()
+            End Sub,
+            Sub(d)
+                shown = d.PeriodLength.Text & "|" & d.DetentTime.Text
+                d.cmdCancel.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        RunCommand(main, "IntegrationPeriod", GuiCmdBase.CommandTypes.WriteCmd)
+                                        RunCommand(main, "IntegrationPeriod", GuiCmdBase.CommandTypes.WriteCmd)
+                                    End Sub)
+        End Using
+        Assert.Equal({False, False, False, True}, okEnabled)
+        Assert.Equal("15 min|9", shown)
+    End Sub
+
+    <Fact>
+    Public Sub CapturePeriodWrittenWithOkIsReadBack()
+        Using watcher As New ModalFormWatcher(Answer(Of dlgCapturePeriods)(
+            Sub(d)
+                Assert.Equal("15 min", d.cboCapturePeriod_LP1.Text)
+                d.cboCapturePeriod_LP1.SelectedItem = d.cboCapturePeriod_LP1.Items.Cast(Of KeyValueItem)().Single(Function(i) i.Key = "1800")
+                d.cmdOk.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        RunCommand(main, "CapturePeriods", GuiCmdBase.CommandTypes.WriteCmd)
+                                        Assert.Contains("load profile 1:" & vbTab & "30 min", RunCommand(main, "CapturePeriods", GuiCmdBase.CommandTypes.ReadCmd))
+                                    End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ConsumerMessageWrittenWithOkIsReadBack()
+        Using watcher As New ModalFormWatcher(Answer(Of dlgConsumerMessages)(
+            Sub(d)
+                Assert.Equal("WELCOME", d.txtMessage.Text)
+                d.txtMessage.Text = "HELLO"
+                d.cmdOk.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        Assert.Contains("Consumer message written.", RunCommand(main, "ConsumerMessages", GuiCmdBase.CommandTypes.WriteCmd))
+                                        RunCommand(main, "ConsumerMessages", GuiCmdBase.CommandTypes.ReadCmd)
+                                        Assert.Equal("HELLO", DirectCast(ResultWindow(main), dlgConsumerMessages).txtMessage.Text)
+                                    End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MaximumRetriesAbove255AreRefusedAndNothingIsWritten()
+        Dim errorText As String = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgEngMenuMaxRetriesRetryTimeout)(
+            Sub(d)
+                d.mtbMaximumRetries.Text = "256"
+                d.ValidateChildren()
+                errorText = d.erpEngMenuMaxRetriesRtryTimeout.GetError(d.mtbMaximumRetries)
+                d.cmdCancel.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        RunCommand(main, "EngMenuMaxRetriesRetryTimeout", GuiCmdBase.CommandTypes.WriteCmd)
+                                        RunCommand(main, "EngMenuMaxRetriesRetryTimeout", GuiCmdBase.CommandTypes.ReadCmd)
+                                        Dim result As dlgEngMenuMaxRetriesRetryTimeout = DirectCast(ResultWindow(main), dlgEngMenuMaxRetriesRetryTimeout)
+                                        Assert.Equal("3", result.mtbMaximumRetries.Text.Trim())
+                                        Assert.Equal("5", result.mtbRetryTimeout.Text.Trim())
+                                    End Sub)
+        End Using
+        Assert.Equal(MessageCenter.GetMessage("IDS_RULE_MaxValue") & " 255", errorText)
+    End Sub
+
+    <Fact>
+    Public Sub EventFiltersTestLedAndIptStatusShowTheMetersValues()
+        Dim iptStatus As String = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgItpStatus)(
+            Sub(d)
+                iptStatus = d.IptStatusTextBox.Text & "|" & d.IptRedirectTextBox.Text
+                d.DialogResult = DialogResult.Cancel
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        RunCommand(main, "EventFilters", GuiCmdBase.CommandTypes.ReadCmd)
+                                        Dim filters As DataGridView = DirectCast(ResultWindow(main), dlgEventFilters).dgvFilters
+                                        Assert.Equal(16, filters.Rows.Count)
+                                        Assert.Equal("Power down", CStr(filters.Rows(0).Cells("colName").Value))
+                                        Assert.Equal(16, CInt(filters.Rows(15).Cells("colNumber").Value))
+
+                                        RunCommand(main, "TestOutputLED", GuiCmdBase.CommandTypes.ReadCmd)
+                                        Dim led As dlgTestOutputLED = DirectCast(ResultWindow(main), dlgTestOutputLED)
+                                        Assert.Equal({"Active", "10000", "40", "10"}, {led.txtEnergyShown.Text, led.txtPulseConstant.Text, led.txtPulseLength.Text, led.txtReturnToActiveTimeout.Text})
+                                        Assert.True(led.cboEnabled.Checked)
+
+                                        Assert.Contains("IPT status read.", RunCommand(main, "IptStatus", GuiCmdBase.CommandTypes.ReadCmd))
+                                    End Sub)
+        End Using
+        Assert.Equal("Connected|0.0.0.0", iptStatus)
+    End Sub
+
+    <Fact>
+    Public Sub PrepareMeterRunsTheTickedActionsAndReportsEach()
+        Using watcher As New ModalFormWatcher(Answer(Of dlgPrepareMeter)(
+            Sub(d)
+                For Each box As CheckBox In d.Controls.OfType(Of CheckBox)()
+                    box.Checked = False
+                Next
+                d.chkTimeDate.Checked = True
+                d.chkResetEnergyAndDemand.Checked = True
+                d.cmdOk.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        Dim logged As String = RunCommand(main, "PrepareMeter", GuiCmdBase.CommandTypes.WriteCmd)
+                                        Dim done As String() = logged.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(l) l.Contains("DONE")).ToArray()
+                                        Assert.Equal(2, done.Length)
+                                        Assert.Contains("Set time and date", done(0))
+                                        Assert.Contains("Reset energy and demand registers", done(1))
+                                        Assert.DoesNotContain("Reset counters", logged)
+                                    End Sub)
+        End Using
+    End Sub
+
+End Class

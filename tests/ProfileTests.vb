@@ -1,0 +1,213 @@
+Imports System.Globalization
+Imports System.IO
+Imports NORLANIA.MAP.Common
+Imports NORLANIA.MAP.Licensing
+
+''' <summary>Load profiles, logs and event buffers (issue 6), through the main window against the meter stand-in.</summary>
+<Collection("Main window")>
+Public Class ProfileTests
+
+    Private Shared Function Professional(ByVal aWatcher As ModalFormWatcher) As dMAP110
+        Dim main As dMAP110 = StartMainWindow(aWatcher)
+        SetUserGroup(main, LicenseClass.UserGroups.Professional)
+        Return main
+    End Function
+
+    ''' <summary>Answers the range picker with yesterday 06:00 to 12:00 (or all entries).</summary>
+    Private Shared Function PickRange(ByVal aAll As Boolean) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   Dim picker As dlgRangePicker1 = TryCast(f, dlgRangePicker1)
+                   If picker Is Nothing Then Return False
+                   If aAll Then
+                       picker.rbAll.Checked = True
+                   Else
+                       Dim day As Date = Date.Today.AddDays(-1)
+                       picker.rbFromTo.Checked = True
+                       picker.fromDate.Value = day : picker.fromTime.Value = day.AddHours(6)
+                       picker.toDate.Value = day : picker.toTime.Value = day.AddHours(12)
+                   End If
+                   picker.BeginInvoke(New MethodInvoker(Sub() picker.btnRead.PerformClick()))
+                   Return True
+               End Function
+    End Function
+
+    Private Shared Function Rows(ByVal aChild As frmChild) As DataTable
+        Return CType(aChild.DataGrid1.DataSource, DataTable)
+    End Function
+
+    Private Shared Function TempFile(ByVal aExtension As String) As String
+        Return Path.Combine(Path.GetTempPath(), "profiletests_" & Guid.NewGuid().ToString("N") & aExtension)
+    End Function
+
+    <Fact>
+    Public Sub LoadProfileForAPickedRangeShowsExactlyTheEntriesOfThatRange()
+        Using watcher As New ModalFormWatcher(PickRange(False))
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                Dim logged As String = RunCommand(main, "LoadProfile", GuiCmdBase.CommandTypes.ReadCmd)
+                Dim child As frmChild = Assert.IsType(Of frmChild)(ResultWindow(main))
+                Dim table As DataTable = Rows(child)
+                ' 06:00 to 12:00 in 15-minute periods, both ends included.
+                Assert.Equal(25, table.Rows.Count)
+                Dim day As String = Date.Today.AddDays(-1).ToString("yyyy-MM-dd", CultureInfo.InvariantCulture)
+                Assert.Equal(day & " 06:00:00", CStr(table.Rows(0)(0)))
+                Assert.Equal(day & " 12:00:00", CStr(table.Rows(24)(0)))
+                ' The registers grow with time.
+                Assert.True(Double.Parse(CStr(table.Rows(24)(2)), CultureInfo.InvariantCulture) > Double.Parse(CStr(table.Rows(0)(2)), CultureInfo.InvariantCulture))
+                Assert.Contains(day & " 06:00", logged)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AllEntriesShowTheWholeBufferAndTheEventLogShowsItsTexts()
+        Using watcher As New ModalFormWatcher(PickRange(True))
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "LoadProfile", GuiCmdBase.CommandTypes.ReadCmd)
+                ' Ten days of 15-minute periods.
+                Assert.Equal(960, Rows(Assert.IsType(Of frmChild)(ResultWindow(main))).Rows.Count)
+
+                RunCommand(main, "EventLog", GuiCmdBase.CommandTypes.ReadCmd)
+                Dim events As DataTable = Rows(Assert.IsType(Of frmChild)(ResultWindow(main)))
+                Assert.Equal(120, events.Rows.Count)
+                Dim texts As List(Of String) = events.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(events.Columns.Count - 1))).ToList()
+                Assert.Contains("Power down", texts)
+                Assert.Contains("Terminal cover opened", texts)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ARangeWhoseEndLiesBeforeItsStartIsRefusedByThePicker()
+        Dim stillOpen As Boolean = False
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim picker As dlgRangePicker1 = TryCast(f, dlgRangePicker1)
+                If picker Is Nothing Then Return False
+                Dim day As Date = Date.Today.AddDays(-1)
+                picker.rbFromTo.Checked = True
+                picker.fromDate.Value = day
+                picker.toDate.Value = day.AddDays(-1)
+                picker.BeginInvoke(New MethodInvoker(Sub()
+                                                         picker.btnRead.PerformClick()
+                                                         stillOpen = picker.Visible AndAlso picker.DialogResult = DialogResult.None
+                                                         picker.btnCancel.PerformClick()
+                                                     End Sub))
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "LoadProfile", GuiCmdBase.CommandTypes.ReadCmd)
+                Assert.True(stillOpen)
+                Assert.Single(watcher.Messages.Where(Function(m) m.Contains("end") OrElse m.Contains("IDS_RANGE_END_BEFORE_START")))
+                Assert.Null(TryCast(ResultWindow(main), frmChild))
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AProfileIsSavedAsTextAndXmlAndOpenedAgainFromTheMainWindow()
+        Dim text As String = TempFile(".txt")
+        Dim xml As String = TempFile(".xml")
+        Using watcher As New ModalFormWatcher(PickRange(False))
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "LoadProfile", GuiCmdBase.CommandTypes.ReadCmd)
+                Dim child As frmChild = Assert.IsType(Of frmChild)(ResultWindow(main))
+                Dim first As String = CStr(Rows(child).Rows(0)(2))
+                child.SaveAs(text)
+                child.SaveAs(xml)
+                Dim lines As String() = File.ReadAllLines(text)
+                Assert.Contains(lines, Function(l) l.Contains(first))
+                Assert.True(lines.Length >= 25)
+
+                main.LoadXmlFile(xml)
+                Application.DoEvents()
+                Dim reopened As frmChild = Assert.IsType(Of frmChild)(ResultWindow(main))
+                Assert.NotSame(child, reopened)
+                Assert.Equal(25, Rows(reopened).Rows.Count)
+                Assert.Equal(first, CStr(Rows(reopened).Rows(0)(2)))
+            Finally
+                CloseMainWindow(main)
+                File.Delete(text)
+                File.Delete(xml)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheIecLoadProfileAndEventLogAreShown()
+        Using watcher As New ModalFormWatcher(PickRange(False))
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "IECLoadProfile", GuiCmdBase.CommandTypes.ReadCmd, DeviceCommunicationDataSet.SessionProtocolNames.IEC)
+                Dim profile As DataTable = Rows(Assert.IsType(Of frmChild)(ResultWindow(main)))
+                Assert.Equal(25, profile.Rows.Count)
+
+                RunCommand(main, "IECEventLog", GuiCmdBase.CommandTypes.ReadCmd, DeviceCommunicationDataSet.SessionProtocolNames.IEC)
+                Dim events As DataTable = Rows(Assert.IsType(Of frmChild)(ResultWindow(main)))
+                ' One 6-hourly event lies between 06:00 and 12:00 ... two with both ends.
+                Assert.Equal(2, events.Rows.Count)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>Answers the profile-buffer selector with yesterday 06:00 to 12:00.</summary>
+    Private Shared Function PickBufferRange() As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   Dim selector As dlgProfileBufferSelector1 = TryCast(f, dlgProfileBufferSelector1)
+                   If selector Is Nothing Then Return False
+                   Dim day As Date = Date.Today.AddDays(-1)
+                   Dim dates = selector.ctrlProfileBufferSelector1.ctrlDateSelector
+                   dates.RadioButtonFromTo_Checked = True
+                   dates.DateTimeFrom = day.AddHours(6)
+                   dates.DateTimeTo = day.AddHours(12)
+                   selector.BeginInvoke(New MethodInvoker(Sub() selector.cmdOk.PerformClick()))
+                   Return True
+               End Function
+    End Function
+
+    <Fact>
+    Public Sub AProfileBufferReadForARangeShowsItsEntriesInKwhAndIsSavedAndOpenedAgain()
+        Dim xml As String = TempFile(".xml")
+        Dim text As String = TempFile(".txt")
+        Using watcher As New ModalFormWatcher(PickBufferRange())
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "ProfileBuffer", GuiCmdBase.CommandTypes.ReadCmd)
+                Dim shown As dlgProfileBuffer = Assert.IsType(Of dlgProfileBuffer)(ResultWindow(main))
+                Dim grid As DataGridView = shown.ctrlProfileBuffer.GridView
+                Assert.Equal(25, grid.Rows.Count)
+                Dim day As String = Date.Today.AddDays(-1).ToString("yyyy-MM-dd", CultureInfo.InvariantCulture)
+                Assert.Equal(day & " 06:00:00", CStr(grid.Rows(0).Cells(1).Value))
+                ' The meter counts Wh; the grid shows kWh with three decimals and the unit in the header.
+                Assert.Contains("kWh", grid.Columns(3).HeaderText)
+                Assert.Matches("^\d+[.,]\d{3}$", CStr(grid.Rows(0).Cells(3).FormattedValue))
+
+                CType(shown, ICommandResultTool).SaveAs(text)
+                CType(shown, ICommandResultTool).SaveAs(xml)
+                Assert.Contains(File.ReadAllLines(text), Function(l) l.StartsWith("ID:"))
+                main.LoadXmlFile(xml)
+                Application.DoEvents()
+                Dim reopened As dlgProfileBuffer = Assert.IsType(Of dlgProfileBuffer)(ResultWindow(main))
+                Assert.NotSame(shown, reopened)
+                Assert.Equal(25, reopened.ctrlProfileBuffer.GridView.Rows.Count)
+            Finally
+                CloseMainWindow(main)
+                File.Delete(text)
+                File.Delete(xml)
+            End Try
+        End Using
+    End Sub
+
+End Class

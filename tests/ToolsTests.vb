@@ -1,0 +1,429 @@
+Imports System.IO
+Imports NORLANIA.MAP.Licensing
+Imports NORLANIA.dMAP110.Common
+Imports System.Drawing
+
+''' <summary>Main-window tools (issue 14): result files, command log, result tools, options,
+''' continuous execution, licence and user group, generators.</summary>
+<Collection("Main window")>
+Public Class ToolsTests
+
+#Region "Helpers"
+
+    Private Shared Function TempFile(ByVal aExtension As String) As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "toolstests")
+        Directory.CreateDirectory(folder)
+        Return Path.Combine(folder, Guid.NewGuid().ToString("N") & aExtension)
+    End Function
+
+    Private Shared ReadOnly s_FirstSeen As New Dictionary(Of Form, DateTime)
+
+    Private Shared Function AllControls(ByVal aParent As Control) As IEnumerable(Of Control)
+        Dim result As New List(Of Control)
+        For Each c As Control In aParent.Controls
+            result.Add(c)
+            result.AddRange(AllControls(c))
+        Next
+        Return result
+    End Function
+
+    ''' <summary>Answers a file dialog (Mono draws it as a form) with a file name, as a user
+    ''' types it and presses Open/Save; Nothing when the form is no file dialog.</summary>
+    Private Shared Function AnswerFileDialog(ByVal aForm As Form, ByVal aFileName As String, Optional ByVal aFilterIndex As Integer = 0) As Boolean
+        Dim controls As List(Of Control) = AllControls(aForm).ToList()
+        Dim nameBox As ComboBox = controls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+        If nameBox Is Nothing Then Return False
+        ' Mono lists the folder on a worker thread that calls back into the dialog: answering
+        ' before that listing is done makes the callback fail once the dialog is gone.
+        If Not s_FirstSeen.ContainsKey(aForm) Then s_FirstSeen(aForm) = DateTime.Now
+        If (DateTime.Now - s_FirstSeen(aForm)).TotalMilliseconds < 500 Then Return False
+        s_FirstSeen.Remove(aForm)
+        If aFilterIndex > 0 Then
+            Dim typeBox As ComboBox = controls.OfType(Of ComboBox)().Where(Function(c) c.DropDownStyle = ComboBoxStyle.DropDownList AndAlso c.GetType() Is GetType(ComboBox)).FirstOrDefault()
+            typeBox.SelectedIndex = aFilterIndex - 1
+        End If
+        nameBox.Text = aFileName
+        Dim okButton As Button = controls.OfType(Of Button)().First(Function(b) b.Text <> "Cancel" AndAlso b.Text.Length > 0)
+        okButton.PerformClick()
+        Return True
+    End Function
+
+    Private Shared Sub Click(ByVal aItem As ToolStripItem)
+        aItem.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+#End Region
+
+    Private Shared Function Iec() As NORLANIA.MAP.Common.DeviceCommunicationDataSet.SessionProtocolNames
+        Return NORLANIA.MAP.Common.DeviceCommunicationDataSet.SessionProtocolNames.Iec
+    End Function
+
+    Private Shared Function ResultWindow(Of T As Form)(ByVal aMain As dMAP110) As T
+        Return aMain.pnlCmdResult.Controls.OfType(Of T)().Single()
+    End Function
+
+    <Fact>
+    Public Sub ResultSavedFromACommandOpensAgainWithTheSameValues()
+        Dim file As String = TempFile(".xml")
+        Using watcher As New ModalFormWatcher(Function(f) AnswerFileDialog(f, file))
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                main.ExecuteCommand("IECReadout", Iec(), GuiCmdBase.CommandTypes.ReadCmd)
+                Dim shown As frmChild = ResultWindow(Of frmChild)(main)
+                Dim values As String = shown.GetTextContent()
+                Assert.Contains("1.8.0", values)
+
+                Click(main.cmdSaveResultAs)
+                Assert.True(IO.File.Exists(file), String.Join(";", watcher.Messages))
+
+                Click(main.cmdOpenResult)
+                Assert.True(main.pnlCmdResult.Controls.Count > 0, String.Join(";", watcher.Messages) & IO.File.ReadAllText(file))
+                Dim reopened As frmChild = ResultWindow(Of frmChild)(main)
+                Assert.NotSame(shown, reopened)
+                Assert.Equal(values, reopened.GetTextContent())
+            Finally
+                CloseMainWindow(main)
+                IO.File.Delete(file)
+            End Try
+        End Using
+    End Sub
+
+    Private Shared Function Dlms() As NORLANIA.MAP.Common.DeviceCommunicationDataSet.SessionProtocolNames
+        Return NORLANIA.MAP.Common.DeviceCommunicationDataSet.SessionProtocolNames.Dlms
+    End Function
+
+    ''' <summary>Closes a MessageDialog (the program's error/information window), keeping its texts.</summary>
+    Private Shared Function CloseMessageDialog(ByVal aForm As Form, ByVal aTexts As List(Of String)) As Boolean
+        If Not TypeOf aForm Is NORLANIA.General.Client.GUILayer.Windows.MessageDialog Then Return False
+        aTexts.Add(aForm.Text & ": " & String.Join(" ", AllControls(aForm).Select(Function(c) c.Text)))
+        aForm.DialogResult = DialogResult.OK
+        Return True
+    End Function
+
+    Private Shared Function NodeOf(ByVal aMain As dMAP110, ByVal aCommand As String) As CommandTreeNodeV1
+        Return TreeNodes(aMain).First(Function(n) n.IsExecutable AndAlso n.CommandName = aCommand)
+    End Function
+
+    <Fact>
+    Public Sub FileMenuAndRecentFilesOpenASavedResultButSavingNeedsALicence()
+        Dim file As String = TempFile(".xml")
+        Using watcher As New ModalFormWatcher(Function(f) AnswerFileDialog(f, file))
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                ' Unlicensed: a result can be shown, but not saved.
+                main.ExecuteCommand("IECReadout", Iec(), GuiCmdBase.CommandTypes.ReadCmd)
+                Dim shown As frmChild = ResultWindow(Of frmChild)(main)
+                Assert.False(main.cmdSaveResultAs.Enabled)
+                Assert.False(main.SaveAsToolStripMenuItem.Enabled)
+                Click(main.SaveAsToolStripMenuItem)
+                Assert.False(IO.File.Exists(file))
+
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                main.Session.UpdateGuiState(New Nullable(Of Boolean)())
+                Assert.True(main.SaveAsToolStripMenuItem.Enabled)
+                Click(main.SaveAsToolStripMenuItem)
+                Assert.True(IO.File.Exists(file))
+                Dim values As String = shown.GetTextContent()
+
+                Click(main.OpenToolStripMenuItem)
+                Assert.Equal(values, ResultWindow(Of frmChild)(main).GetTextContent())
+                Assert.Equal(file, main.MRUFiles(0))
+
+                ' The recent-files entry opens it again; a vanished file ends in the read-error message.
+                main.ExecuteCommand("IECShortReadout", Iec(), GuiCmdBase.CommandTypes.ReadCmd)
+                Click(main.RecentFilesToolStripMenuItem.DropDownItems(0))
+                Assert.Equal(values, ResultWindow(Of frmChild)(main).GetTextContent())
+                IO.File.Delete(file)
+                Click(main.RecentFilesToolStripMenuItem.DropDownItems(0))
+                Assert.Contains(Global.NORLANIA.dMAP110.Client.Forms.My.Resources.Resources.IDS_ERROR_READ_FILE_DATA, watcher.Messages)
+                Assert.Equal(0, main.pnlCmdResult.Controls.Count)
+            Finally
+                CloseMainWindow(main)
+                IO.File.Delete(file)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ResultLoadersTakeTheirOwnFilesAndOtherFilesEndInTheCodesMessage()
+        Dim result As String = TempFile(".xml")
+        Dim other As String = TempFile(".xml")
+        IO.File.WriteAllText(other, "<?xml version=""1.0""?><Shopping><Item Kind=""apple"" /></Shopping>")
+        Dim current As String = result
+        Using watcher As New ModalFormWatcher(Function(f) AnswerFileDialog(f, current))
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                main.ExecuteCommand("IECReadout", Iec(), GuiCmdBase.CommandTypes.ReadCmd)
+                ResultWindow(Of frmChild)(main).SaveAs(result)
+
+                ' The tree's "load from file" takes device-description files only: a grid result
+                ' is refused there with the loader's message.
+                main.CmdTreeViewControl.CommandTreeView.SelectedNode = NodeOf(main, "IECReadout")
+                main.CmdTreeViewControl.LoadFromFileToolStripMenuItem.PerformClick()
+                Application.DoEvents()
+                Assert.Equal(0, main.pnlCmdResult.Controls.Count)
+                Assert.Single(watcher.Messages.Skip(1))
+
+                ' A file that is no result at all: the generic read error, no window, no crash.
+                current = other
+                Click(main.cmdOpenResult)
+                Assert.Equal(0, main.pnlCmdResult.Controls.Count)
+                Assert.Contains(Global.NORLANIA.dMAP110.Client.Forms.My.Resources.Resources.IDS_ERROR_READ_FILE_DATA, watcher.Messages)
+                Assert.True(main.Visible)
+            Finally
+                CloseMainWindow(main)
+                IO.File.Delete(result)
+                IO.File.Delete(other)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CommandLogIsSavedOpenedCopiedAndCleared()
+        Dim file As String = TempFile(".rtf")
+        Using watcher As New ModalFormWatcher(Function(f) AnswerFileDialog(f, file))
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                main.ExecuteCommand("Identification", Dlms(), GuiCmdBase.CommandTypes.ReadCmd)
+                Dim log As String = main.rtbCommandLog.Text
+                Assert.Contains("Identification", log)
+
+                Click(main.cmdSaveAs)
+                Assert.StartsWith("{\rtf", IO.File.ReadAllText(file))
+
+                Click(main.cmdClear)
+                Assert.Equal(String.Empty, main.rtbCommandLog.Text)
+
+                Click(main.cmdOpenCommandLog)
+                Assert.Equal(log.TrimEnd(), main.rtbCommandLog.Text.TrimEnd())
+
+                Click(main.cmdCopyToClipboard)
+                Assert.Equal(main.rtbCommandLog.Text.Replace(vbLf, vbCrLf), Clipboard.GetText())
+
+                main.rtbCommandLog.Select(0, 5)
+                main.mnuCtxTrace_CopySelected.PerformClick()
+                Assert.Equal(log.Substring(0, 5), Clipboard.GetText())
+
+                main.mnuCtxTrace_Clear.PerformClick()
+                Assert.Equal(String.Empty, main.rtbCommandLog.Text)
+            Finally
+                CloseMainWindow(main)
+                IO.File.Delete(file)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CommandLogFileFormatFollowsTheChosenFilter()
+        Dim text As String = TempFile(".txt")
+        Dim xml As String = TempFile(".xml")
+        IO.File.WriteAllText(xml, "<a/>")
+        Dim current As String = text
+        Dim filter As Integer = 2
+        Using watcher As New ModalFormWatcher(Function(f) AnswerFileDialog(f, current, filter))
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                main.ExecuteCommand("Identification", Dlms(), GuiCmdBase.CommandTypes.ReadCmd)
+                Dim log As String = main.rtbCommandLog.Text
+
+                ' Save: filter 2 writes plain text; open: filter 1 reads plain text.
+                Click(main.cmdSaveAs)
+                Assert.Equal(log.Replace(vbLf, Environment.NewLine).TrimEnd(), IO.File.ReadAllText(text).TrimEnd())
+                main.mnuCtxTrace_Clear.PerformClick()
+                filter = 1
+                main.mnuCtxTrace_Open.PerformClick()
+                Application.DoEvents()
+                Assert.Equal(log.TrimEnd(), main.rtbCommandLog.Text.TrimEnd())
+
+                ' The data filter refuses XML with the format message and keeps the log.
+                current = xml
+                filter = 3
+                Click(main.cmdOpenCommandLog)
+                Assert.Contains(Global.NORLANIA.dMAP110.Client.Forms.My.Resources.MAPMessages.IDS_FILE_FORMAT_ERROR, watcher.Messages)
+                Assert.Equal(log.TrimEnd(), main.rtbCommandLog.Text.TrimEnd())
+            Finally
+                CloseMainWindow(main)
+                IO.File.Delete(text)
+                IO.File.Delete(xml)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ResultPaneCopiesAndPrints()
+        Dim seen As New List(Of String)
+        Using watcher As New ModalFormWatcher(Function(f)
+                                                  seen.Add(f.Text)
+                                                  f.DialogResult = DialogResult.Cancel
+                                                  Return True
+                                              End Function)
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                main.ExecuteCommand("IECReadout", Iec(), GuiCmdBase.CommandTypes.ReadCmd)
+                Dim shown As frmChild = ResultWindow(Of frmChild)(main)
+
+                Click(main.cmdCopyClipboard)
+                Assert.Contains("1.8.0", Clipboard.GetText())
+
+                ' Print asks for the printer first (Mono's print dialog, no printer here; cancelled).
+                Click(main.cmdPrintResult)
+                Assert.Contains("Print", seen)
+                Assert.True(main.Visible)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OptionsDialogEndsInAMessageAndChangedOptionsReachTheNextCommand()
+        Dim texts As New List(Of String)
+        Using watcher As New ModalFormWatcher(Function(f) CloseMessageDialog(f, texts))
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Dim options As dMAP110OptionsManagement = DirectCast(main.Options, dMAP110OptionsManagement)
+            Dim oldColor As Color = options.ColorDisabledCommands
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                Click(main.OptionsToolStripMenuItem)
+                Assert.Single(texts)
+                Assert.True(main.Visible)
+
+                ' The option round trip: set, store, load again, apply.
+                options.ColorDisabledCommands = Color.Orange
+                options.SetAppSettings()
+                options.ColorDisabledCommands = Color.Black
+                options.GetAppSettings()
+                Assert.Equal(Color.Orange.ToArgb(), options.ColorDisabledCommands.ToArgb())
+                main.HandleOptionsChanged()
+                main.ExecuteCommand("Identification", Dlms(), GuiCmdBase.CommandTypes.ReadCmd)
+                main.cmdHighlightAvailableCommands.Checked = True
+                Assert.Equal(Color.Orange.ToArgb(), NodeOf(main, "ManufacturerTestRegister").ForeColor.ToArgb())
+            Finally
+                options.ColorDisabledCommands = oldColor
+                options.SetAppSettings()
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HighlightingGreysTheCommandsTheMeterDoesNotOffer()
+        Using watcher As New ModalFormWatcher()
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                main.ExecuteCommand("Identification", Dlms(), GuiCmdBase.CommandTypes.ReadCmd)
+                main.cmdHighlightAvailableCommands.Checked = True
+                Application.DoEvents()
+                Assert.Equal(main.ColorDisabledCommands.ToArgb(), NodeOf(main, "ManufacturerTestRegister").ForeColor.ToArgb())
+                Assert.Equal(Color.Black.ToArgb(), NodeOf(main, "Identification").ForeColor.ToArgb())
+                main.cmdHighlightAvailableCommands.Checked = False
+                Application.DoEvents()
+                Assert.Equal(Color.Black.ToArgb(), NodeOf(main, "ManufacturerTestRegister").ForeColor.ToArgb())
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ContinuousExecutionRepeatsAReadUntilCancelled()
+        Using watcher As New ModalFormWatcher()
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                DirectCast(main.Options, dMAP110OptionsManagement).CockpitRepeatingDelayInMillisec = 100
+                main.CmdTreeViewControl.CommandTreeView.SelectedNode = NodeOf(main, "Identification")
+                Application.DoEvents()
+                Assert.True(main.cmdContinuousExecuteSelection.Enabled)
+                Dim reads As Integer = 0
+                Using cancel As New Timer With {.Interval = 50}
+                    AddHandler cancel.Tick, Sub()
+                                                reads = System.Text.RegularExpressions.Regex.Matches(main.rtbCommandLog.Text, "Identification:").Count
+                                                If reads >= 3 Then main.tlsCancelContinuousExecute.PerformClick()
+                                            End Sub
+                    cancel.Start()
+                    Click(main.cmdContinuousExecuteSelection)
+                End Using
+                Assert.True(reads >= 3)
+                Assert.False(main.Session.IsContinuousExecution)
+                Assert.False(main.tlsTreeViewBottom.Visible)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DeviceSeriesLicenceAndUserGroupSwitchChangeTheTree()
+        Dim texts As New List(Of String)
+        Using watcher As New ModalFormWatcher(Function(f) CloseMessageDialog(f, texts))
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                Dim series As List(Of String) = main.cboDeviceSerieSelection.Items.Cast(Of Object)().Select(Function(o) CStr(CType(o, DataRowView)("Name"))).ToList()
+                main.cboDeviceSerieSelection.SelectedIndex = series.IndexOf("IecMeters")
+                Application.DoEvents()
+                Dim commands As List(Of String) = TreeNodes(main).Where(Function(n) n.IsExecutable).Select(Function(n) n.CommandName).ToList()
+                Assert.Contains("IECLoadProfile", commands)
+                Assert.DoesNotContain("LoadProfile", commands)
+                main.cboDeviceSerieSelection.SelectedIndex = series.IndexOf("DlmsMeters")
+                Application.DoEvents()
+                Assert.Contains("LoadProfile", TreeNodes(main).Select(Function(n) n.CommandName))
+
+                ' User group menu: the entries are the enabled groups; picking one switches the tree's group.
+                Assert.True(main.SwitchUserGroupAllowed)
+                main.UserGroupToolStripMenuItem.ShowDropDown()
+                Application.DoEvents()
+                Dim other As ToolStripItem = main.UserGroupToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem)().
+                    First(Function(i) CType(i.Tag, LicenseClass.UserGroups) <> LicenseClass.UserGroups.Professional)
+                main.UserGroupToolStripMenuItem.HideDropDown()
+                Click(other)
+                Assert.Equal(CType(other.Tag, LicenseClass.UserGroups), main.ActiveUserGroup)
+
+                ' The licence menu: no licence is found; the program says so and the user is unlicensed.
+                Click(main.LicenseToolStripMenuItem)
+                Assert.Single(texts)
+                Assert.Equal(LicenseClass.UserGroups.NoUserGroup, main.License.UserGroup)
+                Assert.False(main.SaveDocumentAllowed)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImageFileGeneratorOpensAndTheWpfAnalyserEndsInAMessage()
+        Dim texts As New List(Of String)
+        Dim generator As Boolean = False
+        Using watcher As New ModalFormWatcher(Function(f)
+                                                  If TypeOf f Is NORLANIA.MAP.Client.GUILayer.Windows.ImageTransferFileGeneratorDialog Then
+                                                      generator = True
+                                                      f.Close()
+                                                      Return True
+                                                  End If
+                                                  Return CloseMessageDialog(f, texts)
+                                              End Function)
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.NORLANIADevelopment)
+                Click(main.mnuImageFileGeneratorToolStripMenuItem)
+                Assert.True(generator)
+
+                ' The analyser is a WPF window: under Mono it ends in a message, the program goes on.
+                Click(main.EventAndControlBitAlayzerToolStripMenuItem)
+                Assert.Single(texts)
+                Assert.True(main.Visible)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+End Class

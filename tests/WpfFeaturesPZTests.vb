@@ -1,0 +1,102 @@
+Imports NORLANIA.dMAP110.Server
+Imports NORLANIA.MAP.Common
+Imports NORLANIA.MAP.Licensing
+
+''' <summary>
+''' WPF feature commands P-Z (issue 13): from the main window they read the meter's objects as a
+''' device description, choose their feature as their code says, and end where the WPF view would
+''' open, with the error in the command log; the program goes on.
+''' </summary>
+<Collection("Main window")>
+Public Class WpfFeaturesPZTests
+
+    Private Const NO_WPF As String = "WPF is not available under Mono"
+
+    Private Shared Function Meter(ByVal aMain As dMAP110) As SimulatedMeter
+        Return CType(aMain.BlCommandManager, BlController).Meter
+    End Function
+
+    <Fact>
+    Public Sub AFeatureCommandFromTheTreeEndsInItsErrorInTheLogAndTheProgramGoesOn()
+        Using watcher As New ModalFormWatcher(Function(f) False)
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                Assert.NotNull(TreeNodes(main).FirstOrDefault(Function(n) n.Text = "Read relay state"))
+
+                Dim log As String = RunCommand(main, "RelayState", GuiCmdBase.CommandTypes.ReadCmd)
+                Assert.Contains("Relay state could not be read.", log)
+                Assert.Contains(NO_WPF, log)
+                Assert.Contains("(RelayStateFeature)", log)
+
+                ' The command that is no partial of the main window (dMAP110.DebugBlock.vb).
+                Assert.Contains("(MaximumDemandSupervisionFeature)", RunCommand(main, "MaximumDemandSupervision", GuiCmdBase.CommandTypes.WriteCmd))
+
+                ' A feature looked up by name in a device library that is not there ends in an
+                ' error too.
+                Assert.Contains("PPP setup could not be written.", RunCommand(main, "PPPSetupFeature", GuiCmdBase.CommandTypes.WriteCmd))
+
+                ' The program goes on: the next command reads the meter.
+                Assert.Contains("MTR-4711", RunCommand(main, "Identification", GuiCmdBase.CommandTypes.ReadCmd))
+                Assert.True(main.Visible)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheFeatureIsChosenByTheMetersModel()
+        Using watcher As New ModalFormWatcher(Function(f) False)
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                ' The seeded meter (model D12) gets the first feature of each command.
+                Assert.Contains("(PasswordFeature)", RunCommand(main, "Password", GuiCmdBase.CommandTypes.ReadCmd))
+                Assert.Contains("(ClockFeature)", RunCommand(main, "TimeDateWPF", GuiCmdBase.CommandTypes.ReadCmd))
+                Assert.Contains("(SMSConfigurationFeature)", RunCommand(main, "SMSConfiguration", GuiCmdBase.CommandTypes.ReadCmd))
+
+                ' Two exact V8 models come before the "V83" prefix.
+                Meter(main).ModelId = "V830404"
+                Assert.Contains("(PrimaryDataAdaptationFeatureV2)", RunCommand(main, "PDA_E570", GuiCmdBase.CommandTypes.ReadCmd))
+                Assert.Contains("(PasswordFeatureV2)", RunCommand(main, "Password", GuiCmdBase.CommandTypes.ReadCmd))
+                Meter(main).ModelId = "V830505"
+                Assert.Contains("(PrimaryDataAdaptationFeatureV3)", RunCommand(main, "PDA_E570", GuiCmdBase.CommandTypes.ReadCmd))
+
+                Meter(main).ModelId = "E360G04"
+                Assert.Contains("(ClockDayLightFeature)", RunCommand(main, "TimeDateWPF", GuiCmdBase.CommandTypes.ReadCmd))
+                Meter(main).ModelId = "T23"
+                Assert.Contains("(SMSConfigurationFeature_T2x)", RunCommand(main, "SMSConfiguration", GuiCmdBase.CommandTypes.ReadCmd))
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PowerSupervisionRunsOnlyWhenTheModelEnablesIt()
+        Using watcher As New ModalFormWatcher(Function(f) False)
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                ' The seeded meter has the supervision setup switched off: the command refuses
+                ' before any feature is built.
+                Dim log As String = RunCommand(main, "PowerSupervisionMonitor", GuiCmdBase.CommandTypes.ReadCmd)
+                Assert.Contains("Power supervision monitor could not be read.", log)
+                Assert.Contains("Power_Supervision_Setup_Enabled", log)
+
+                ' Only the exact "True" enables it; then the feature is looked up (no device
+                ' library here, so it ends in an error of its own).
+                Meter(main).SetValue("PowerSupervisionMonitor", "POWER_SUPERVISION_SETUP_ENABLED", "true")
+                Assert.Contains("Power_Supervision_Setup_Enabled", RunCommand(main, "PowerSupervisionMonitor", GuiCmdBase.CommandTypes.ReadCmd))
+                Meter(main).SetValue("PowerSupervisionMonitor", "POWER_SUPERVISION_SETUP_ENABLED", "True")
+                log = RunCommand(main, "PowerSupervisionMonitor", GuiCmdBase.CommandTypes.ReadCmd)
+                Assert.Contains("Power supervision monitor could not be read.", log)
+                Assert.DoesNotContain("Power_Supervision_Setup_Enabled", log)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+End Class
