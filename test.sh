@@ -7,7 +7,7 @@ dotnet build tests/NORLANIAdMAP110ClientForms.Tests.vbproj -nologo -v q
 runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 out=tests/bin/Debug
 rm -f "$out/results.xml"
-run=(mono "$runner" "$out/NORLANIAdMAP110ClientForms.Tests.dll" -noappdomain -parallel none -xml "$out/results.xml")
+run=(timeout 1800 mono "$runner" "$out/NORLANIAdMAP110ClientForms.Tests.dll" -noappdomain -parallel none -xml "$out/results.xml")
 status=0
 if [ -z "${DISPLAY:-}" ]; then xvfb-run -a "${run[@]}" || status=$?; else "${run[@]}" || status=$?; fi
 python3 - "$out/results.xml" <<'PY'

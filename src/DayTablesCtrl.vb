@@ -720,17 +720,17 @@ Public Class DayTablesCtrl
                 Dim dayRow As TOUData.DAYRow = CType(m_TOUData.DAY.NewRow, TOUData.DAYRow)
                 dayRow.ActivePassive = DayTableName
                 ' XML day IDs are 1-based, and Number is 0-based. WriteXML adds the 1 back.
-                dayRow.Number = CInt(xNode.ParentNode.Attributes.Item("ID").Value) - 1
+                dayRow.Number = CInt(xNode.ParentNode.Attributes("ID").Value) - 1
 
                 ' FROM must hold a two-digit hour at positions 0–1 and minutes at 3–4. For
                 ' example, "07:30" gives 7 and 30. Shorter text throws.
-                Dim timeFrom As String = xNode.Attributes.Item("FROM").Value
+                Dim timeFrom As String = xNode.Attributes("FROM").Value
                 Dim timehh As Integer = timeFrom.Substring(0, 2)
                 Dim timemm As Integer = timeFrom.Substring(3, 2)
                 Dim dtTimeFrom As DateTime = New DateTime(2000, 1, 1, timehh, timemm, 0)
                 dayRow.Valid_from = dtTimeFrom
 
-                Dim script As Integer = xNode.Attributes.Item("SCRIPT").Value
+                Dim script As Integer = xNode.Attributes("SCRIPT").Value
                 Dim i As Int32 = 3
                 ' Bit b - 1 sets data column b + 2, the reverse of writeTimeSpan. For example,
                 ' SCRIPT 5 sets "x" in columns 3 and 5 and blanks the rest. All possible

@@ -402,11 +402,11 @@ Public MustInherit Class GuiCmdBase
         Select Case aBlCommandType
             Case CmdDataSet.CmdTypes.InternalCommand
                 Return GuiCmdBase.CommandTypes.InternalCmd
-            Case CmdDataSet.CmdTypes.ReadCommand, CmdDataSet.CmdTypes.ReadGroup
+            Case CmdDataSet.CmdTypes.ReadCommand, CmdDataSet.CmdTypes.ReadGroup, CmdDataSet.CmdTypes.ReadCmd, CmdDataSet.CmdTypes.CmdRead, CmdDataSet.CmdTypes.READ_CMD
                 Return GuiCmdBase.CommandTypes.ReadCmd
-            Case CmdDataSet.CmdTypes.WriteCommand
+            Case CmdDataSet.CmdTypes.WriteCommand, CmdDataSet.CmdTypes.WriteCmd, CmdDataSet.CmdTypes.CmdWrite
                 Return GuiCmdBase.CommandTypes.WriteCmd
-            Case CmdDataSet.CmdTypes.ExecuteCommand
+            Case CmdDataSet.CmdTypes.ExecuteCommand, CmdDataSet.CmdTypes.ExecuteCmd, CmdDataSet.CmdTypes.CmdExecute
                 Return GuiCmdBase.CommandTypes.ExecuteCmd
             Case Else
                 Throw New NotSupportedException("aBlCommandType = " & aBlCommandType.ToString())

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class dMAP110ProfileBufferControl
+Partial Public Class dMAP110ProfileBufferControl
     Inherits MAP.Client.GUILayer.Windows.ProfileBufferControl
 
     'Control overrides dispose to clean up the component list.

@@ -45,31 +45,31 @@ Public Partial Class dlgCUFirmwareTransferLogBuffer
     ''' Print and clipboard are reported unsupported, which matches the empty Print and
     ''' CopyToClipboard bodies.
     ''' </summary>
-    Public ReadOnly Property PrintCommandSupported As Boolean
+    Public ReadOnly Property PrintCommandSupported As Boolean Implements ICommandResultTool.PrintCommandSupported
         Get
             Return False
         End Get
     End Property
 
-    Public ReadOnly Property CopyToClipboardCommandSupported As Boolean
+    Public ReadOnly Property CopyToClipboardCommandSupported As Boolean Implements ICommandResultTool.CopyToClipboardCommandSupported
         Get
             Return False
         End Get
     End Property
 
-    Public ReadOnly Property OpenCommandSupported As Boolean
+    Public ReadOnly Property OpenCommandSupported As Boolean Implements ICommandResultTool.OpenCommandSupported
         Get
             Return True
         End Get
     End Property
 
-    Public ReadOnly Property SaveAsCommandSupported As Boolean
+    Public ReadOnly Property SaveAsCommandSupported As Boolean Implements ICommandResultTool.SaveAsCommandSupported
         Get
             Return True
         End Get
     End Property
 
-    Public ReadOnly Property OpenWithExcelCommandSupported As Boolean
+    Public ReadOnly Property OpenWithExcelCommandSupported As Boolean Implements ICommandResultTool.OpenWithExcelCommandSupported
         Get
             Return True
         End Get

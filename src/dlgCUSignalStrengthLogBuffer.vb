@@ -249,7 +249,7 @@ Public Class dlgCUSignalStrengthLogBuffer
     ''' Capability flags for the host's commands; each one has to agree with what the matching
     ''' method does.
     ''' </summary>
-    Public ReadOnly Property PrintCommandSupported() As Boolean
+    Public ReadOnly Property PrintCommandSupported() As Boolean Implements ICommandResultTool.PrintCommandSupported
         Get
             Return True
         End Get
@@ -258,25 +258,25 @@ Public Class dlgCUSignalStrengthLogBuffer
     ''' <summary>
     ''' False because CopyToClipboard does nothing.
     ''' </summary>
-    Public ReadOnly Property CopyToClipboardCommandSupported() As Boolean
+    Public ReadOnly Property CopyToClipboardCommandSupported() As Boolean Implements ICommandResultTool.CopyToClipboardCommandSupported
         Get
             Return False
         End Get
     End Property
 
-    Public ReadOnly Property OpenCommandSupported() As Boolean
+    Public ReadOnly Property OpenCommandSupported() As Boolean Implements ICommandResultTool.OpenCommandSupported
         Get
             Return True
         End Get
     End Property
 
-    Public ReadOnly Property SaveAsCommandSupported() As Boolean
+    Public ReadOnly Property SaveAsCommandSupported() As Boolean Implements ICommandResultTool.SaveAsCommandSupported
         Get
             Return True
         End Get
     End Property
 
-    Public ReadOnly Property OpenWithExcelCommandSupported() As Boolean
+    Public ReadOnly Property OpenWithExcelCommandSupported() As Boolean Implements ICommandResultTool.OpenWithExcelCommandSupported
         Get
             Return True
         End Get

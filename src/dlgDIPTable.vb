@@ -77,8 +77,9 @@ Public Class dlgDIPTable
 
     Public Sub Init(ByVal aGuiCmdHeader As CmdDataSet) Implements ICommandResultTool.Init
         m_CmdHeader = CType(aGuiCmdHeader, CmdHeaderReadDIPTableDataSet)
-        Dim lType As GuiCmdBase.CommandTypes = GuiCmdBase.CCommandTypes(m_CmdHeader.Command.CommandTypeValue)
-        m_CommandLabel = m_CommandAndTreeTextManager.GetCommandText(m_CmdHeader.Command.CommandName, lType, dMAP110CommandAndTreeTextManager.TextTypes.TREE_TEXT)
+        ' The header's command type is the layer-2 CmdRead, which has no GUI command type: the
+        ' label is the command's tree text.
+        m_CommandLabel = m_CommandAndTreeTextManager.GetCommandTreeText(m_CmdHeader.Command.CommandName, m_CmdHeader.Command.CommandName)
         DisplayData()
     End Sub
 

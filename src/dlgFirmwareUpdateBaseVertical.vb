@@ -20,13 +20,15 @@ Public Class dlgFirmwareUpdateBaseVertical
     End Sub
 
     ''' <summary>
-    ''' A page is hidden and shown again while the wizard runs, and the worker keeps updating it
-    ''' through Invoke: a page whose window is destroyed while it still lives gets a new one.
+    ''' Shows the page modally. Mono destroys a form's window when ShowDialog returns, but the
+    ''' wizard hides a page and shows it again (Back) and the worker keeps updating hidden pages
+    ''' through Invoke: the page gets a new window as soon as it is closed.
     ''' </summary>
-    Protected Overrides Sub OnHandleDestroyed(ByVal e As EventArgs)
-        MyBase.OnHandleDestroyed(e)
-        If Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not Me.RecreatingHandle Then Me.CreateHandle()
-    End Sub
+    Public Overrides Function ShowUpdateDialog(ByVal owner As System.Windows.Forms.IWin32Window) As UpdateDialogResult
+        Dim lResult As UpdateDialogResult = MyBase.ShowUpdateDialog(owner)
+        If Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not Me.IsHandleCreated Then Me.CreateHandle()
+        Return lResult
+    End Function
 
     Private Sub InitializeInfoPanel()
         Me.pnlInfo = New System.Windows.Forms.Panel()

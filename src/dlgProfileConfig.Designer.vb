@@ -310,7 +310,6 @@ Partial Class dlgProfileConfig
         '
         Me.CmdDataBindingSource.DataMember = "ProfileConfigInMeter"
         Me.CmdDataBindingSource.DataSource = Me.CmdData
-        Me.CmdDataBindingSource.Sort = "ZeroBasedListPosition ASC"
         '
         'TableLayoutPanel1
         '
@@ -364,6 +363,7 @@ Partial Class dlgProfileConfig
         CType(Me.CmdData, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.ObjectListDataGridView, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.CmdDataBindingSource, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.CmdDataBindingSource.Sort = "ZeroBasedListPosition ASC"
         Me.TableLayoutPanel1.ResumeLayout(False)
         CType(Me.erpAutoScrollNbr, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)

@@ -321,7 +321,7 @@ Public Class dlgProfileConfig
         For Each CmdRow As CmdProfileConfigDataSet.ProfileConfigInMeterRow In CmdData.Tables("ProfileConfigInMeter").DefaultView.Table.Rows
             ' The cell edits below raise ItemChanged themselves, and this check keeps them
             ' from starting the renumbering again.
-            If e.ListChangedType <> ListChangedType.ItemChanged Then
+            If e.ListChangedType <> ComponentModel.ListChangedType.ItemChanged Then
                 ' A detached row advances only the table index, so the assigned positions stay
                 ' contiguous.
                 If CmdRow.RowState = DataRowState.Detached Then

@@ -254,14 +254,19 @@ Public Class CommandTreeEditorTests
                     Assert.Contains("X99  :  " & vbTab & "missing object list file according to required tested", report)
                     ' Rows: an unknown type letter; a command the tool tree lacks gets a placeholder.
                     Assert.Contains("row 9  ~  'Odd'  :  " & vbTab & "invalid tree item type InternalCmd", report)
-                    Assert.Contains("Identification_DlmsProtocol_ReadCmd_Readnothingknown' - Text  :  " & vbTab & "tree item not found", report)
+                    Assert.Contains("Identification_DLMS_ReadCmd_Readnothingknown' - Text  :  " & vbTab & "tree item not found", report)
+                    ' A sheet row of protocol "dlms" matches the tool's DLMS command of that ID: the
+                    ' two trees' user groups are compared, and the command is not reported missing.
+                    Assert.Contains("DLMS - ReadCmd - DLMS_ReadCmd_Identification - 'Read identification' - STPD_Verifikation  :  " & vbTab & "missing command user group activation", report)
+                    Assert.Contains("DLMS - ReadCmd - DLMS_ReadCmd_Identification - 'Read identification' - Professional  :  " & vbTab & "missing specified command user group activation", report)
+                    Assert.DoesNotContain("DLMS_ReadCmd_Identification - 'Read identification' - ID  :  ", report)
                     ' Tool tree items the sheet does not specify.
                     Assert.Contains("DLMS_ReadCmd_DemandThreshold - 'Read demand threshold' - ID  :  " & vbTab & "specified tree item not found", report)
                     ' The sheet's tree is written beside the tool tree: its group (column H) and the
                     ' series of its released firmware (D12) come from the sheet.
                     Dim spec As String = File.ReadAllText(Path.Combine(AppDataPath.LocalToProgramFiles, "CommandTreeV1_spec.xml"))
-                    Assert.Contains("<ID>STPD_Verifikation_Identification_DlmsProtocol_ReadCmd_Readnothingknown</ID>", spec)
-                    Assert.Contains("<ID>DlmsMeters_Identification_DlmsProtocol_ReadCmd_Readnothingknown</ID>", spec)
+                    Assert.Contains("<ID>STPD_Verifikation_Identification_DLMS_ReadCmd_Readnothingknown</ID>", spec)
+                    Assert.Contains("<ID>DlmsMeters_Identification_DLMS_ReadCmd_Readnothingknown</ID>", spec)
                     Assert.DoesNotContain("Odd", spec)
                 Finally
                     CloseMainWindow(main)

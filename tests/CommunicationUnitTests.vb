@@ -52,9 +52,9 @@ Public Class CommunicationUnitTests
         Using watcher As New ModalFormWatcher(answer)
             Dim main As dMAP110 = Professional(watcher)
             Try
-                ' The unit of the stand-in has a GSM modem on channel 1: modem, PIN and caller-ID tabs.
+                ' The unit of the stand-in has a GSM modem on channel 1: modem, PIN, caller-ID and time-window tabs.
                 Dim logged As String = RunCommand(main, "CUSettingsModem", GuiCmdBase.CommandTypes.WriteCmd)
-                Assert.Equal({"ModemConfigurationControl", "PINHandlerControl", "CallIdentificationStringsControl"}, tabs)
+                Assert.Equal({"ModemConfigurationControl", "PINHandlerControl", "CallIdentificationStringsControl", "TimeWindowControl"}, tabs)
                 Assert.Equal("60/SIM PIN", first)
                 Assert.Equal("0/False/True", refused)
                 Assert.Contains("CU modem settings written.", logged)
@@ -158,6 +158,151 @@ Public Class CommunicationUnitTests
         Assert.Equal("RS232", device.getCUChannel(2))
         Assert.Equal("03100112", device.getCodedCUChannelInfo())
         Assert.Equal("", New DeviceInformation("X", "D12", "D12.03", "9902030405").getCUChannel(1))
+    End Sub
+
+    ''' <summary>Opens aCommand for writing; aAnswer gets the dialog of each run (1, 2 ...) and closes it.</summary>
+    Private Shared Function RunSettings(ByVal aCommand As String, ByVal aAnswer As Action(Of dlgCommUnitSettings, Integer)) As List(Of String)
+        Dim opened As Integer = 0
+        Dim logs As New List(Of String)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim dialog As dlgCommUnitSettings = TryCast(f, dlgCommUnitSettings)
+                If dialog Is Nothing Then Return False
+                opened += 1
+                Try
+                    aAnswer(dialog, opened)
+                Finally
+                    If dialog.DialogResult = DialogResult.None Then dialog.cmdCancel.PerformClick()
+                End Try
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                logs.Add(RunCommand(main, aCommand, GuiCmdBase.CommandTypes.WriteCmd))
+                logs.Add(RunCommand(main, aCommand, GuiCmdBase.CommandTypes.WriteCmd))
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+        Return logs
+    End Function
+
+    <Fact>
+    Public Sub ChannelSettingsAreCheckedOnTheirTabsWrittenAndReadBack()
+        Dim tabs As List(Of String) = Nothing
+        Dim first As String = Nothing
+        Dim refused As String = Nothing
+        Dim again As String = Nothing
+        Dim logs As List(Of String) = RunSettings("CUSettingsGeneral",
+            Sub(dialog, run)
+                Dim gsm As ChannelGSMControl = TabOf(Of ChannelGSMControl)(dialog)
+                Dim ch2 As Channel2RS232Control = TabOf(Of Channel2RS232Control)(dialog)
+                If run = 1 Then
+                    tabs = TabTypes(dialog)
+                    first = gsm.tboDlmsResponse.Text & "/" & CStr(gsm.cboInitialProtocol.SelectedValue) & "/" & CStr(ch2.cboCommSpeed.SelectedValue)
+                    ' This unit waits at most 255 for a DLMS response: 300 is marked on the channel 1 tab.
+                    gsm.tboDlmsResponse.Text = "300"
+                    refused = dialog.tabCUSettings.TabPages(1).ImageIndex & "/" & dialog.cmdOk.Enabled & "/" & (gsm.tboDlmsResponse.GetError() <> "")
+                    gsm.tboDlmsResponse.Text = "200"
+                    ' Channel 2 is a DLMS slave: start and maximum baud rate follow its speed.
+                    ch2.cboCommSpeed.SelectedValue = "7"
+                    dialog.cmdOk.PerformClick()
+                Else
+                    again = gsm.tboDlmsResponse.Text & "/" & CStr(ch2.cboCommSpeed.SelectedValue) & "/" & CStr(ch2.cboStartBaudRate.SelectedValue) & "/" & CStr(ch2.cboMaxBaudRate.SelectedValue)
+                End If
+            End Sub)
+        Assert.Equal({"GeneralSettingsControl", "ChannelGSMControl", "Channel2RS232Control"}, tabs)
+        Assert.Equal("100/23/5", first)
+        Assert.Equal("0/False/True", refused)
+        Assert.Contains("CU channel settings written.", logs(0))
+        Assert.Equal("200/7/7/7", again)
+    End Sub
+
+    <Fact>
+    Public Sub TheChannelTabsOfferOnlyTheBaudRatesOfTheirChannel()
+        Dim offered As New List(Of String)
+        RunSettings("CUSettingsGeneral",
+            Sub(dialog, run)
+                If run > 1 Then Return
+                Dim gsm As ChannelGSMControl = TabOf(Of ChannelGSMControl)(dialog)
+                Dim ch2 As Channel2RS232Control = TabOf(Of Channel2RS232Control)(dialog)
+                For Each combo As ComboBox In {gsm.cboStartBaudRate, ch2.cboCommSpeed, ch2.cboMaxBaudRate}
+                    offered.Add(String.Join(",", combo.Items.Cast(Of NORLANIA.dMAP110.KeyValueItem)().Select(Function(i) i.Value)))
+                Next
+            End Sub)
+        ' 600 and 115200 Bd are no rates of these channels.
+        Assert.Equal(3, offered.Count)
+        Assert.All(offered, Sub(list) Assert.Equal("300,1200,2400,4800,9600,19200,38400,57600", list))
+    End Sub
+
+    <Fact>
+    Public Sub TcpIpSettingsAreWrittenAndReadBack()
+        Dim tabs As List(Of String) = Nothing
+        Dim first As String = Nothing
+        Dim again As String = Nothing
+        Dim logs As List(Of String) = RunSettings("CUSettingsTcpIp",
+            Sub(dialog, run)
+                Dim tcp As TCPIPControl = TabOf(Of TCPIPControl)(dialog)
+                If run = 1 Then
+                    tabs = TabTypes(dialog)
+                    first = tcp.tboAddressCU.Text & "/" & tcp.tboIPPort.Text
+                    tcp.tboAddressCU.Text = "10.0.0.21"
+                    tcp.tboIPPort.Text = "4060"
+                    dialog.cmdOk.PerformClick()
+                Else
+                    again = tcp.tboAddressCU.Text & "/" & tcp.tboIPPort.Text
+                End If
+            End Sub)
+        Assert.Equal({"TCPIPControl", "TimeWindowControl"}, tabs)
+        Assert.Equal("10.0.0.20/4059", first)
+        Assert.Contains("CU TCP/IP settings written.", logs(0))
+        Assert.Equal("10.0.0.21/4060", again)
+    End Sub
+
+    <Fact>
+    Public Sub AnIpAddressThatIsNoneIsRefusedAndNothingIsStored()
+        Dim valid As String = Nothing
+        Dim again As String = Nothing
+        Dim logs As List(Of String) = RunSettings("CUSettingsTcpIp",
+            Sub(dialog, run)
+                Dim tcp As TCPIPControl = TabOf(Of TCPIPControl)(dialog)
+                If run = 1 Then
+                    tcp.tboIPPort.Text = "4061"
+                    tcp.tboAddressCU.Text = "10.0.0.300"
+                    valid = tcp.tboAddressCU.IsValid.ToString()
+                    dialog.cmdOk.PerformClick()
+                Else
+                    again = tcp.tboAddressCU.Text & "/" & tcp.tboIPPort.Text
+                End If
+            End Sub)
+        Assert.Equal("False", valid)
+        Assert.Contains("CU TCP/IP settings could not be written.", logs(0))
+        Assert.Contains("TCPIP_CommIpAddress: no IP address", logs(0))
+        ' A refused write stores none of its values.
+        Assert.Equal("10.0.0.20/4059", again)
+    End Sub
+
+    <Fact>
+    Public Sub GprsSettingsShowTheirTabsAndATimeWindowEndingBeforeItStartsRunsPastMidnight()
+        Dim tabs As List(Of String) = Nothing
+        Dim durations As New List(Of String)
+        Dim logs As List(Of String) = RunSettings("ADxGSettingsGPRSModem",
+            Sub(dialog, run)
+                If run > 1 Then Return
+                tabs = TabTypes(dialog)
+                Dim window As TimeWindowControl = TabOf(Of TimeWindowControl)(dialog)
+                window.dtpStartTime.Value = New DateTime(1900, 1, 1, 22, 30, 0)
+                window.dtpEndTime.Value = New DateTime(1900, 1, 1, 1, 15, 0)
+                durations.Add(window.tboDuration.Text)
+                window.dtpStartTime.Value = New DateTime(1900, 1, 1, 10, 0, 0)
+                window.dtpEndTime.Value = New DateTime(1900, 1, 1, 8, 0, 0)
+                durations.Add(window.tboDuration.Text & "/" & dialog.cmdOk.Enabled)
+                dialog.cmdOk.PerformClick()
+            End Sub)
+        Assert.Equal({"AdvGPRSControl", "TimeWindowControl", "AdvInternetConnectionSetup"}, tabs)
+        Assert.Equal({"2 h 45 min", "22 h 0 min/True"}, durations)
+        Assert.Contains("GSM unit GPRS settings written.", logs(0))
     End Sub
 
 End Class

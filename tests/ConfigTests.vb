@@ -158,6 +158,9 @@ Public Class ConfigTests
                                         Assert.Equal(16, filters.Rows.Count)
                                         Assert.Equal("Power down", CStr(filters.Rows(0).Cells("colName").Value))
                                         Assert.Equal(16, CInt(filters.Rows(15).Cells("colNumber").Value))
+                                        ' Filter A5F0: byte 0 (A5) holds events 1..8 from its lowest bit, byte 1 (F0) events 9..16.
+                                        Dim enabled As Integer() = (From r As DataGridViewRow In filters.Rows Where CBool(r.Cells(2).Value) Select CInt(r.Cells("colNumber").Value)).ToArray()
+                                        Assert.Equal({1, 3, 6, 8, 13, 14, 15, 16}, enabled)
 
                                         RunCommand(main, "TestOutputLED", GuiCmdBase.CommandTypes.ReadCmd)
                                         Dim led As dlgTestOutputLED = DirectCast(ResultWindow(main), dlgTestOutputLED)
@@ -190,6 +193,62 @@ Public Class ConfigTests
                                         Assert.DoesNotContain("Reset counters", logged)
                                     End Sub)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProfileConfigAddedObjectAndChangedPeriodAreReadBack()
+        Dim shown As String = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgProfileConfig)(
+            Sub(d)
+                shown = d.ObjectListDataGridView.Rows.Count & "|" & d.RemainingNrOfEntriesTextBox.Text & "|" & d.CapturePeriodComboBox.Text & "|" & CStr(d.ObjectListDataGridView.Rows(2).Cells("OBIS").Value)
+                d.ObjectSourceDataGridView.CurrentCell = d.ObjectSourceDataGridView.Rows(0).Cells(0)
+                d.AddButton.PerformClick()
+                d.CapturePeriodComboBox.Text = "30"
+                d.OK_Button.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        Assert.Contains("Load profile configuration written.", RunCommand(main, "ProfileConfig", GuiCmdBase.CommandTypes.WriteCmd))
+                                        RunCommand(main, "ProfileConfig", GuiCmdBase.CommandTypes.ReadCmd)
+                                        Dim result As dlgProfileConfig = DirectCast(ResultWindow(main), dlgProfileConfig)
+                                        Assert.Equal({"0-0:1.0.0*255", "0-0:96.10.1*255", "1-0:1.8.0*255", "1-0:2.8.0*255", "1-0:3.8.0*255"},
+                                                     (From r As DataGridViewRow In result.ObjectListDataGridView.Rows Select CStr(r.Cells("OBIS").Value)).ToArray())
+                                        Assert.Equal("30", result.CapturePeriodComboBox.Text)
+                                        Assert.Equal("1", result.RemainingNrOfEntriesTextBox.Text)
+                                    End Sub)
+        End Using
+        Assert.Equal("4|2|15|1-0:1.8.0*255", shown)
+    End Sub
+
+    <Fact>
+    Public Sub ProfileConfigKeepsTheFirstTwoObjectsAndAddsNoMoreThanTheLimit()
+        Dim states As New List(Of String)
+        Using watcher As New ModalFormWatcher(Answer(Of dlgProfileConfig)(
+            Sub(d)
+                For Each index As Integer In {0, 1, 2}
+                    d.ObjectListDataGridView.CurrentCell = d.ObjectListDataGridView.Rows(index).Cells(0)
+                    states.Add(index & ":" & d.RemoveButton.Enabled)
+                Next
+                For count As Integer = 1 To 2
+                    d.ObjectSourceDataGridView.CurrentCell = d.ObjectSourceDataGridView.Rows(0).Cells(0)
+                    d.AddButton.PerformClick()
+                Next
+                states.Add(d.RemainingNrOfEntriesTextBox.Text & ":" & d.AddButton.Enabled)
+                d.Cancel_Button.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main) RunCommand(main, "ProfileConfig", GuiCmdBase.CommandTypes.WriteCmd))
+        End Using
+        Assert.Equal({"0:False", "1:False", "2:True", "0:False"}, states)
+    End Sub
+
+    <Fact>
+    Public Sub HexByteHelpersCountBytesFromZeroAtTheLeft()
+        ' The event filter reads byte (event - 1) \ 8; the AsaAsw string keeps the capture trigger in
+        ' byte 1 and the interval length in minutes in byte 2, written back in the same counting.
+        Assert.Equal({&HA5, &HF0, 0}, {StringNumberConversionUtility.GetIntFromHEXString("A5F0", 0, 1), StringNumberConversionUtility.GetIntFromHEXString("A5F0", 1, 1), StringNumberConversionUtility.GetIntFromHEXString("A5F0", 2, 1)})
+        Dim asaAsw As String = "0001"
+        Assert.Equal("00010F", StringNumberConversionUtility.SetIntInHEXString(asaAsw, 15, 2, 1))
+        Assert.Equal(1, StringNumberConversionUtility.GetIntFromHEXString(asaAsw, 1, 1))
+        Assert.Equal(15, StringNumberConversionUtility.GetIntFromHEXString(asaAsw, 2, 1))
     End Sub
 
 End Class

@@ -210,4 +210,69 @@ Public Class ProfileTests
         End Using
     End Sub
 
+    ''' <summary>Answers the profile-buffer selector with all entries.</summary>
+    Private Shared Function PickAllEntries() As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   Dim selector As dlgProfileBufferSelector1 = TryCast(f, dlgProfileBufferSelector1)
+                   If selector Is Nothing Then Return False
+                   selector.ctrlProfileBufferSelector1.ctrlDateSelector.RadioButtonAll_Checked = True
+                   selector.BeginInvoke(New MethodInvoker(Sub() selector.cmdOk.PerformClick()))
+                   Return True
+               End Function
+    End Function
+
+    <Fact>
+    Public Sub TheBreakerFirmwareTransferAndFirmwareUpdateLogsShowTheWholeLog()
+        Using watcher As New ModalFormWatcher(PickAllEntries())
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                ' Each log keeps 120 six-hourly events; "all entries" shows every one, oldest first, with its event code.
+                RunCommand(main, "BreakerLog", GuiCmdBase.CommandTypes.ReadCmd)
+                Dim breaker As DataGridView = Assert.IsType(Of dlgProfileBuffer)(ResultWindow(main)).ctrlProfileBuffer.GridView
+                Assert.Equal(120, breaker.Rows.Count)
+                Assert.True(CDate(breaker.Rows(0).Cells(1).Value) < CDate(breaker.Rows(119).Cells(1).Value))
+
+                RunCommand(main, "CUFirmwareTransferLog", GuiCmdBase.CommandTypes.ReadCmd)
+                Dim transfer As DataGridView = Assert.IsType(Of dlgCUFirmwareTransferLogBuffer)(ResultWindow(main)).ctrlProfileBuffer.GridView
+                Assert.Equal(120, transfer.Rows.Count)
+
+                Dim log As String = RunCommand(main, "FirmwareUpdateLog", GuiCmdBase.CommandTypes.ReadCmd)
+                Dim update As DataGridView = Assert.IsType(Of dlgFirmwareUpdateLogVader)(ResultWindow(main)).ctrlProfileFirmware.GridView
+                Assert.Equal(120, update.Rows.Count)
+                Assert.True(update.RowHeadersVisible)
+                Assert.Contains("Firmware update log", log)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnExportToTheSpreadsheetWritesTheRowsShownIntoTheProfileTemplate()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "profiletests_excel_" & Guid.NewGuid().ToString("N"))
+        ExcelStandIn.Application.OutputFolder = folder
+        Using watcher As New ModalFormWatcher(PickRange(False))
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "LoadProfile", GuiCmdBase.CommandTypes.ReadCmd)
+                Dim child As frmChild = Assert.IsType(Of frmChild)(ResultWindow(main))
+                CType(child, ICommandResultTool).OpenWithExcel()
+                Dim doc As XDocument = XDocument.Load(Directory.GetFiles(folder).Single())
+                Dim ss As XNamespace = "urn:schemas-microsoft-com:office:spreadsheet"
+                Dim o As XNamespace = "urn:schemas-microsoft-com:office:office"
+                ' The command's ExcelTemplate names the template shipped beside the program.
+                Assert.Equal("Profile.xlt", CStr(doc.Descendants(o + "Template").Single()))
+                Dim sheetRows As List(Of XElement) = doc.Descendants(ss + "Row").ToList()
+                ' Row 1 the column headers, row 2 their full captions, then one row per entry shown.
+                Assert.Equal(2 + Rows(child).Rows.Count, sheetRows.Count)
+                Assert.Equal(CStr(Rows(child).Rows(0)(0)), CStr(sheetRows(2).Descendants(ss + "Data").First()))
+                Assert.Equal(CStr(Rows(child).Rows(24)(0)), CStr(sheetRows.Last().Descendants(ss + "Data").First()))
+            Finally
+                CloseMainWindow(main)
+                ExcelStandIn.Application.OutputFolder = Nothing
+                If Directory.Exists(folder) Then Directory.Delete(folder, True)
+            End Try
+        End Using
+    End Sub
+
 End Class

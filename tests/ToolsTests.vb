@@ -426,4 +426,50 @@ Public Class ToolsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub FormGeneratorListsTheProgramsForms()
+        ' The generator loads the framework's forms by file name from the folder the program is
+        ' started from; here the framework holds both namespaces, copied under both names.
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "toolstests", Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Dim framework As String = GetType(NORLANIA.General.Client.GUILayer.Windows.MessageDialog).Assembly.Location
+        For Each name As String In {"NORLANIA.General.Client.GUILayer.Windows.dll", "NORLANIA.MAP.Client.GUILayer.Windows.dll"}
+            IO.File.Copy(framework, Path.Combine(folder, name))
+        Next
+        Dim startFolder As String = Environment.CurrentDirectory
+        Dim valid As New List(Of String)
+        Dim invalid As New List(Of String)
+        Dim texts As New List(Of String)
+        Using watcher As New ModalFormWatcher(Function(f)
+                                                  If TypeOf f Is dlgFormBrowser Then
+                                                      Dim browser As dlgFormBrowser = DirectCast(f, dlgFormBrowser)
+                                                      ' The forms are listed while the status says "Loading".
+                                                      If browser.dgvValidForms.Rows.Count = 0 OrElse browser.stsCockpit.Items(0).Text <> "Ready" Then Return False
+                                                      valid.AddRange(browser.dgvValidForms.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(browser.colValidFormsAssemblyName.Index).Value)))
+                                                      invalid.AddRange(browser.dgvInvalidForms.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(browser.colInvalidFormsName.Index).Value)))
+                                                      f.Close()
+                                                      Return True
+                                                  End If
+                                                  Return CloseMessageDialog(f, texts)
+                                              End Function)
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                Environment.CurrentDirectory = folder
+                SetUserGroup(main, LicenseClass.UserGroups.NORLANIADevelopment)
+                Click(main.FormGeneratorToolStripMenuItem)
+                Assert.Empty(texts)
+                ' The program's own dialogs and the framework's forms are listed through the grid.
+                Assert.Contains(GetType(dlgSimple).FullName, valid)
+                Assert.Contains(GetType(NORLANIA.MAP.Client.GUILayer.Windows.CommandExecutionDialog).FullName, valid)
+                ' A form without a parameterless constructor is listed as invalid.
+                Dim noDefault As Type = GetType(dMAP110).Assembly.GetTypes().First(Function(t) t.IsSubclassOf(GetType(Form)) AndAlso Not t.IsAbstract AndAlso t.GetConstructor(Type.EmptyTypes) Is Nothing)
+                Assert.Contains(noDefault.Name, invalid)
+                Assert.DoesNotContain(noDefault.FullName, valid)
+            Finally
+                Environment.CurrentDirectory = startFolder
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
 End Class

@@ -86,4 +86,145 @@ Public Class TouTests
         End Using
     End Sub
 
+    ''' <summary>The calendar as TouDlg writes it (the TOU text of the command).</summary>
+    Private Shared Function CalendarText(ByVal aDialog As TouDlg) As String
+        Using sw As New IO.StringWriter()
+            Using xw As New Xml.XmlTextWriter(sw)
+                aDialog.writeTouData(xw)
+            End Using
+            Return sw.ToString()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub TheTouCalendarIsEditedInTouDlgWrittenAndReadBack()
+        Dim shown As New List(Of String)
+        Dim edit As Boolean = True
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim confirmation As CommandConfirmationDialog = TryCast(f, CommandConfirmationDialog)
+                If confirmation IsNot Nothing Then confirmation.OK_Button.PerformClick() : Return True
+                Dim dlg As TouDlg = TryCast(f, TouDlg)
+                If dlg Is Nothing Then Return False
+                If edit Then
+                    Dim data As NORLANIA.MAP.Common.TOUData = dlg.TouData
+                    data.DAY.Single(Function(r) r.ActivePassive = "ACTIVE" AndAlso r.Number = 0 AndAlso r.Valid_from.Hour = 6).Valid_from = New Date(2000, 1, 1, 7, 15, 0)
+                    data.SEASON.Where(Function(r) r.ActivePassive = "ACTIVE").OrderBy(Function(r) r.Begin).Last().Sun = 1
+                    data.SPECIAL_DAY(0).DayTable = 1
+                    f.DialogResult = DialogResult.OK
+                Else
+                    shown.Add(CalendarText(dlg))
+                    f.DialogResult = DialogResult.Cancel
+                End If
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                Assert.Contains("written", RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd))
+                edit = False
+                RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd)
+                Assert.Equal(1, shown.Count)
+                Assert.Contains("<DAY ID=""1""><TIME_SPAN FROM=""00:00"" SCRIPT=""1"" /><TIME_SPAN FROM=""07:15"" SCRIPT=""2"" />", shown(0))
+                Assert.Contains("<SPEC_DAY DATE=""FFFF0C19FFFFFFFFFF8000FF"" DAY_TABLE=""1"" />", shown(0))
+                Assert.Contains("SU=""1"" /></ACTIVE_WEEK_TABLE>", shown(0))
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>Answers a file dialog (a form under Mono) with a file name, once its folder listing had time to finish.</summary>
+    Private Shared Function AnswerFileDialog(ByVal aForm As Form, ByVal aFileName As String, ByVal aFirstSeen As Dictionary(Of Form, DateTime)) As Boolean
+        If Not aForm.GetType().FullName.Contains("CommonDialog") Then Return False
+        Dim nameBox As ComboBox = AllControls(aForm).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+        If nameBox Is Nothing Then Return False
+        If Not aFirstSeen.ContainsKey(aForm) Then aFirstSeen(aForm) = DateTime.Now
+        If (DateTime.Now - aFirstSeen(aForm)).TotalMilliseconds < 500 Then Return False
+        nameBox.Text = aFileName
+        AllControls(aForm).OfType(Of Button)().First(Function(b) b.Text <> "Cancel" AndAlso b.Text.Length > 0).PerformClick()
+        Return True
+    End Function
+
+    Private Shared Function AllControls(ByVal aParent As Control) As List(Of Control)
+        Dim result As New List(Of Control)
+        For Each c As Control In aParent.Controls
+            result.Add(c)
+            result.AddRange(AllControls(c))
+        Next
+        Return result
+    End Function
+
+    <Fact>
+    Public Sub TheCalendarSavedByTouDlgOpensAgainAsTouDocument()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "toutests_" & Guid.NewGuid().ToString("N") & ".xml")
+        Dim saved As String = Nothing
+        Dim firstSeen As New Dictionary(Of Form, DateTime)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim dlg As TouDlg = TryCast(f, TouDlg)
+                If dlg Is Nothing Then Return AnswerFileDialog(f, file, firstSeen)
+                dlg.TouData.DAY.First(Function(r) r.ActivePassive = "PASSIVE" AndAlso r.Valid_from.Hour = 7).Valid_from = New Date(2000, 1, 1, 8, 45, 0)
+                dlg.BeginInvoke(Sub()
+                                    dlg.cmdSave.PerformClick()
+                                    saved = CalendarText(dlg)
+                                    dlg.DialogResult = DialogResult.Cancel
+                                End Sub)
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd)
+                Assert.Contains("FROM=""08:45""", IO.File.ReadAllText(file))
+                main.OpenTOUToolStripMenuItem.PerformClick()
+                Application.DoEvents()
+                Dim opened As TouDlg = main.pnlCmdResult.Controls.OfType(Of TouDlg)().Single()
+                Assert.Equal(saved, CalendarText(opened))
+            Finally
+                CloseMainWindow(main)
+                IO.File.Delete(file)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ACalendarWithAnOverSizeDayTableIsRefusedAndTheCalendarStaysAsItWas()
+        Dim shown As New List(Of String)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim confirmation As CommandConfirmationDialog = TryCast(f, CommandConfirmationDialog)
+                If confirmation IsNot Nothing Then confirmation.OK_Button.PerformClick() : Return True
+                Dim dlg As TouDlg = TryCast(f, TouDlg)
+                If dlg Is Nothing Then Return False
+                shown.Add(CalendarText(dlg))
+                If shown.Count = 1 Then
+                    ' Day table 1 has 3 switching times; the meter takes at most 10.
+                    For minute As Integer = 1 To 8
+                        Dim row As NORLANIA.MAP.Common.TOUData.DAYRow = dlg.TouData.DAY.NewDAYRow()
+                        row.ActivePassive = "ACTIVE"
+                        row.Number = 0
+                        row.Valid_from = New Date(2000, 1, 1, 12, minute * 5, 0)
+                        dlg.TouData.DAY.AddDAYRow(row)
+                    Next
+                    f.DialogResult = DialogResult.OK
+                Else
+                    f.DialogResult = DialogResult.Cancel
+                End If
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                Assert.Contains("11 switching times, at most 10", RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd))
+                RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd)
+                Assert.Equal(2, shown.Count)
+                ' The calendar read back, through the TOU text and TouDlg, is the one first shown.
+                Assert.Equal(shown(0), shown(1))
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
 End Class

@@ -29,6 +29,7 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
 
         Private m_OpenEnabled As Boolean = False
         Private m_ShowArrayItemFieldIndexColumn As Boolean = True
+        Private m_SaveAsEnabled As Boolean = True
 
         Public Sub New()
             MyBase.New()
@@ -130,6 +131,30 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             End Set
         End Property
 
+        ''' <summary>Whether the context menu offers Save as.</summary>
+        Public Property SaveAsEnabled As Boolean
+            Get
+                Return m_SaveAsEnabled
+            End Get
+            Set(value As Boolean)
+                m_SaveAsEnabled = value
+                UpdateMenuState()
+            End Set
+        End Property
+
+        ''' <summary>Whether the row headers show the row number (row index + GridRowIndexOffset).</summary>
+        Public Property ShowGridRowIndex As Boolean
+            Get
+                Return gvArray.RowHeadersVisible
+            End Get
+            Set(value As Boolean)
+                gvArray.RowHeadersVisible = value
+            End Set
+        End Property
+
+        ''' <summary>Added to a row's index for the number its row header shows.</summary>
+        Public Property GridRowIndexOffset As Integer = 0
+
         ''' <summary>Whether cells and column headers show the model's tool tips.</summary>
         Public Property UseGridViewToolTip As Boolean
             Get
@@ -198,6 +223,15 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             End If
         End Sub
 
+        Private Sub gvArray_RowPostPaint(sender As Object, e As DataGridViewRowPostPaintEventArgs) Handles gvArray.RowPostPaint
+            If gvArray.RowHeadersVisible Then
+                Dim lText As String = (e.RowIndex + GridRowIndexOffset).ToString(System.Globalization.CultureInfo.CurrentCulture)
+                If Not String.Equals(CStr(gvArray.Rows(e.RowIndex).HeaderCell.Value), lText, StringComparison.Ordinal) Then
+                    gvArray.Rows(e.RowIndex).HeaderCell.Value = lText
+                End If
+            End If
+        End Sub
+
         Private Sub gvArray_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles gvArray.CellFormatting
             If e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Return
             Dim lIsNull As Boolean = IsNothing(e.Value) OrElse IsDBNull(e.Value)
@@ -241,6 +275,7 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
 
         Private Sub UpdateMenuState()
             tsmiOpen.Visible = m_OpenEnabled
+            tsmiSaveAs.Visible = m_SaveAsEnabled
             tsmiOpenWithExcel.Visible = Not IsNothing(m_Model) AndAlso m_Model.ExportToExcelEnabled
         End Sub
 

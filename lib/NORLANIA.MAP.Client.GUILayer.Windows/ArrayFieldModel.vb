@@ -541,10 +541,8 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             Return Not String.IsNullOrEmpty(GridColumnFieldUnit(aDataColumnIndex))
         End Function
 
-        ''' <summary>Writes the grid to a new workbook: captions, units where required, then the rows.</summary>
+        ''' <summary>Writes the grid to a new workbook (sheet named after the grid table) through ExportExcelData.</summary>
         Public Overridable Sub OpenWithExcel(ByVal aOwner As IWin32Window, Optional ByVal aDefaultWorkbookName As String = Nothing)
-            Dim lColumns As DataColumnCollection = m_GridData.Items.Columns
-            Dim lRows As DataRowCollection = m_GridData.Items.Rows
             Using lExcel As IExcelProxy = New ExcelProxyClass()
                 lExcel.Visible = False
                 lExcel.NewWorkbook(If(String.IsNullOrEmpty(aDefaultWorkbookName), GridTableTitle, aDefaultWorkbookName))
@@ -552,24 +550,36 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
                 If Not String.IsNullOrEmpty(GridTableTitle) Then
                     lExcel.ChangeActiveWorksheetName(GridTableTitle)
                 End If
-                Dim lHasSecondRow As Boolean = False
-                For lColumn As Integer = 1 To lColumns.Count - 1
-                    lExcel.ActiveWorksheetCell(1, lColumn) = lColumns(lColumn).Caption
-                    If IsExcelSecondCellValueRequired(lColumn) Then
-                        lExcel.ActiveWorksheetCell(2, lColumn) = GridColumnFieldUnit(lColumn)
-                        lHasSecondRow = True
-                    End If
-                Next
-                Dim lFirstRow As Integer = If(lHasSecondRow, 3, 2)
-                For lRow As Integer = 0 To lRows.Count - 1
-                    For lColumn As Integer = 1 To lColumns.Count - 1
-                        lExcel.ActiveWorksheetCell(lFirstRow + lRow, lColumn) = lRows(lRow)(lColumn)
-                    Next
-                Next
-                lExcel.AutofitAllActiveColumns()
+                ExportExcelData(aOwner, lExcel, 0)
                 lExcel.Visible = True
             End Using
         End Sub
+
+        ''' <summary>
+        ''' Writes the grid into the active sheet from row 1 + rowOffset: captions, units where
+        ''' required, then the rows (column 0, the entry number, left out). Returns the last
+        ''' sheet row written.
+        ''' </summary>
+        Public Overridable Function ExportExcelData(ByVal aOwner As IWin32Window, ByVal aExcelApplication As IExcelProxy, ByVal rowOffset As Integer) As Integer
+            Dim lColumns As DataColumnCollection = m_GridData.Items.Columns
+            Dim lRows As DataRowCollection = m_GridData.Items.Rows
+            Dim lHasSecondRow As Boolean = False
+            For lColumn As Integer = 1 To lColumns.Count - 1
+                aExcelApplication.ActiveWorksheetCell(1 + rowOffset, lColumn) = lColumns(lColumn).Caption
+                If IsExcelSecondCellValueRequired(lColumn) Then
+                    aExcelApplication.ActiveWorksheetCell(2 + rowOffset, lColumn) = GridColumnFieldUnit(lColumn)
+                    lHasSecondRow = True
+                End If
+            Next
+            Dim lFirstRow As Integer = rowOffset + If(lHasSecondRow, 3, 2)
+            For lRow As Integer = 0 To lRows.Count - 1
+                For lColumn As Integer = 1 To lColumns.Count - 1
+                    aExcelApplication.ActiveWorksheetCell(lFirstRow + lRow, lColumn) = lRows(lRow)(lColumn)
+                Next
+            Next
+            aExcelApplication.AutofitAllActiveColumns()
+            Return lFirstRow + lRows.Count - 1
+        End Function
 
 #End Region
 

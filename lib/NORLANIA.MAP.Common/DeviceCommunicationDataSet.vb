@@ -21,14 +21,21 @@ Namespace NORLANIA.MAP.Common
         Implements IMAPDataSet
 
 #Region " Enums "
-        ''' <summary>Session protocol of a channel or command.</summary>
+        ''' <summary>
+        ''' Session protocol of a channel or command. DlmsProtocol and IecProtocol, the names the
+        ''' command tree editor uses, are the same protocols as DLMS and IEC: the tree stores one
+        ''' Protocol column that the tree control hands to ExecuteCommand (compared by name with
+        ''' "DLMS"/"IEC") and the editor compares by ToString. Each alias is declared before its
+        ''' name so that ToString of the value gives "DLMS"/"IEC" (the runtime's name look-up
+        ''' finds the later of two equal values here).
+        ''' </summary>
         Public Enum SessionProtocolNames
             None = 0
+            DlmsProtocol = 1
             DLMS = 1
+            IecProtocol = 2
             IEC = 2
             Aarq = 3
-            DlmsProtocol = 4
-            IecProtocol = 5
         End Enum
 
         ''' <summary>Predefined client SAPs (access levels) of DLMS devices.</summary>

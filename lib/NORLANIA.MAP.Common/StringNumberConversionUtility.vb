@@ -55,22 +55,27 @@ Namespace NORLANIA.MAP.Common
                 .PadLeft(16, "0"c).Substring(16 - Math.Min(16, lDigits)).PadLeft(lDigits, "0"c)
         End Function
 
-        ''' <summary>The number in bytes <paramref name="aByteIndex"/> (1-based) .. +count-1 of a hex string.</summary>
+        ''' <summary>
+        ''' The number in bytes <paramref name="aByteIndex"/> .. +count-1 of a hex string; bytes
+        ''' count from 0 at the left (the event filter's byte (event - 1) \ 8 is its first byte
+        ''' for events 1..8).
+        ''' </summary>
         Public Shared Function GetIntFromHEXString(ByVal aHex As String, ByVal aByteIndex As Integer, ByVal aByteCount As Integer) As Integer
             If String.IsNullOrEmpty(aHex) Then Return 0
-            Dim lStart As Integer = (aByteIndex - 1) * 2
+            Dim lStart As Integer = aByteIndex * 2
             If lStart < 0 OrElse lStart >= aHex.Length Then Return 0
             Dim lLength As Integer = Math.Min(aByteCount * 2, aHex.Length - lStart)
             Return CInt(Hex2ULong(aHex.Substring(lStart, lLength)) And &H7FFFFFFFUL)
         End Function
 
         ''' <summary>
-        ''' Writes <paramref name="aValue"/> into bytes <paramref name="aByteIndex"/> (1-based)
-        ''' .. +count-1 of the hex string (which is extended with "00" where too short); returns it.
+        ''' Writes <paramref name="aValue"/> into bytes <paramref name="aByteIndex"/> .. +count-1
+        ''' (counted from 0, as GetIntFromHEXString) of the hex string (which is extended with "00"
+        ''' where too short); returns it.
         ''' </summary>
         Public Shared Function SetIntInHEXString(ByRef aHex As String, ByVal aValue As Integer, ByVal aByteIndex As Integer, ByVal aByteCount As Integer) As String
             Dim lHex As String = If(aHex, String.Empty)
-            Dim lStart As Integer = (aByteIndex - 1) * 2
+            Dim lStart As Integer = aByteIndex * 2
             Dim lEnd As Integer = lStart + aByteCount * 2
             If lHex.Length < lEnd Then lHex = lHex.PadRight(lEnd, "0"c)
             lHex = lHex.Substring(0, lStart) & Int2Hex(aValue, aByteCount) & lHex.Substring(lEnd)

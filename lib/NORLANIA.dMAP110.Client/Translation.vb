@@ -293,10 +293,12 @@ Namespace NORLANIA.dMAP110.Client
                     lKeys.Add(CStr(lKey))
                 Next
             End If
-            Dim lList As New List(Of KeyValueItem)
+            ' The list is a Collection keyed by Key, as the dialogs that take an item out of a
+            ' filled combo box (DataSource, Remove(key)) expect.
+            Dim lList As New Collection()
             For Each lItem As KeyValueItem In aItems
-                If IsNothing(lKeys) OrElse lKeys.Contains(lItem.Key) Then
-                    lList.Add(lItem)
+                If (IsNothing(lKeys) OrElse lKeys.Contains(lItem.Key)) AndAlso Not lList.Contains(lItem.Key) Then
+                    lList.Add(lItem, lItem.Key)
                 End If
             Next
             aComboBox.DataSource = Nothing

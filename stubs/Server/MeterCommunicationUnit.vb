@@ -1,9 +1,88 @@
-' Stand-in for the business layer's communication-unit commands (part of the meter simulation, see README): the GSM cell scan and the SMS test of the unit's modem, answered from the simulated meter's state. The unit's settings go the generic key/value way (MeterSimulation.xml).
+' Stand-in for the business layer's communication-unit commands (part of the meter simulation, see README): the unit's settings (key/value state seeded from MeterSimulation.xml), the GSM cell scan and the SMS test of the unit's modem, answered from the simulated meter's state.
 Imports System.Globalization
 Imports System.Text.RegularExpressions
 Imports System.Xml
+Imports NORLANIA.dMAP110.Common
 
 Namespace NORLANIA.dMAP110.Server
+
+    ''' <summary>
+    ''' The settings of the communication unit (the settings dialogs' commands): a read answers
+    ''' every value the unit holds for the command as key/value list; a write stores the values it
+    ''' sends after checking all of them (a refused value stores nothing). The unit keeps strings
+    ''' (init strings, APN, user names ...) that may be empty, numbers, switches (True/False) and
+    ''' IP addresses; a value must keep the kind of the value it replaces.
+    ''' </summary>
+    Public Class MeterCommunicationUnitSettingsHandler
+        Implements IMeterCommandHandler
+
+        ''' <summary>The commands this handler answers.</summary>
+        Private Shared ReadOnly s_Commands As New HashSet(Of String)(StringComparer.Ordinal) From {
+            "CUSettingsModem", "CUSettingsADP", "CUSettingsGeneral", "CUSettingsTcpIp", "CUInitStrings",
+            "ADxGSettingsGeneral", "ADxGSettingsGSMModem", "ADxGSettingsGPRSModem"}
+
+        Private Shared ReadOnly s_IpAddress As New Regex("^(25[0-5]|2[0-4][0-9]|1[0-9][0-9]|[1-9]?[0-9])(\.(25[0-5]|2[0-4][0-9]|1[0-9][0-9]|[1-9]?[0-9])){3}$")
+        Private Shared ReadOnly s_Integer As New Regex("^-?[0-9]+$")
+
+        Public Function CanHandle(ByVal aCommandName As String) As Boolean Implements IMeterCommandHandler.CanHandle
+            Return s_Commands.Contains(aCommandName)
+        End Function
+
+        Public Sub Execute(ByVal aMeter As SimulatedMeter, ByVal aCommandType As String, ByVal aCmdHeader As CmdDataSet, ByRef aCmdData As DataSet) Implements IMeterCommandHandler.Execute
+            Dim lCommandName As String = aCmdHeader.Command.CommandName
+            If Not aMeter.KnowsCommand(lCommandName) Then
+                aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", lCommandName, BlController.READ_ERROR_UNKNOWN))
+                Return
+            End If
+            Dim lType As String = If(aCommandType, "").ToUpperInvariant()
+            If lType.Contains("WRITE") OrElse lType.Contains("SET") OrElse lType.Contains("EXECUTE") Then
+                Dim lRefusal As String = Write(aMeter, lCommandName, TryCast(aCmdData, CmdKeyValueDataSet))
+                If lRefusal IsNot Nothing Then
+                    aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device refused the value ({0}).", lRefusal))
+                End If
+            Else
+                Dim lData As New CmdKeyValueDataSet
+                For Each lValue As KeyValuePair(Of String, String) In aMeter.GetValues(lCommandName)
+                    lData.KeyValueList.AddKeyValueListRow(lValue.Key, If(lValue.Value, ""))
+                Next
+                lData.AcceptChanges()
+                aCmdData = lData
+            End If
+        End Sub
+
+        Private Shared Function Write(ByVal aMeter As SimulatedMeter, ByVal aCommandName As String, ByVal aData As CmdKeyValueDataSet) As String
+            If aData Is Nothing Then Return "no settings sent"
+            Dim lValues As New List(Of KeyValuePair(Of String, String))
+            For Each lRow As CmdKeyValueDataSet.KeyValueListRow In aData.KeyValueList
+                If lRow.RowState = DataRowState.Deleted Then Continue For
+                lValues.Add(New KeyValuePair(Of String, String)(lRow.Key, If(lRow.IsValueNull(), "", lRow.Value)))
+            Next
+            For Each lValue As KeyValuePair(Of String, String) In lValues
+                Dim lRefusal As String = CheckValue(lValue.Key, lValue.Value, aMeter.GetValue(aCommandName, lValue.Key))
+                If lRefusal IsNot Nothing Then Return lRefusal
+            Next
+            For Each lValue As KeyValuePair(Of String, String) In lValues
+                aMeter.SetValue(aCommandName, lValue.Key, lValue.Value)
+            Next
+            Return Nothing
+        End Function
+
+        ''' <summary>Why the unit refuses aValue for aKey (aCurrent: the value it holds), or Nothing.</summary>
+        Public Shared Function CheckValue(ByVal aKey As String, ByVal aValue As String, ByVal aCurrent As String) As String
+            Dim lCurrent As String = If(aCurrent, "")
+            ' The unit's character set has no control characters and no '%'.
+            If aValue.Any(Function(c) Char.IsControl(c) OrElse c = "%"c) Then Return aKey & ": character not allowed"
+            If s_IpAddress.IsMatch(lCurrent) Then
+                If Not s_IpAddress.IsMatch(aValue) Then Return aKey & ": no IP address"
+            ElseIf lCurrent = Boolean.TrueString OrElse lCurrent = Boolean.FalseString Then
+                If aValue <> Boolean.TrueString AndAlso aValue <> Boolean.FalseString Then Return aKey & ": True or False is required"
+            ElseIf s_Integer.IsMatch(lCurrent) Then
+                If Not s_Integer.IsMatch(aValue) Then Return aKey & ": a number is required"
+            End If
+            Return Nothing
+        End Function
+
+    End Class
 
     ''' <summary>
     ''' GSM installation (CU_GSMInstallation): every request is one scan of the cells the modem

@@ -193,7 +193,10 @@ Namespace NORLANIA.dMAP110.Server
                 lNew("SpecialDay." & Text(lRow, "Index")) = Text(lRow, "SpecialDate") & ";" & Text(lRow, "DayTableNumber")
             Next
             For Each lPair As KeyValuePair(Of String, String) In aMeter.GetValues(COMMAND_NAME)
-                If Not lPair.Key.StartsWith(PARAMETER_PREFIX, StringComparison.Ordinal) AndAlso Not lNew.ContainsKey(lPair.Key) Then
+                ' The emergency script is not part of the data set (only the XML calendar of
+                ' "TimeOfUse" carries it), so a data set write keeps it.
+                If Not lPair.Key.StartsWith(PARAMETER_PREFIX, StringComparison.Ordinal) AndAlso Not lNew.ContainsKey(lPair.Key) AndAlso
+                    lPair.Key <> MeterTimeOfUseXmlHandler.EMERGENCY_SCRIPT_KEY Then
                     aMeter.SetValue(COMMAND_NAME, lPair.Key, String.Empty)
                 End If
             Next

@@ -13,6 +13,13 @@ Public NotInheritable Class ModalFormWatcher
     Private ReadOnly m_Answer As Func(Of Form, Boolean)
     Private ReadOnly m_Handled As New HashSet(Of Form)
     Private ReadOnly m_Ignored As New HashSet(Of Form)
+    Private ReadOnly m_FirstSeen As New Dictionary(Of Form, Date)
+
+    ''' <summary>A modal form nobody answers within this time is cancelled, so that a broken job fails its test instead of hanging the run.</summary>
+    Public Shared ReadOnly UnansweredTimeout As TimeSpan = TimeSpan.FromSeconds(30)
+
+    ''' <summary>Type names of the modal forms that were cancelled because nobody answered them.</summary>
+    Public ReadOnly Property Unanswered As New List(Of String)
 
     ''' <summary>Texts of the message boxes answered so far.</summary>
     Public ReadOnly Property Messages As New List(Of String)
@@ -50,10 +57,15 @@ Public NotInheritable Class ModalFormWatcher
                 m_Handled.Add(f)
                 Messages.Add(text)
                 If m_Answer Is Nothing OrElse Not m_Answer(f) Then f.DialogResult = DialogResult.OK
-            ElseIf f.Modal AndAlso m_Answer IsNot Nothing Then
-                If m_Answer(f) Then
+            ElseIf f.Modal AndAlso m_Answer IsNot Nothing AndAlso m_Answer(f) Then
+                m_Handled.Add(f)
+                FormsSeen.Add(f.GetType().Name)
+            ElseIf f.Modal Then
+                If Not m_FirstSeen.ContainsKey(f) Then m_FirstSeen(f) = Date.Now
+                If Date.Now - m_FirstSeen(f) > UnansweredTimeout Then
                     m_Handled.Add(f)
-                    FormsSeen.Add(f.GetType().Name)
+                    Unanswered.Add(f.GetType().Name)
+                    f.DialogResult = DialogResult.Cancel
                 End If
             End If
         Next

@@ -2183,5 +2183,107 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property Billing_Data_Profile_capture_period() As String
+            Get
+                Return ResourceManager.GetString("Billing_Data_Profile_capture_period", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Communication_Profile_capture_period() As String
+            Get
+                Return ResourceManager.GetString("Communication_Profile_capture_period", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Integration_period_For_Average_Demand() As String
+            Get
+                Return ResourceManager.GetString("Integration_period_For_Average_Demand", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Integration_period_Numbers() As String
+            Get
+                Return ResourceManager.GetString("Integration_period_Numbers", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Load_Profile_1_capture_period() As String
+            Get
+                Return ResourceManager.GetString("Load_Profile_1_capture_period", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Load_Profile_2_capture_period() As String
+            Get
+                Return ResourceManager.GetString("Load_Profile_2_capture_period", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property MBus_Profile_1_capture_period() As String
+            Get
+                Return ResourceManager.GetString("MBus_Profile_1_capture_period", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property MBus_Profile_2_capture_period() As String
+            Get
+                Return ResourceManager.GetString("MBus_Profile_2_capture_period", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property MBus_Profile_3_capture_period() As String
+            Get
+                Return ResourceManager.GetString("MBus_Profile_3_capture_period", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property MBus_Profile_4_capture_period() As String
+            Get
+                Return ResourceManager.GetString("MBus_Profile_4_capture_period", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property MBus_Profile_5_capture_period() As String
+            Get
+                Return ResourceManager.GetString("MBus_Profile_5_capture_period", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property MBus_Profile_6_capture_period() As String
+            Get
+                Return ResourceManager.GetString("MBus_Profile_6_capture_period", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property MBus_Profile_7_capture_period() As String
+            Get
+                Return ResourceManager.GetString("MBus_Profile_7_capture_period", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property MBus_Profile_8_capture_period() As String
+            Get
+                Return ResourceManager.GetString("MBus_Profile_8_capture_period", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Power_Quality_Profile_capture_period() As String
+            Get
+                Return ResourceManager.GetString("Power_Quality_Profile_capture_period", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property QoS_Profile_capture_period() As String
+            Get
+                Return ResourceManager.GetString("QoS_Profile_capture_period", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property UnitString_s() As String
+            Get
+                Return ResourceManager.GetString("UnitString_s", resourceCulture)
+            End Get
+        End Property
+
     End Module
 End Namespace
