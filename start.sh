@@ -7,4 +7,6 @@ exe=src/bin/Debug/NORLANIAdMAP110ClientForms.exe
 if [ ! -f "$exe" ] || [ -n "$(find src lib stubs -newer "$exe" -type f -not -path '*/obj/*' -not -path '*/bin/*' -print -quit)" ]; then
   dotnet build src/NORLANIAdMAP110ClientForms.vbproj -nologo -v q
 fi
+cd "$(dirname "$exe")"
+exe=$(basename "$exe")
 if [ -z "${DISPLAY:-}" ]; then exec xvfb-run -a mono "$exe" "$@"; else exec mono "$exe" "$@"; fi

@@ -30,7 +30,9 @@ Public Class ClockTests
                 Assert.Equal("2024-07-01", shown.txtDate.Text)
                 Assert.StartsWith("10:0", shown.txtTime.Text)
                 ' The clock runs on, with the daylight-saving bit of the status set in July.
-                Assert.Contains("2024-07-01 10:0", RunCommand(main, "ReadTimeDate", GuiCmdBase.CommandTypes.ReadCmd))
+                Dim logged As String = RunCommand(main, "ReadTimeDate", GuiCmdBase.CommandTypes.ReadCmd)
+                Assert.Contains("2024-07-01 10:0", logged)
+                Assert.Contains("Daylight saving", logged)
             Finally
                 CloseMainWindow(main)
             End Try
