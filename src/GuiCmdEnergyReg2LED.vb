@@ -11,7 +11,7 @@ Public Class GuiCmdEnergyReg2LED
     Inherits GuiCmdBaseReadWrite
     Private m_dsData As DataSet = Nothing
     Private m_sErrorText As String = ""
-    Public Sub New(ByRef aMainFrame As dMAP110, ByVal aCommandName As String, ByVal aCommandType As Client.GuiCmdBase.CommandTypes)
+    Public Sub New(ByRef aMainFrame As dMAP110, ByVal aCommandName As String, ByVal aCommandType As GuiCmdBase.CommandTypes)
         MyBase.New(aMainFrame, aCommandName, aCommandType)
         m_dsData = New DataSet("Data")
     End Sub

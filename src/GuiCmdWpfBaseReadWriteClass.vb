@@ -14,7 +14,7 @@ Public MustInherit Class GuiCmdWpfBaseReadWriteClass
 	Protected MustOverride Function InitFeature(ByVal AFeatureTitle As String) As Boolean
 
 	'===================================================================================================
-	Public Sub New(ByRef aMainFrame As dMAP110, ByVal aCommandName As String, ByVal aCommandType As Client.GuiCmdBase.CommandTypes)
+	Public Sub New(ByRef aMainFrame As dMAP110, ByVal aCommandName As String, ByVal aCommandType As GuiCmdBase.CommandTypes)
 		MyBase.New(aMainFrame, aCommandName, aCommandType)
 
 	End Sub
@@ -61,7 +61,7 @@ Public MustInherit Class GuiCmdWpfBaseReadWriteClass
 		' After a failed read, no feature is loaded and no dialog is shown.
 		If 0 = Me.CommandErrorMessage.Length Then
 			'set firmware device setting and firmware description here
-			Me.WpfDeviceInformation = New NORLANIA.dMAP110.Common.WpfDeviceInfo(DeviceInfos.DlmsDeviceId, DeviceInfos.ConfigId, DeviceInfos.Firmware, DeviceInfos.SoftwareConfigId, DeviceInfos.TransmittingContacts, CmdData)
+			Me.WpfDeviceInformation = New NORLANIA.dMAP110.Common.WpfDeviceInfo(DeviceInfos.DlmsDeviceId, DeviceInfos.ModelId, DeviceInfos.Firmware, DeviceInfos.ConfigId, DeviceInfos.SoftwareConfigId, DeviceInfos.TransmittingContacts, CType(CmdData, NORLANIA.MAP.Common.DeviceDescriptionDataSet))
 
 			If Me.InitFeature(strFeatureTitle) Then
 				Me.Feature.LoadFeatureControl()
@@ -183,7 +183,7 @@ Public MustInherit Class GuiCmdWpfBaseReadWriteClass
 		' then we find and remove the corresponding string
 		If aRemoveCommandLabel Then
 
-			strLabel = Client.GuiCmdBase.GetCommandTypeLabel(CommandType)
+			strLabel = GuiCmdBase.GetCommandTypeLabel(CommandType)
 
 			If False = String.IsNullOrEmpty(strLabel) Then
 				If strText.StartsWith(strLabel) Then

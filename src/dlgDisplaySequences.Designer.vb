@@ -354,7 +354,6 @@ Partial Class dlgDisplaySequences
         '
         Me.CmdDataBindingSource.DataMember = "DisplaySequencesInMeter"
         Me.CmdDataBindingSource.DataSource = Me.CmdData
-        Me.CmdDataBindingSource.Sort = "ZeroBasedListPosition ASC"
         '
         'TableLayoutPanel1
         '
@@ -437,6 +436,7 @@ Partial Class dlgDisplaySequences
         CType(Me.CmdData, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.ObjectListDataGridView, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.CmdDataBindingSource, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.CmdDataBindingSource.Sort = "ZeroBasedListPosition ASC"
         Me.TableLayoutPanel1.ResumeLayout(False)
         CType(Me.erpAutoScrollNbr, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)

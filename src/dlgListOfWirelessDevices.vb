@@ -59,7 +59,7 @@ Public Class dlgListOfWirelessDevices
 
 #Region "Private Properties"
 
-    Private ReadOnly Property GuiCmdType() As NORLANIA.dMAP110.Common.GuiCmdBase.CommandTypes
+    Private ReadOnly Property GuiCmdType() As GuiCmdBase.CommandTypes
         Get
             Return GuiCmdBase.CCommandTypes(Me.GuiCmdHeader.Command.CommandTypeValue)
         End Get

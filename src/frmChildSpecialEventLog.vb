@@ -313,7 +313,6 @@ Public Class frmChildSpecialEventLog
         Next
 
         ' prüfen ob es sich um ein Event log standard handelt, welchen?  dann können wir die caption richtig setzen
-        ProcessFirstEventHeaderRow(aEventHeader, aEventHeaderData)
         ' die zweite, dritte Zeile füllen wir mit leeren Einträgen
 
         For iLine = 1 To 2
@@ -326,6 +325,8 @@ Public Class frmChildSpecialEventLog
         For i As Integer = 0 To 2
             LocalEventHeader.Rows.Add(rows(i))
         Next
+        ' The captions go into the first row, so it is filled once the rows are in the table.
+        ProcessFirstEventHeaderRow(aEventHeader, aEventHeaderData)
 
 
         If aEventHeaderData.Tables.Count > 0 Then

@@ -241,6 +241,59 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
+    Public Sub DisplaySequenceChangedListAndTimeoutAreReadBackAndARefusedChangeKeepsTheList()
+        Dim shown As String = Nothing
+        Dim errorText As String = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgDisplaySequences)(
+            Sub(d)
+                shown = d.ObjectListDataGridView.Rows.Count & "|" & d.RemainingNrOfEntriesTextBox.Text & "|" & d.TimeoutPeriodTextBox.Text.Trim() & "|" & CStr(d.ObjectListDataGridView.Rows(1).Cells("OBIS").Value)
+                d.ObjectSourceDataGridView.CurrentCell = d.ObjectSourceDataGridView.Rows(0).Cells(0)
+                d.AddButton.PerformClick()
+                d.TimeoutPeriodTextBox.Text = "30"
+                d.ValidateChildren()
+                d.OK_Button.PerformClick()
+            End Sub,
+            Sub(d)
+                ' A timeout above the meter's maximum is refused; the list changed with it stays unwritten.
+                d.ObjectListDataGridView.CurrentCell = d.ObjectListDataGridView.Rows(0).Cells(0)
+                d.RemoveButton.PerformClick()
+                d.TimeoutPeriodTextBox.Text = "400"
+                d.ValidateChildren()
+                errorText = d.erpAutoScrollNbr.GetError(d.TimeoutPeriodTextBox)
+                d.Cancel_Button.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        Assert.Contains("Display sequence written.", RunCommand(main, "DisplaySequences", GuiCmdBase.CommandTypes.WriteCmd))
+                                        RunCommand(main, "DisplaySequences", GuiCmdBase.CommandTypes.WriteCmd)
+                                        RunCommand(main, "DisplaySequences", GuiCmdBase.CommandTypes.ReadCmd)
+                                        Dim result As dlgDisplaySequences = DirectCast(ResultWindow(main), dlgDisplaySequences)
+                                        Assert.Equal({"0-0:1.0.0*255", "1-0:1.8.0*255", "1-0:2.8.0*255", "1-0:3.8.0*255"},
+                                                     (From r As DataGridViewRow In result.ObjectListDataGridView.Rows Select CStr(r.Cells("OBIS").Value)).ToArray())
+                                        Assert.Equal("30", result.TimeoutPeriodTextBox.Text.Trim())
+                                    End Sub)
+        End Using
+        Assert.Equal("3|2|10|1-0:1.8.0*255", shown)
+        Assert.Equal(MessageCenter.GetMessage("IDS_RULE_MaxValue") & " 300", errorText)
+    End Sub
+
+    <Fact>
+    Public Sub EnergyRegisterOfTheSecondLedIsChosenFromTheMetersRegistersWithoutSummations()
+        Dim offered As String() = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgEnergyReg2LED)(
+            Sub(d)
+                offered = d.cboEnergyRegisterChoice.Items.Cast(Of String)().ToArray()
+                d.cboEnergyRegisterChoice.SelectedIndex = 4
+                d.OK_Button.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        Assert.Contains("Energy register of the 2nd LED written.", RunCommand(main, "EnergyReg2LED", GuiCmdBase.CommandTypes.WriteCmd))
+                                        Assert.Equal("3", CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter.GetValue("EnergyReg2LED", "MyValue"))
+                                    End Sub)
+        End Using
+        Assert.Equal({"Energy A (|+A|+|-A|)  [0]", "Energy R (|+R|+|-R|)  [130]", "Energy +A [1]", "Energy -A [2]", "Energy +R [3]", "Energy -R [4]"}, offered)
+    End Sub
+
+    <Fact>
     Public Sub HexByteHelpersCountBytesFromZeroAtTheLeft()
         ' The event filter reads byte (event - 1) \ 8; the AsaAsw string keeps the capture trigger in
         ' byte 1 and the interval length in minutes in byte 2, written back in the same counting.

@@ -275,4 +275,29 @@ Public Class ProfileTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheSpecialEventLogShowsItsSummaryHeaderAndEventRows()
+        Using watcher As New ModalFormWatcher(Function(f) False)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "SpecialEventLog", GuiCmdBase.CommandTypes.ReadCmd)
+                Dim child As frmChildSpecialEventLog = Assert.IsType(Of frmChildSpecialEventLog)(ResultWindow(main))
+                ' Thirty power failures, numbered from the oldest; the duration column is shown as hh:mm:ss.
+                Dim events As DataTable = CType(child.DataGrid1.DataSource, DataTable)
+                Assert.Equal(30, events.Rows.Count)
+                Assert.Equal("1", CStr(events.Rows(0)(0)))
+                Assert.Matches("^\d\d:\d\d:\d\d$", CStr(events.Rows(29)(3)))
+                Dim occurred As Date = Date.ParseExact(CStr(events.Rows(29)(1)), "yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
+                Dim restored As Date = Date.ParseExact(CStr(events.Rows(29)(2)), "yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
+                Assert.Equal(restored - occurred, TimeSpan.Parse(CStr(events.Rows(29)(3)), CultureInfo.InvariantCulture))
+                ' The summary: number of events and their total duration.
+                Dim summary As DataRow = CType(child.DataGrid2.DataSource, DataTable).Rows(0)
+                Assert.Equal("30", CStr(summary(2)))
+                Assert.Contains(":", CStr(summary(3)))
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
 End Class

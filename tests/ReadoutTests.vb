@@ -223,4 +223,18 @@ Public Class ReadoutTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub IdisFunctionControlReadShowsEachFunctionEnabledOrDisabled()
+        Using watcher As New ModalFormWatcher()
+            WithMainWindow(watcher, Sub(main)
+                                        ' Only the exact text "True" counts as enabled; headers are padded to the longest.
+                                        Meter(main).SetValue("ReadIDISFunctionControl", "LPCAP_1", "true")
+                                        Dim logged As String = RunCommand(main, "ReadIDISFunctionControl", GuiCmdBase.CommandTypes.ReadCmd)
+                                        Assert.Contains("Function control read." & vbTab & "Load Profile 1      " & vbTab & "Disabled", logged)
+                                        Assert.Contains("Load Profile 2      " & vbTab & "Disabled", logged)
+                                        Assert.Contains("2 Way Communication " & vbTab & "Enabled", logged)
+                                    End Sub)
+        End Using
+    End Sub
+
 End Class

@@ -472,4 +472,28 @@ Public Class ToolsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SpreadsheetExportOfAResultWithoutTemplateShowsTemplateNotFoundAndWritesNoWorkbook()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "toolstests_excel_" & Guid.NewGuid().ToString("N"))
+        ExcelStandIn.Application.OutputFolder = folder
+        Using watcher As New ModalFormWatcher()
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                ' The generic readout names no ExcelTemplate in Commands.xml.
+                main.ExecuteCommand("IECReadout", Iec(), GuiCmdBase.CommandTypes.ReadCmd)
+                ResultWindow(Of frmChild)(main)
+                watcher.Messages.Clear()
+                Assert.True(main.cmdOpenResultWithExcel.Enabled)
+                Click(main.cmdOpenResultWithExcel)
+                Assert.Contains(MessageCenter.GetMessage("IDS_EXCEL_TEMPLATE_NOT_FOUND"), watcher.Messages)
+                Assert.False(Directory.Exists(folder) AndAlso Directory.GetFiles(folder).Length > 0)
+            Finally
+                CloseMainWindow(main)
+                ExcelStandIn.Application.OutputFolder = Nothing
+                If Directory.Exists(folder) Then Directory.Delete(folder, True)
+            End Try
+        End Using
+    End Sub
+
 End Class

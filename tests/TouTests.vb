@@ -227,4 +227,133 @@ Public Class TouTests
         End Using
     End Sub
 
+    ''' <summary>The price grid of the current tariff (rates by blocks, in currency units).</summary>
+    Private Shared Function CurrentPrices(ByVal aDialog As dlgTariffTableDS) As DataTable
+        Return CType(CType(aDialog.dgvCurrentPriceInfo.DataSource, BindingSource).DataSource, DataTable)
+    End Function
+
+    <Fact>
+    Public Sub APriceEditedInTheTariffDialogIsWrittenAndReadBack()
+        Dim shownPrices As New List(Of Double)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim confirmation As CommandConfirmationDialog = TryCast(f, CommandConfirmationDialog)
+                If confirmation IsNot Nothing Then confirmation.OK_Button.PerformClick() : Return True
+                Dim dlg As dlgTariffTableDS = TryCast(f, dlgTariffTableDS)
+                If dlg Is Nothing Then Return False
+                shownPrices.Add(CDbl(CurrentPrices(dlg).Rows(0)("Block2")))
+                CurrentPrices(dlg).Rows(0)("Block2") = 150.25
+                f.DialogResult = DialogResult.OK
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "TariffTableDS", GuiCmdBase.CommandTypes.WriteCmd)
+                RunCommand(main, "TariffTableDS", GuiCmdBase.CommandTypes.WriteCmd)
+                Assert.Equal({140.0, 150.25}, shownPrices)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    Private Shared Sub ClickToolBarButton(ByVal aDialog As dlgTariffTableDS, ByVal aButton As ToolBarButton)
+        GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(aDialog.tbTariff, {New ToolBarButtonClickEventArgs(aButton)})
+    End Sub
+
+    <Fact>
+    Public Sub TheTariffTableSavedToAFileLoadsAgainInTheDialog()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "tarifftests_" & Guid.NewGuid().ToString("N") & ".xml")
+        Dim firstSeen As New Dictionary(Of Form, DateTime)
+        Dim loaded As Double = 0
+        Dim loadedName As String = Nothing
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim dlg As dlgTariffTableDS = TryCast(f, dlgTariffTableDS)
+                If dlg Is Nothing Then Return AnswerFileDialog(f, file, firstSeen)
+                dlg.BeginInvoke(Sub()
+                                    CurrentPrices(dlg).Rows(1)("Block1") = 99.5
+                                    dlg.mtbCurrentTariffName.Text = "Saved"
+                                    ClickToolBarButton(dlg, dlg.TariffSaveToolBarButton)
+                                    firstSeen.Clear()
+                                    CurrentPrices(dlg).Rows(1)("Block1") = 1.0
+                                    dlg.mtbCurrentTariffName.Text = "Changed"
+                                    ClickToolBarButton(dlg, dlg.TariffOpenToolBarButton)
+                                    loaded = CDbl(CurrentPrices(dlg).Rows(1)("Block1"))
+                                    loadedName = dlg.mtbCurrentTariffName.Text
+                                    dlg.DialogResult = DialogResult.Cancel
+                                End Sub)
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                Dim messagesBefore As Integer = watcher.Messages.Count
+                RunCommand(main, "TariffTableDS", GuiCmdBase.CommandTypes.WriteCmd)
+                Assert.Equal(messagesBefore, watcher.Messages.Count)
+                Assert.Contains("<TariffName>Saved", IO.File.ReadAllText(file))
+                Assert.Equal(99.5, loaded)
+                Assert.Equal("Saved", loadedName.Trim())
+            Finally
+                CloseMainWindow(main)
+                IO.File.Delete(file)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ATariffWithoutANameIsRefusedAndTheMeterKeepsItsName()
+        Dim names As New List(Of String)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim confirmation As CommandConfirmationDialog = TryCast(f, CommandConfirmationDialog)
+                If confirmation IsNot Nothing Then confirmation.OK_Button.PerformClick() : Return True
+                Dim dlg As dlgTariffTableDS = TryCast(f, dlgTariffTableDS)
+                If dlg Is Nothing Then Return False
+                names.Add(dlg.mtbFutureTariffName.Text)
+                dlg.mtbFutureTariffName.Text = ""
+                f.DialogResult = If(names.Count = 1, DialogResult.OK, DialogResult.Cancel)
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                Assert.Contains("tariff 1 has no name", RunCommand(main, "TariffTableDS", GuiCmdBase.CommandTypes.WriteCmd))
+                RunCommand(main, "TariffTableDS", GuiCmdBase.CommandTypes.WriteCmd)
+                Assert.Equal({"Standard 2025", "Standard 2025"}, names)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub APriceEditedInTheDeviceDescriptionTariffDialogIsWrittenAndReadBack()
+        Dim shown As New List(Of String)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim confirmation As CommandConfirmationDialog = TryCast(f, CommandConfirmationDialog)
+                If confirmation IsNot Nothing Then confirmation.OK_Button.PerformClick() : Return True
+                Dim dlg As dlgTariffTable = TryCast(f, dlgTariffTable)
+                If dlg Is Nothing Then Return False
+                Dim prices As DataTable = CType(CType(dlg.dgvFuturePriceInfo.DataSource, BindingSource).DataSource, DataTable)
+                shown.Add(String.Format(Globalization.CultureInfo.InvariantCulture, "{0} {1} {2}", dlg.mtbFutureTariffName.Text.Trim(), prices.Rows(0)("Block2"), prices.Rows(1)("Block1")))
+                prices.Rows(1)("Block1") = 87.5
+                dlg.mtbFutureTariffName.Text = "Winter"
+                f.DialogResult = DialogResult.OK
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "TariffTable", GuiCmdBase.CommandTypes.WriteCmd)
+                RunCommand(main, "TariffTable", GuiCmdBase.CommandTypes.WriteCmd)
+                Assert.Equal({"Standard 2025 145 0", "Winter 145 87.5"}, shown)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
 End Class

@@ -105,7 +105,8 @@ Namespace NORLANIA.MAP.Common
 
         ''' <summary>
         ''' The most specific existing file "&lt;folder&gt;&lt;base&gt;_&lt;model prefix&gt;.&lt;ext&gt;" for the
-        ''' model (longest prefix first), else "&lt;folder&gt;&lt;base&gt;.&lt;ext&gt;".
+        ''' model (longest prefix first), else "&lt;folder&gt;&lt;base&gt;.&lt;ext&gt;"
+        ''' when that file exists, else Nothing (no template).
         ''' </summary>
         Public Shared Function GetFilename(ByVal aFolder As String, ByVal aBaseName As String, ByVal aModelId As String, ByVal aExtension As String) As String
             Dim lFolder As String = If(aFolder, String.Empty)
@@ -116,7 +117,9 @@ Namespace NORLANIA.MAP.Common
                 If IO.File.Exists(lCandidate) Then Return lCandidate
                 lModel = lModel.Substring(0, lModel.Length - 1)
             End While
-            Return String.Format(CultureInfo.InvariantCulture, "{0}{1}.{2}", lFolder, aBaseName, lExtension)
+            Dim lGeneric As String = String.Format(CultureInfo.InvariantCulture, "{0}{1}.{2}", lFolder, aBaseName, lExtension)
+            If IO.File.Exists(lGeneric) Then Return lGeneric
+            Return Nothing
         End Function
     End Class
 

@@ -19,6 +19,8 @@ Namespace NORLANIA.MAP.Server
         Public Enum ModelFilterResolutions
             None = 0
             keep
+            ''' <summary>Objects are kept or dropped attribute by attribute (only the selected ones are written).</summary>
+            Attribute
         End Enum
 
         ''' <summary>Which model file is taken and how it is put into the target.</summary>
@@ -31,6 +33,8 @@ Namespace NORLANIA.MAP.Server
             No_Register_Overwrite
             ''' <summary>The configuration comes from a file, the description from the meter: like None.</summary>
             MCONF_FROM_FILE_DESC_FROM_MUC
+            ''' <summary>Like None; templates already loaded are not read again.</summary>
+            DoNotReloadTemplates
         End Enum
 
         Private Sub New()

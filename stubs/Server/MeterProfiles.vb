@@ -489,3 +489,99 @@ Namespace NORLANIA.dMAP110.Server
     End Class
 
 End Namespace
+
+Namespace NORLANIA.dMAP110.Server
+
+    ''' <summary>
+    ''' Answers the special event log (long power failures) of the XML transport, as the special
+    ''' event log window reads it: Info (range), EventHeaderData (one row: date of last reset, reset
+    ''' by, total number of events, total duration in seconds), Header (row 0 names, row 1 units,
+    ''' row 2 spare, row 3 attribute index) and Data (event number, occurred, restored, duration in
+    ''' seconds). The events are generated from the meter's clock for the range asked.
+    ''' </summary>
+    Public Class MeterSpecialEventLogXml
+        Implements IMeterXmlCommandHandler
+
+        Public Const COMMAND_NAME As String = "SpecialEventLog"
+        Public Const NUMBER_LOGICAL_NAME As String = "0-0:240.30.13"
+        Public Const DURATION_LOGICAL_NAME As String = "0-0:240.30.14"
+
+        Public Function CanHandle(ByVal aCommandName As String) As Boolean Implements IMeterXmlCommandHandler.CanHandle
+            Return aCommandName = COMMAND_NAME
+        End Function
+
+        ''' <summary>The log: one power failure per 8 hours, the last 30 kept.</summary>
+        Public Shared Function CreateBuffer(ByVal aMeter As SimulatedMeter) As MeterBuffer
+            Dim lBuffer As New MeterBuffer With {.Name = COMMAND_NAME, .CapturePeriod = TimeSpan.FromHours(8), .Depth = 30, .IsEventBuffer = True}
+            lBuffer.Channels.Add(New MeterBufferChannel("EVENT_CODE", "", 0))
+            Dim lSetting As Integer
+            If Integer.TryParse(aMeter.GetValue(COMMAND_NAME, "Depth"), NumberStyles.Integer, CultureInfo.InvariantCulture, lSetting) AndAlso lSetting > 0 Then
+                lBuffer.Depth = lSetting
+            End If
+            Return lBuffer
+        End Function
+
+        ''' <summary>The duration of the failure that began at a time: 1 to 90 minutes, from the time.</summary>
+        Public Shared Function DurationSeconds(ByVal aTime As DateTime) As Integer
+            Dim lIndex As Long = aTime.Ticks \ TimeSpan.TicksPerHour
+            Return CInt((lIndex * 7919L) Mod 5341L) + 60
+        End Function
+
+        Public Sub Execute(ByVal aMeter As SimulatedMeter, ByVal aCommandName As String, ByVal aCommandType As String, ByVal aRequest As List(Of KeyValuePair(Of String, String)), ByVal aErrors As List(Of KeyValuePair(Of String, String)), ByVal aContent As XmlWriter) Implements IMeterXmlCommandHandler.Execute
+            Dim lFromText As String = Nothing
+            Dim lToText As String = Nothing
+            For Each lPair As KeyValuePair(Of String, String) In aRequest
+                If String.Equals(lPair.Key, "from", StringComparison.OrdinalIgnoreCase) Then lFromText = lPair.Value
+                If String.Equals(lPair.Key, "to", StringComparison.OrdinalIgnoreCase) Then lToText = lPair.Value
+            Next
+            Dim lFrom As DateTime? = MeterBuffer.ParseBound(lFromText)
+            Dim lTo As DateTime? = MeterBuffer.ParseBound(lToText)
+            If (lFromText IsNot Nothing AndAlso Not lFrom.HasValue) OrElse (lToText IsNot Nothing AndAlso Not lTo.HasValue) Then
+                aErrors.Add(New KeyValuePair(Of String, String)("MAP", "The device refused the range (no date and time)."))
+                Return
+            End If
+
+            Dim lBuffer As MeterBuffer = CreateBuffer(aMeter)
+            Dim lAll As List(Of MeterBufferEntry) = lBuffer.GetEntries(aMeter, Nothing, Nothing)
+            Dim lEntries As List(Of MeterBufferEntry) = lBuffer.GetEntries(aMeter, lFrom, lTo)
+
+            aContent.WriteStartElement("Info")
+            aContent.WriteElementString("FromDate", If(lFromText, ""))
+            aContent.WriteElementString("ToDate", If(lToText, ""))
+            aContent.WriteEndElement()
+
+            ' The summary counts the whole log since its last reset (the capture before its oldest entry).
+            Dim lTotalSeconds As Long = lAll.Sum(Function(e) CLng(DurationSeconds(e.TimeStamp)))
+            Dim lReset As DateTime = If(lAll.Count > 0, lAll(0).TimeStamp.Subtract(lBuffer.CapturePeriod), aMeter.Clock)
+            aContent.WriteStartElement("EventHeaderData")
+            WriteRow(aContent, {MeterBuffer.FormatTime(lReset), "Local port", lAll.Count.ToString(CultureInfo.InvariantCulture), lTotalSeconds.ToString(CultureInfo.InvariantCulture)})
+            aContent.WriteEndElement()
+
+            aContent.WriteStartElement("Header")
+            WriteRow(aContent, {NUMBER_LOGICAL_NAME, MeterProfileBufferHandler.TIME_STAMP_LOGICAL_NAME, MeterProfileBufferHandler.TIME_STAMP_LOGICAL_NAME, DURATION_LOGICAL_NAME})
+            WriteRow(aContent, {"", "", "", "s"})
+            WriteRow(aContent, {"", "", "", ""})
+            WriteRow(aContent, {"2", "2", "2", "2"})
+            aContent.WriteEndElement()
+
+            aContent.WriteStartElement("Data")
+            For Each lEntry As MeterBufferEntry In lEntries
+                Dim lNumber As Integer = lAll.FindIndex(Function(e) e.TimeStamp = lEntry.TimeStamp) + 1
+                Dim lSeconds As Integer = DurationSeconds(lEntry.TimeStamp)
+                WriteRow(aContent, {lNumber.ToString(CultureInfo.InvariantCulture), MeterBuffer.FormatTime(lEntry.TimeStamp),
+                                    MeterBuffer.FormatTime(lEntry.TimeStamp.AddSeconds(lSeconds)), lSeconds.ToString(CultureInfo.InvariantCulture)})
+            Next
+            aContent.WriteEndElement()
+        End Sub
+
+        Private Shared Sub WriteRow(ByVal aContent As XmlWriter, ByVal aValues As String())
+            aContent.WriteStartElement("t")
+            For lIndex As Integer = 0 To aValues.Length - 1
+                aContent.WriteAttributeString("c" & (lIndex + 1).ToString(CultureInfo.InvariantCulture), aValues(lIndex))
+            Next
+            aContent.WriteEndElement()
+        End Sub
+
+    End Class
+
+End Namespace
