@@ -7,6 +7,11 @@ Imports NORLANIA.MAP.Licensing
 <Collection("Main window")>
 Public Class ProfileTests
 
+    ''' <summary>The grid of a profile-buffer result control.</summary>
+    Private Shared Function ResultGrid(ByVal aControl As Control) As DataGridView
+        Return CType(aControl.Controls.Find("gvArray", True).Single(), DataGridView)
+    End Function
+
     Private Shared Function Professional(ByVal aWatcher As ModalFormWatcher) As dMAP110
         Dim main As dMAP110 = StartMainWindow(aWatcher)
         SetUserGroup(main, LicenseClass.UserGroups.Professional)
@@ -186,7 +191,7 @@ Public Class ProfileTests
             Try
                 RunCommand(main, "ProfileBuffer", GuiCmdBase.CommandTypes.ReadCmd)
                 Dim shown As dlgProfileBuffer = Assert.IsType(Of dlgProfileBuffer)(ResultWindow(main))
-                Dim grid As DataGridView = shown.ctrlProfileBuffer.GridView
+                Dim grid As DataGridView = ResultGrid(shown.ctrlProfileBuffer)
                 Assert.Equal(25, grid.Rows.Count)
                 Dim day As String = Date.Today.AddDays(-1).ToString("yyyy-MM-dd", CultureInfo.InvariantCulture)
                 Assert.Equal(day & " 06:00:00", CStr(grid.Rows(0).Cells(1).Value))
@@ -201,7 +206,7 @@ Public Class ProfileTests
                 Application.DoEvents()
                 Dim reopened As dlgProfileBuffer = Assert.IsType(Of dlgProfileBuffer)(ResultWindow(main))
                 Assert.NotSame(shown, reopened)
-                Assert.Equal(25, reopened.ctrlProfileBuffer.GridView.Rows.Count)
+                Assert.Equal(25, ResultGrid(reopened.ctrlProfileBuffer).Rows.Count)
             Finally
                 CloseMainWindow(main)
                 File.Delete(text)
@@ -228,16 +233,16 @@ Public Class ProfileTests
             Try
                 ' Each log keeps 120 six-hourly events; "all entries" shows every one, oldest first, with its event code.
                 RunCommand(main, "BreakerLog", GuiCmdBase.CommandTypes.ReadCmd)
-                Dim breaker As DataGridView = Assert.IsType(Of dlgProfileBuffer)(ResultWindow(main)).ctrlProfileBuffer.GridView
+                Dim breaker As DataGridView = ResultGrid(Assert.IsType(Of dlgProfileBuffer)(ResultWindow(main)).ctrlProfileBuffer)
                 Assert.Equal(120, breaker.Rows.Count)
                 Assert.True(CDate(breaker.Rows(0).Cells(1).Value) < CDate(breaker.Rows(119).Cells(1).Value))
 
                 RunCommand(main, "CUFirmwareTransferLog", GuiCmdBase.CommandTypes.ReadCmd)
-                Dim transfer As DataGridView = Assert.IsType(Of dlgCUFirmwareTransferLogBuffer)(ResultWindow(main)).ctrlProfileBuffer.GridView
+                Dim transfer As DataGridView = ResultGrid(Assert.IsType(Of dlgCUFirmwareTransferLogBuffer)(ResultWindow(main)).ctrlProfileBuffer)
                 Assert.Equal(120, transfer.Rows.Count)
 
                 Dim log As String = RunCommand(main, "FirmwareUpdateLog", GuiCmdBase.CommandTypes.ReadCmd)
-                Dim update As DataGridView = Assert.IsType(Of dlgFirmwareUpdateLogVader)(ResultWindow(main)).ctrlProfileFirmware.GridView
+                Dim update As DataGridView = ResultGrid(Assert.IsType(Of dlgFirmwareUpdateLogVader)(ResultWindow(main)).ctrlProfileFirmware)
                 Assert.Equal(120, update.Rows.Count)
                 Assert.True(update.RowHeadersVisible)
                 Assert.Contains("Firmware update log", log)

@@ -170,13 +170,6 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
         Public Property CellColorReadOnlyDefinedValue As Color = SystemColors.Control
         Public Property CellColorReadOnlyDBNullValue As Color = Color.Khaki
 
-        ''' <summary>The rows shown (for tests and exports).</summary>
-        <Browsable(False)>
-        Public ReadOnly Property GridView As DataGridView
-            Get
-                Return gvArray
-            End Get
-        End Property
 
 #End Region
 

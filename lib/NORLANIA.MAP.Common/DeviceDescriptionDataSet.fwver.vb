@@ -87,7 +87,7 @@ Namespace NORLANIA.MAP.Common
 
             ''' <summary>
             ''' Starts a series of look-ups of attributes by name: the attributes present now are
-            ''' indexed (FindByAttributeNameIndexed), attributes added later are found by search.
+            ''' indexed for FindByAttributeName, attributes added later are found by search.
             ''' </summary>
             Public Sub BeginFindByAttribute()
                 m_ByAttributeName = New Dictionary(Of String, AttributesRow)(StringComparer.OrdinalIgnoreCase)
@@ -97,15 +97,15 @@ Namespace NORLANIA.MAP.Common
                 Next
             End Sub
 
-            ''' <summary>Attribute by full name through the index of BeginFindByAttribute (a search without it).</summary>
-            Public Function FindByAttributeNameIndexed(ByVal aAttributeName As String) As AttributesRow
+            ''' <summary>Attribute by full name through the index of BeginFindByAttribute, Nothing when it isn't indexed.</summary>
+            Private Function FindIndexed(ByVal aAttributeName As String) As AttributesRow
                 Dim lRow As AttributesRow = Nothing
                 If m_ByAttributeName IsNot Nothing AndAlso aAttributeName IsNot Nothing AndAlso
                    m_ByAttributeName.TryGetValue(aAttributeName, lRow) AndAlso
                    lRow.RowState <> DataRowState.Deleted AndAlso lRow.RowState <> DataRowState.Detached Then
                     Return lRow
                 End If
-                Return FindByAttributeName(aAttributeName)
+                Return Nothing
             End Function
 
         End Class

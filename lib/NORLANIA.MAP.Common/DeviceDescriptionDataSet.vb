@@ -754,6 +754,8 @@ Namespace NORLANIA.MAP.Common
 
             ''' <summary>Attribute by its full name, e.g. "DD.Clock.time".</summary>
             Public Function FindByAttributeName(ByVal aAttributeName As String) As AttributesRow
+                Dim lIndexed As AttributesRow = FindIndexed(aAttributeName)
+                If lIndexed IsNot Nothing Then Return lIndexed
                 For Each lRow As AttributesRow In Me
                     If lRow.RowState <> DataRowState.Deleted AndAlso String.Equals(lRow.AttributeName, aAttributeName, StringComparison.OrdinalIgnoreCase) Then Return lRow
                 Next
