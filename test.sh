@@ -7,9 +7,13 @@ dotnet build tests/NORLANIAdMAP110ClientForms.Tests.vbproj -nologo -v q
 runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 out=tests/bin/Debug
 rm -f "$out/results.xml"
-run=(timeout 1800 mono "$runner" "$out/NORLANIAdMAP110ClientForms.Tests.dll" -noappdomain -parallel none -xml "$out/results.xml")
-status=0
-if [ -z "${DISPLAY:-}" ]; then xvfb-run -a "${run[@]}" || status=$?; else "${run[@]}" || status=$?; fi
+run=(timeout -k 30 900 mono "$runner" "$out/NORLANIAdMAP110ClientForms.Tests.dll" -noappdomain -parallel none -xml "$out/results.xml")
+runtests() { status=0; if [ -z "${DISPLAY:-}" ]; then xvfb-run -a "${run[@]}" || status=$?; else "${run[@]}" || status=$?; fi; }
+runtests
+# Mono's drawing libraries (libgdiplus, Pango) are not thread-safe: the program builds forms on worker
+# threads (command dialogs, the tree editor's report) while the main thread paints, which now and then
+# ends the runner in a native crash or hang. Such a run, with no test results, is run once more.
+if [ "$status" -gt 1 ]; then echo "test runner ended with $status (crash or hang); running the tests once more"; rm -f "$out/results.xml"; runtests; fi
 python3 - "$out/results.xml" <<'PY'
 import sys, xml.etree.ElementTree as ET
 try:

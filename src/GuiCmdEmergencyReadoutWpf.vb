@@ -76,9 +76,8 @@ Public Class GuiCmdEmergencyReadoutWpf
           Feature.CheckModelRules() 'just for displaying the model warnings
           InitFeatureDialog()
           ' Makes the main frame window the owner of the WPF dialog, so the dialog stays above
-          ' it.
-          Dim tmpWih As New System.Windows.Interop.WindowInteropHelper(m_FeatureDlg)
-          tmpWih.Owner = MAP110Client.Handle
+          ' it. (InitFeatureDialog does it through SetFeatureDialogOwner; a WindowInteropHelper
+          ' named here would stop this whole method from loading where WPF is missing.)
 
           DirectCast(Feature, EmergencyReadoutFeature).UpdateMembers()
 

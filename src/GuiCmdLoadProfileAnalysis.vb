@@ -199,7 +199,7 @@ Public Class GuiCmdLoadProfileAnalysis
 					' Export runs when either buffer holds at least one entry. A buffer
 					' without entries is passed to the export as Nothing.
 					If HasData() Then
-						CommandMessage = CommandAndTreeTextManager.GetCommandText(CommandName, CommandType, dMAP110CommandAndTreeTextManager.TextTypes.ERROR_TEXT) & AssembledOutputText
+						CommandMessage = CommandAndTreeTextManager.GetCommandText(CommandName, CommandType, dMAP110CommandAndTreeTextManager.TextTypes.OUTPUT_TEXT) & AssembledOutputText
 						ExportToExcel()
 					Else
 						CommandMessage = CommandAndTreeTextManager.GetCommandText(CommandName, CommandType, dMAP110CommandAndTreeTextManager.TextTypes.ERROR_TEXT) &

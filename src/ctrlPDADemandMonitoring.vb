@@ -289,7 +289,7 @@ Partial Public Class ctrlPDADemandMonitoring
 
         If Not IsNothing(lbl) Then
             If Not aEnabled Then
-                lbl.Text = Common.My.Resources.MAPMessages.IDS_BILLANSWER_DISABLED
+                lbl.Text = My.Resources.MAPMessages.IDS_BILLANSWER_DISABLED
             End If
         End If
 

@@ -35,12 +35,20 @@ Partial Public Class dMAP110CUSignalStrengthLogControl
     ''' <summary>
     ''' The name of the font used on the flow document.
     ''' </summary>
-    Private PRINT_DOC_FONT_FAMILY As New System.Windows.Media.FontFamily(PRINT_FONT_NAME)
+    Private ReadOnly Property PRINT_DOC_FONT_FAMILY As System.Windows.Media.FontFamily
+        Get
+            Return New System.Windows.Media.FontFamily(PRINT_FONT_NAME)
+        End Get
+    End Property
 
     ''' <summary>
     ''' The type face used on the flow document.
     ''' </summary>
-    Private PRINT_DOC_TYPEFACE As New Typeface(PRINT_FONT_NAME)
+    Private ReadOnly Property PRINT_DOC_TYPEFACE As Typeface
+        Get
+            Return New Typeface(PRINT_FONT_NAME)
+        End Get
+    End Property
 #End Region
 
 #Region "Model Property Accessors"
@@ -477,7 +485,7 @@ Partial Public Class dMAP110CUSignalStrengthLogControl
 
             ' Find the network printer object that the user selected.
             If Not String.IsNullOrEmpty(My.Settings.CurrentPrintServer) AndAlso My.Settings.CurrentPrintQueue_ShareName IsNot Nothing Then
-                shareNameTemp = My.Settings.CurrentPrintQueue_ShareName.Name
+                shareNameTemp = My.Settings.CurrentPrintQueue_ShareName
                 ' Create a print server.
                 myPrintServer = New PrintServer(My.Settings.CurrentPrintServer)
                 ' Get the local and connected printers.
@@ -553,8 +561,8 @@ Partial Public Class dMAP110CUSignalStrengthLogControl
                 My.Settings.CurrentPrintServer = pd.PrintQueue.HostingPrintServer.Name
                 currentPrintQueue_ShareName.Name = pd.PrintQueue.ShareName
                 currentPrintQueue_ShareName.Type = PrintQueueStringPropertyType.ShareName
-                My.Settings.CurrentPrintQueue_ShareName = currentPrintQueue_ShareName
-                ApplicationSettings.Save()
+                My.Settings.CurrentPrintQueue_ShareName = currentPrintQueue_ShareName.Name
+                NORLANIA.General.Client.GUILayer.Windows.ApplicationSettings.Save()
             End If
         Catch excep As Exception
             ' Every failure, including one from the printer lookup, ends here as a message box and

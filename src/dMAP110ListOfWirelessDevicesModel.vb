@@ -290,7 +290,7 @@ Public Class dMAP110ListOfWirelessDevicesModel
                             ' "F0" shows the integer types without decimals.
                             GridColumnFormat(aDataColumnIndex) = "F0"
                         Case CosemTypes.CosemDataTypes.time, _
-                             CosemTypes.CosemDataTypes.[enum], _
+                             CosemTypes.CosemDataTypes.enumX, _
                              CosemTypes.CosemDataTypes.math_variant_time
                             GridColumnDataType(aDataColumnIndex) = GetType(Int32)
                             GridColumnFormat(aDataColumnIndex) = String.Empty
@@ -489,7 +489,7 @@ Public Class dMAP110ListOfWirelessDevicesModel
     ''' <summary>
     ''' Fill in an array listed in the device description
     ''' </summary>
-    Public Overrides Sub FillArrayItemTable(ByVal aArrayField As DeviceDescriptionDataSet.FieldsRow, Optional ByRef aIsValueFormated As Boolean = False)
+    Public Shadows Sub FillArrayItemTable(ByVal aArrayField As DeviceDescriptionDataSet.FieldsRow, Optional ByRef aIsValueFormated As Boolean = False)
 
         Dim numOfArrayItems As Integer = 0
 

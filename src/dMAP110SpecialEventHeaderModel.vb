@@ -509,7 +509,7 @@ Public Class dMAP110SpecialEventHeaderModel
       GridColumnFormat(aDataColumnIndex) = String.Empty
       GridColumnFieldType(aDataColumnIndex) = String.Empty
     Else
-      If String.IsNullOrEmpty(aColumnField.FieldType) Then
+      If String.IsNullOrEmpty(CStr(aColumnField.FieldType)) Then
         viColumn.Caption = aColumnField.FieldLocalName
       Else
         ' The caption is FieldLocalName followed by the field type in braces; an empty type
@@ -585,7 +585,7 @@ Public Class dMAP110SpecialEventHeaderModel
           GridColumnFormat(aDataColumnIndex) = String.Empty
       End Select
       'type name is filled
-      GridColumnFieldType(aDataColumnIndex) = (aColumnField.FieldType)
+      GridColumnFieldType(aDataColumnIndex) = CStr(aColumnField.FieldType)
     End If
     ' Every column starts with an empty unit and a multiplicator of 1; AppendFieldUnit can
     ' extend the unit.

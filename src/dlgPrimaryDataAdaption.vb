@@ -379,7 +379,7 @@ Public Class dlgPrimaryDataAdaption
     ''' <summary>
     ''' Indicates whether the CopyToClipboard command is supported within the implementing tool
     ''' </summary>
-    ReadOnly Property CopyToClipboardCommandSupported() As Boolean
+    ReadOnly Property CopyToClipboardCommandSupported() As Boolean Implements ICommandResultTool.CopyToClipboardCommandSupported
         Get
             Return False
         End Get
@@ -406,7 +406,7 @@ Public Class dlgPrimaryDataAdaption
     ''' <summary>
     ''' Indicates whether the Open command is supported within the implementing tool
     ''' </summary>
-    ReadOnly Property OpenCommandSupported() As Boolean
+    ReadOnly Property OpenCommandSupported() As Boolean Implements ICommandResultTool.OpenCommandSupported
         Get
             Return False
         End Get
@@ -422,7 +422,7 @@ Public Class dlgPrimaryDataAdaption
     ''' <summary>
     ''' Indicates whether the OpenWithExcel command is supported within the implementing tool
     ''' </summary>
-    ReadOnly Property OpenWithExcelCommandSupported() As Boolean
+    ReadOnly Property OpenWithExcelCommandSupported() As Boolean Implements ICommandResultTool.OpenWithExcelCommandSupported
         Get
             Return False
         End Get
@@ -437,7 +437,7 @@ Public Class dlgPrimaryDataAdaption
     ''' <summary>
     ''' Indicates whether the Print command is supported within the implementing tool
     ''' </summary>
-    ReadOnly Property PrintCommandSupported() As Boolean
+    ReadOnly Property PrintCommandSupported() As Boolean Implements ICommandResultTool.PrintCommandSupported
         Get
             Return False
         End Get
@@ -498,7 +498,7 @@ Public Class dlgPrimaryDataAdaption
     ''' <summary>
     ''' Indicates whether the SaveAs command is supported within the implementing tool
     ''' </summary>
-    Public ReadOnly Property SaveAsCommandSupported() As Boolean
+    Public ReadOnly Property SaveAsCommandSupported() As Boolean Implements ICommandResultTool.SaveAsCommandSupported
         Get
             Return True
         End Get

@@ -15,7 +15,7 @@ Imports NORLANIA.MAP.Client.GUILayer.Windows
 ''' InvalidOperationException.
 ''' </summary>
 Public Class dlgSpecialEventBuffer
-    Implements Common.ICommandResultTool
+    Implements ICommandResultTool
 
     Private Const INVALID_OPERATION_EXCEPTION_MESSAGE As String = "Dialog not initialized (Init method)."
 
@@ -26,36 +26,36 @@ Public Class dlgSpecialEventBuffer
     Private m_DeviceInformation As MAP.Common.IDeviceInformation = Nothing
     Private m_CommandAndTreeTextManager As dMAP110CommandAndTreeTextManager = Nothing
     Private m_BufferField As MAP.Common.DeviceDescriptionDataSet.FieldsRow = Nothing
-    Public Event ContextMenuOpenCommandClick As EventHandler(Of EventArgs) Implements Common.ICommandResultTool.ContextMenuOpenCommandClick
+    Public Event ContextMenuOpenCommandClick As EventHandler(Of EventArgs) Implements ICommandResultTool.ContextMenuOpenCommandClick
 
     ''' <summary>
     ''' False matches the empty Print handler below.
     ''' </summary>
-    Public ReadOnly Property PrintCommandSupported() As Boolean
+    Public ReadOnly Property PrintCommandSupported() As Boolean Implements ICommandResultTool.PrintCommandSupported
         Get
             Return False
         End Get
     End Property
 
-    Public ReadOnly Property CopyToClipboardCommandSupported() As Boolean
+    Public ReadOnly Property CopyToClipboardCommandSupported() As Boolean Implements ICommandResultTool.CopyToClipboardCommandSupported
         Get
             Return False
         End Get
     End Property
 
-    Public ReadOnly Property OpenCommandSupported() As Boolean
+    Public ReadOnly Property OpenCommandSupported() As Boolean Implements ICommandResultTool.OpenCommandSupported
         Get
             Return True
         End Get
     End Property
 
-    Public ReadOnly Property SaveAsCommandSupported() As Boolean
+    Public ReadOnly Property SaveAsCommandSupported() As Boolean Implements ICommandResultTool.SaveAsCommandSupported
         Get
             Return True
         End Get
     End Property
 
-    Public ReadOnly Property OpenWithExcelCommandSupported() As Boolean
+    Public ReadOnly Property OpenWithExcelCommandSupported() As Boolean Implements ICommandResultTool.OpenWithExcelCommandSupported
         Get
             Return True
         End Get
@@ -147,7 +147,7 @@ Public Class dlgSpecialEventBuffer
     End Sub
 
 #End Region
-    Public Sub Init(ByVal aGuiCmdHeader As NORLANIA.dMAP110.Common.CmdDataSet) Implements Common.ICommandResultTool.Init
+    Public Sub Init(ByVal aGuiCmdHeader As NORLANIA.dMAP110.Common.CmdDataSet) Implements ICommandResultTool.Init
         m_GuiCmdHeader = aGuiCmdHeader
         ' Both controls need the header as CmdHeaderReadSpecialEventHeaderDataSet. Any other
         ' CmdDataSet type makes CType throw InvalidCastException.
@@ -170,7 +170,7 @@ Public Class dlgSpecialEventBuffer
         End If
     End Sub
 
-    Public Sub Open(Optional ByVal aFileName As String = Nothing) Implements Common.ICommandResultTool.Open
+    Public Sub Open(Optional ByVal aFileName As String = Nothing) Implements ICommandResultTool.Open
         If (Initialized) Then
             ' A Nothing file name is ignored, because this method shows no dialog of its own.
             If Not IsNothing(aFileName) Then
@@ -182,7 +182,7 @@ Public Class dlgSpecialEventBuffer
     End Sub
     Private Sub SaveAs( _
         Optional ByVal aFileName As String = Nothing) _
-            Implements Common.ICommandResultTool.SaveAs
+            Implements ICommandResultTool.SaveAs
         If (Initialized) Then
             If (IsNothing(aFileName)) Then
                 HandleSaveAs()
@@ -208,7 +208,7 @@ Public Class dlgSpecialEventBuffer
 
     Private Sub Common_ICommandResultTool_OpenWithExcel( _
         Optional ByVal aDefaultWorkbookName As String = Nothing) _
-            Implements Common.ICommandResultTool.OpenWithExcel
+            Implements ICommandResultTool.OpenWithExcel
         If (Initialized) Then
             HandleOpenWithExcel(aDefaultWorkbookName)
         Else
@@ -216,10 +216,10 @@ Public Class dlgSpecialEventBuffer
         End If
     End Sub
 
-    Private Sub Common_ICommandResultTool_Print() Implements Common.ICommandResultTool.Print
+    Private Sub Common_ICommandResultTool_Print() Implements ICommandResultTool.Print
     End Sub
 
-    Private Sub Common_ICommandResultTool_CopyToClipboard() Implements Common.ICommandResultTool.CopyToClipboard
+    Private Sub Common_ICommandResultTool_CopyToClipboard() Implements ICommandResultTool.CopyToClipboard
     End Sub
 
     Private Sub HandleSaveAs()

@@ -56,7 +56,7 @@ Public Class dlgVoltageCurrentHarmonics
     ''' <summary>
     ''' when opening a command
     ''' </summary>
-    Public ReadOnly Property OpenCommandSupported() As Boolean
+    Public ReadOnly Property OpenCommandSupported() As Boolean Implements ICommandResultTool.OpenCommandSupported
         Get
             Return False
         End Get
@@ -65,7 +65,7 @@ Public Class dlgVoltageCurrentHarmonics
     ''' <summary>
     ''' when opening a command with excel
     ''' </summary>
-    Public ReadOnly Property OpenWithExcelCommandSupported() As Boolean
+    Public ReadOnly Property OpenWithExcelCommandSupported() As Boolean Implements ICommandResultTool.OpenWithExcelCommandSupported
         Get
             Return False
         End Get
@@ -74,7 +74,7 @@ Public Class dlgVoltageCurrentHarmonics
     ''' <summary>
     ''' when saving a command
     ''' </summary>
-    Public ReadOnly Property SaveAsCommandSupported() As Boolean
+    Public ReadOnly Property SaveAsCommandSupported() As Boolean Implements ICommandResultTool.SaveAsCommandSupported
         Get
             Return True
         End Get
@@ -83,7 +83,7 @@ Public Class dlgVoltageCurrentHarmonics
     ''' <summary>
     ''' when printing
     ''' </summary>
-    Public ReadOnly Property PrintCommandSupported() As Boolean
+    Public ReadOnly Property PrintCommandSupported() As Boolean Implements ICommandResultTool.PrintCommandSupported
         Get
             Return True
         End Get
@@ -93,7 +93,7 @@ Public Class dlgVoltageCurrentHarmonics
     ''' <summary>
     ''' when clipboard copy command
     ''' </summary>
-    Public ReadOnly Property CopyToClipboardCommandSupported() As Boolean
+    Public ReadOnly Property CopyToClipboardCommandSupported() As Boolean Implements ICommandResultTool.CopyToClipboardCommandSupported
         Get
             Return True
         End Get

@@ -364,4 +364,42 @@ Public Class CommandTreeEditorTests
                                    End Function).ToList()
     End Function
 
+    <Fact>
+    Public Sub ARenamedItemIsSavedAndShownUnderItsNewNameAfterARestart()
+        Dim copy As String = Path.GetTempFileName()
+        File.Copy(TreeFile, copy, True)
+        Try
+            Dim textOf As Func(Of dMAP110, String, CommandTreeNodeV1) =
+                Function(main, id) TreeNodes(main).First(Function(n) n.TreeItemID = id)
+            Dim newName As String
+            Using watcher As New ModalFormWatcher(AddressOf Answer)
+                Dim main As dMAP110 = StartAsDeveloper(watcher)
+                Try
+                    newName = textOf(main, "DLMS_ReadCmd_DemandThreshold").Text
+                    Assert.NotEqual(newName, textOf(main, "DLMS_ReadCmd_Identification").Text)
+                    ' A tree text "%Name" names the item after the tree text of command Name.
+                    WithEditor(main, Sub(editor)
+                                         GridRow(editor, "DLMS_ReadCmd_Identification").Cells("TreeItems_Text").Value = "%DemandThreshold"
+                                         editor.cmdSave.PerformClick()
+                                     End Sub)
+                Finally
+                    CloseMainWindow(main)
+                End Try
+            End Using
+
+            Using watcher As New ModalFormWatcher(AddressOf Answer)
+                Dim main As dMAP110 = StartAsDeveloper(watcher)
+                Try
+                    Dim renamed As CommandTreeNodeV1 = textOf(main, "DLMS_ReadCmd_Identification")
+                    Assert.Equal(newName, renamed.Text)
+                    Assert.Equal("Identification", renamed.CommandName)
+                Finally
+                    CloseMainWindow(main)
+                End Try
+            End Using
+        Finally
+            RestoreTreeFile(copy)
+        End Try
+    End Sub
+
 End Class

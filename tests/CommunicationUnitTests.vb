@@ -305,4 +305,25 @@ Public Class CommunicationUnitTests
         Assert.Contains("GSM unit GPRS settings written.", logs(0))
     End Sub
 
+    <Fact>
+    Public Sub TheGprsTimeWindowOfTheUnitIsShownAndAChangedOneIsReadBack()
+        Dim shown As New List(Of String)
+        Dim logs As List(Of String) = RunSettings("ADxGSettingsGPRSModem",
+            Sub(dialog, run)
+                Dim window As TimeWindowControl = TabOf(Of TimeWindowControl)(dialog)
+                shown.Add(window.dtpStartTime.Value.ToString("HH:mm") & "-" & window.dtpEndTime.Value.ToString("HH:mm") & "/" & window.tboDuration.Text & "/" & window.dtpStartTime.Enabled & "/" & window.rboDaily.Checked)
+                If run = 1 Then
+                    ' Weekly on day 3: the recurrence is written as "FF03".
+                    window.dtpStartTime.Value = New DateTime(1900, 1, 1, 7, 0, 0)
+                    window.rboWeekly.Checked = True
+                    window.cboWeekly.SelectedValue = "3"
+                    dialog.cmdOk.PerformClick()
+                Else
+                    shown.Add(CStr(window.cboWeekly.SelectedValue))
+                End If
+            End Sub)
+        Assert.Contains("GSM unit GPRS settings written.", logs(0))
+        Assert.Equal({"06:00-22:00/16 h 0 min/True/True", "07:00-22:00/15 h 0 min/True/False", "3"}, shown)
+    End Sub
+
 End Class

@@ -304,4 +304,120 @@ Public Class ConfigTests
         Assert.Equal(15, StringNumberConversionUtility.GetIntFromHEXString(asaAsw, 2, 1))
     End Sub
 
+    Private Shared Function MBusPage(ByVal aDialog As dlgMBusConfigurationScheduler) As MBusConfigurationControl
+        Return DirectCast(aDialog.TabPage1.Controls(0), MBusConfigurationControl)
+    End Function
+
+    <Fact>
+    Public Sub MBusConfigurationWrittenWithOkIsReadBack()
+        Dim shown As New List(Of String)
+        Using watcher As New ModalFormWatcher(Answer(Of dlgMBusConfigurationScheduler)(
+            Sub(d)
+                shown.Add(d.Text & "|" & MBusPage(d).tbPrimaryAddress.Text & "|" & MBusPage(d).cboCapturePeriod.Text & "|" & d.MultiActionSchedulerControl.tbTime.Text)
+                MBusPage(d).tbPrimaryAddress.Text = "17"
+                MBusPage(d).cboCapturePeriod.SelectedValue = "3600"
+                d.MultiActionSchedulerControl.tbTime.Text = "03:30:00"
+                d.cmdOk.PerformClick()
+            End Sub,
+            Sub(d)
+                shown.Add(d.Text & "|" & MBusPage(d).tbPrimaryAddress.Text & "|" & MBusPage(d).cboCapturePeriod.Text & "|" & d.MultiActionSchedulerControl.tbTime.Text)
+                d.cmdCancel.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        Assert.Contains("M-Bus device 1 configuration written.", RunCommand(main, "MBusConfig1", GuiCmdBase.CommandTypes.WriteCmd))
+                                        RunCommand(main, "MBusConfig1", GuiCmdBase.CommandTypes.WriteCmd)
+                                    End Sub)
+        End Using
+        Assert.Equal({"M-Bus configuration 1|5|15 min|02:00:00", "M-Bus configuration 1|17|60 min|03:30:00"}, shown)
+    End Sub
+
+    <Fact>
+    Public Sub MBusConfigurationRefusesAWrongAddressOrTimeAndWritesNothing()
+        Dim okEnabled As New List(Of Boolean)
+        Dim messages As New List(Of String)
+        Dim shown As String = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgMBusConfigurationScheduler)(
+            Sub(d)
+                Dim page As MBusConfigurationControl = MBusPage(d)
+                For Each value As String In {"251", "-1", "x", "250"}
+                    page.tbPrimaryAddress.Text = value
+                    okEnabled.Add(d.cmdOk.Enabled)
+                Next
+                messages.Add(page.ErrorProvider.GetError(page.tbPrimaryAddress))
+                page.tbPrimaryAddress.Text = "251"
+                messages.Add(page.ErrorProvider.GetError(page.tbPrimaryAddress))
+                page.tbPrimaryAddress.Text = "7"
+                page.tbIdentificationNumber.Text = "1234567"
+                okEnabled.Add(d.cmdOk.Enabled)
+                messages.Add(page.ErrorProvider.GetError(page.tbIdentificationNumber))
+                page.tbIdentificationNumber.Text = "12345678"
+                d.MultiActionSchedulerControl.tbTime.Text = "25:00:00"
+                okEnabled.Add(d.cmdOk.Enabled)
+                ' A time is only checked while the scheduler reads the device.
+                d.MultiActionSchedulerControl.chkEnabled.Checked = False
+                okEnabled.Add(d.cmdOk.Enabled)
+                d.MultiActionSchedulerControl.chkEnabled.Checked = True
+                d.MultiActionSchedulerControl.tbTime.Text = "25:00:00"
+                page.tbPrimaryAddress.Text = "251"
+                d.cmdCancel.PerformClick()
+            End Sub,
+            Sub(d)
+                shown = MBusPage(d).tbPrimaryAddress.Text & "|" & d.MultiActionSchedulerControl.tbTime.Text
+                d.cmdCancel.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        RunCommand(main, "MBusConfig1", GuiCmdBase.CommandTypes.WriteCmd)
+                                        RunCommand(main, "MBusConfig1", GuiCmdBase.CommandTypes.WriteCmd)
+                                    End Sub)
+        End Using
+        Assert.Equal({False, False, False, True, False, False, True}, okEnabled)
+        Assert.Equal({"", "The primary address must be a whole number from 0 to 250.", "The identification number must have 8 digits."}, messages)
+        Assert.Equal("5|02:00:00", shown)
+    End Sub
+
+    <Fact>
+    Public Sub CommunicationSettingsWrittenWithOkAreReadBack()
+        Dim shown As String = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgMeterCommunicationSettings)(
+            Sub(d)
+                shown = d.rbIec.Checked & "|" & d.cboMaxBaudRate.Text & "|" & d.tbTransmitBufferSize.Text
+                d.rbDlms.Checked = True
+                d.cboCommunicationBaudRate.SelectedValue = "4"
+                d.tbTransmitBufferSize.Text = "200"
+                d.OK_Button.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        RunCommand(main, "CommSettingsOptical", GuiCmdBase.CommandTypes.WriteCmd)
+                                        Dim read As String = RunCommand(main, "CommSettingsOptical", GuiCmdBase.CommandTypes.ReadCmd)
+                                        Assert.Matches("InitialProtocol\s*" & vbTab & "Dlms", read)
+                                        Assert.Matches("CommunicationBaudRate\s*" & vbTab & "4800", read)
+                                        Assert.Matches("TransmitBufferSize\s*" & vbTab & "200", read)
+                                    End Sub)
+        End Using
+        Assert.Equal("True|9600|128", shown)
+    End Sub
+
+    <Fact>
+    Public Sub CommunicationSettingsRefuseATransmitBufferOutside62To248AndWriteNothing()
+        Dim okEnabled As New List(Of Boolean)
+        Dim message As String = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgMeterCommunicationSettings)(
+            Sub(d)
+                For Each value As String In {"249", "61", "", "62", "248"}
+                    d.tbTransmitBufferSize.Text = value
+                    okEnabled.Add(d.OK_Button.Enabled)
+                Next
+                d.tbTransmitBufferSize.Text = "249"
+                message = d.ErrorProvider1.GetError(d.tbTransmitBufferSize)
+                d.Cancel_Button.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        RunCommand(main, "CommSettingsOptical", GuiCmdBase.CommandTypes.WriteCmd)
+                                        Assert.Matches("TransmitBufferSize\s*" & vbTab & "128", RunCommand(main, "CommSettingsOptical", GuiCmdBase.CommandTypes.ReadCmd))
+                                    End Sub)
+        End Using
+        Assert.Equal({False, False, False, True, True}, okEnabled)
+        Assert.Equal("The value must be a whole number from 62 to 248.", message)
+    End Sub
+
 End Class

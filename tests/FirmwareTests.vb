@@ -282,4 +282,279 @@ Public Class FirmwareTests
         End Try
     End Sub
 
+#Region "Segment download"
+
+    ''' <summary>What the segment download's dialog showed while a test answered it.</summary>
+    Private NotInheritable Class DownloadRun
+        Public Clicked As Boolean = False
+        Public Uploaded As Boolean = False
+        Public Title As String = String.Empty
+        Public ReadOnly States As New Dictionary(Of String, String)
+        Public ReadOnly Messages As New Dictionary(Of String, String)
+    End Class
+
+    ''' <summary>
+    ''' Answers the download dialog: once initialised, chooses the files and presses Download
+    ''' (or Close at once when aCodeFile is Nothing); once the last operation has ended or one
+    ''' failed, presses Upload when aSaveFile is given, then Close.
+    ''' </summary>
+    Private Shared Function AnsweringDownload(ByVal aCodeFile As String, ByVal aDataFile As String, ByVal aRun As DownloadRun, Optional ByVal aSaveFile As String = Nothing) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   Dim lDlg As dlgFirmwareDownload = TryCast(f, dlgFirmwareDownload)
+                   If lDlg Is Nothing Then Return False
+                   If lDlg.GetOperationState(IFirmwareDownloadDlgProgressInfo.Operations.CmdInitialize) <> IFirmwareDownloadDlgProgressInfo.OperationStates.Successful OrElse Not lDlg.btnDownload.Enabled Then Return False
+                   If Not aRun.Clicked Then
+                       aRun.Clicked = True
+                       If aCodeFile Is Nothing Then
+                           lDlg.btnClose.PerformClick()
+                           Return True
+                       End If
+                       lDlg.chkDeviceCode.Checked = True
+                       lDlg.txtDeviceCodeFile.Text = aCodeFile
+                       lDlg.chkDeviceData.Checked = aDataFile IsNot Nothing
+                       lDlg.txtDeviceDataFile.Text = If(aDataFile, String.Empty)
+                       lDlg.txtDeviceDataSavingFile.Text = If(aSaveFile, String.Empty)
+                       lDlg.btnDownload.PerformClick()
+                       Return False
+                   End If
+                   If lDlg.GetOperationState(lDlg.CurrentOperation) = IFirmwareDownloadDlgProgressInfo.OperationStates.Running Then Return False
+                   Dim lFailed As Boolean = False
+                   For Each lItem As ListViewItem In lDlg.lvOperations.Items
+                       aRun.States(lItem.Text) = lItem.SubItems(1).Text
+                       aRun.Messages(lItem.Text) = lItem.SubItems(2).Text
+                       If lItem.SubItems(1).Text = "Failed" Then lFailed = True
+                   Next
+                   If aRun.Uploaded Then
+                       If aRun.States("UploadData") <> "Successful" AndAlso Not lFailed Then Return False
+                   ElseIf Not lFailed AndAlso aRun.States("CheckVersion") <> "Successful" Then
+                       Return False
+                   ElseIf aSaveFile IsNot Nothing Then
+                       aRun.Uploaded = True
+                       lDlg.btnUpload.PerformClick()
+                       Return False
+                   End If
+                   aRun.Title = lDlg.Text
+                   lDlg.btnClose.PerformClick()
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>
+    ''' A code file of S2 records, 16 bytes a record (four make a 64-byte segment); the image
+    ''' begins with the firmware identification.
+    ''' </summary>
+    Private Shared Function WriteCodeFile(ByVal aIdentification As String, ByVal aSegments As Integer, ByRef aImageHex As String) As String
+        Dim lImage(aSegments * 64 - 1) As Byte
+        For lIndex As Integer = 16 To lImage.Length - 1
+            lImage(lIndex) = CByte((lIndex * 13 + 5) And 255)
+        Next
+        Dim lId As Byte() = Encoding.ASCII.GetBytes(aIdentification)
+        Array.Copy(lId, lImage, lId.Length)
+        Dim lLines As New StringBuilder
+        For lRecord As Integer = 0 To lImage.Length \ 16 - 1
+            Dim lAddress As Integer = lRecord * 16
+            Dim lBytes As New List(Of Byte) From {20, CByte((lAddress >> 16) And 255), CByte((lAddress >> 8) And 255), CByte(lAddress And 255)}
+            For lIndex As Integer = 0 To 15
+                lBytes.Add(lImage(lAddress + lIndex))
+            Next
+            Dim lSum As Integer = lBytes.Sum(Function(b) CInt(b))
+            lLines.Append("S2").Append(BitConverter.ToString(lBytes.ToArray()).Replace("-", "")).Append((255 - (lSum And 255)).ToString("X2")).AppendLine()
+        Next
+        aImageHex = BitConverter.ToString(lImage).Replace("-", "")
+        Dim lFile As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".s28")
+        File.WriteAllText(lFile, lLines.ToString())
+        Return lFile
+    End Function
+
+    ''' <summary>A data file: one segment of aBytes bytes (hex) a line.</summary>
+    Private Shared Function WriteDataFile(ByVal aSegments As Integer, ByVal aBytes As Integer) As String
+        Dim lLines As New List(Of String)
+        For lSegment As Integer = 0 To aSegments - 1
+            Dim lLine As New StringBuilder
+            For lIndex As Integer = 0 To aBytes - 1
+                lLine.Append(((lSegment * 31 + lIndex) And 255).ToString("X2"))
+            Next
+            lLines.Add(lLine.ToString())
+        Next
+        Dim lFile As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".dat")
+        File.WriteAllLines(lFile, lLines)
+        Return lFile
+    End Function
+
+    Private Shared Function DownloadMeter(ByVal aMain As dMAP110) As Global.NORLANIA.dMAP110.Server.SimulatedMeter
+        Return CType(aMain.BlCommandManager, Global.NORLANIA.dMAP110.Server.BlController).Meter
+    End Function
+
+    <Fact>
+    Public Sub TheSegmentDownloadSendsCodeAndDataSegmentsToTheEndAndTheMeterRunsTheNewFirmware()
+        Dim lImage As String = Nothing
+        Dim lCode As String = WriteCodeFile("FW-2.01", 8, lImage)
+        Dim lData As String = WriteDataFile(4, 64)
+        Dim lSaved As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".dat")
+        Dim lRun As New DownloadRun
+        Try
+            Using watcher As New ModalFormWatcher(AnsweringDownload(lCode, lData, lRun, lSaved))
+                Dim main As dMAP110 = Professional(watcher)
+                Try
+                    Assert.Contains(TreeNodes(main), Function(n) n.IsExecutable AndAlso n.CommandName = "FirmwareDownload" AndAlso n.Text = "Firmware download (segments)")
+                    Dim lBefore As String = DownloadMeter(main).Firmware
+                    RunCommand(main, "FirmwareDownload", GuiCmdBase.CommandTypes.ExecuteCmd)
+                    For Each lOperation As String In {"InitiateDownload", "DownloadCode", "DownloadData", "VerifyCode", "VerifyData", "ActivateDownload", "CheckVersion"}
+                        Assert.Equal("Successful", lRun.States(lOperation))
+                    Next
+                    Assert.Equal("wrote code successfully", lRun.Messages("DownloadCode"))
+                    Assert.Equal("wrote data successfully", lRun.Messages("DownloadData"))
+                    Assert.Equal(lBefore & " -> FW-2.01", lRun.Messages("CheckVersion"))
+                    Assert.EndsWith("FW-2.01", lRun.Title)
+                    ' The meter kept the image it received and runs its identification.
+                    Dim lMeter As Global.NORLANIA.dMAP110.Server.SimulatedMeter = DownloadMeter(main)
+                    Assert.Equal("FW-2.01", lMeter.Firmware)
+                    Assert.Equal(lImage, lMeter.GetValue("FirmwareDownload", "ReceivedCode"))
+                    ' The upload reads the data segments back from the meter into the chosen file.
+                    Assert.Equal("Successful", lRun.States("UploadData"))
+                    Assert.Equal(File.ReadAllLines(lData), File.ReadAllLines(lSaved))
+                Finally
+                    CloseMainWindow(main)
+                End Try
+            End Using
+        Finally
+            For Each lFile As String In {lCode, lData, lSaved}
+                File.Delete(lFile)
+            Next
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheSegmentDownloadRefusesWrongFilesKeepsTheDataWhenNoneIsChosenAndCloseLeavesTheFirmware()
+        Dim lImage As String = Nothing
+        Dim lShortCode As String = WriteCodeFile("FW-3.00", 7, lImage)
+        Dim lCode As String = WriteCodeFile("FW-3.01", 8, lImage)
+        Dim lShortSegments As String = WriteDataFile(4, 63)
+        Try
+            Dim answers As New Answers
+            Using watcher As New ModalFormWatcher(AddressOf answers.Answer)
+                Dim main As dMAP110 = Professional(watcher)
+                Try
+                    Dim lMeter As Global.NORLANIA.dMAP110.Server.SimulatedMeter = DownloadMeter(main)
+                    Dim lBefore As String = lMeter.Firmware
+
+                    ' Closed before anything is sent: nothing reaches the meter.
+                    Dim lRun As New DownloadRun
+                    answers.Current = AnsweringDownload(Nothing, Nothing, lRun)
+                    RunCommand(main, "FirmwareDownload", GuiCmdBase.CommandTypes.ExecuteCmd)
+                    Assert.True(lRun.Clicked)
+                    Assert.Null(lMeter.GetValue("FirmwareDownload", "ReceivedCode"))
+
+                    ' A code file with a segment too few is refused before the download starts.
+                    lRun = New DownloadRun
+                    answers.Current = AnsweringDownload(lShortCode, Nothing, lRun)
+                    RunCommand(main, "FirmwareDownload", GuiCmdBase.CommandTypes.ExecuteCmd)
+                    Assert.Equal("Failed", lRun.States("InitiateDownload"))
+                    Assert.Equal("Wrong number of segments: 7 instead of 8", lRun.Messages("InitiateDownload"))
+
+                    ' Data segments of 63 bytes: the meter refuses the first one.
+                    lRun = New DownloadRun
+                    answers.Current = AnsweringDownload(lCode, lShortSegments, lRun)
+                    RunCommand(main, "FirmwareDownload", GuiCmdBase.CommandTypes.ExecuteCmd)
+                    Assert.Equal("Successful", lRun.States("DownloadCode"))
+                    Assert.Equal("Failed", lRun.States("DownloadData"))
+                    Assert.Equal("Segment 0 is not 64 bytes.", lRun.Messages("DownloadData"))
+                    Assert.Equal(lBefore, lMeter.Firmware)
+
+                    ' Code only: the meter keeps its data and activates the code.
+                    lRun = New DownloadRun
+                    answers.Current = AnsweringDownload(lCode, Nothing, lRun)
+                    RunCommand(main, "FirmwareDownload", GuiCmdBase.CommandTypes.ExecuteCmd)
+                    Assert.Equal("data kept successfully", lRun.Messages("DownloadData"))
+                    Assert.Equal("data verification not necessary", lRun.Messages("VerifyData"))
+                    Assert.Equal("FW-3.01", lMeter.Firmware)
+                Finally
+                    CloseMainWindow(main)
+                End Try
+            End Using
+        Finally
+            For Each lFile As String In {lShortCode, lCode, lShortSegments}
+                File.Delete(lFile)
+            Next
+        End Try
+    End Sub
+
+
+    <Fact>
+    Public Sub TheSegmentDownloadV2ResendsTheSegmentsTheMeterMissedWritesTheParameterListAndActivates()
+        Dim lImage As String = Nothing
+        Dim lCode As String = WriteCodeFile("FW-4.02", 8, lImage)
+        Dim lData As String = WriteDataFile(4, 64)
+        Dim lRun As New DownloadRun
+        Dim lDialog As Func(Of Form, Boolean) = AnsweringDownload(lCode, lData, lRun)
+        Try
+            ' The parameter list and the activation are confirmed with Yes.
+            Using watcher As New ModalFormWatcher(Function(f)
+                                                      If ModalFormWatcher.MessageBoxText(f) Is Nothing Then Return lDialog(f)
+                                                      f.DialogResult = DialogResult.Yes
+                                                      Return True
+                                                  End Function)
+                Dim main As dMAP110 = StartMainWindow(watcher)
+                SetUserGroup(main, LicenseClass.UserGroups.Engineering)
+                Try
+                    Assert.Contains(TreeNodes(main), Function(n) n.IsExecutable AndAlso n.CommandName = "FirmwareDownloadV2")
+                    ' The meter takes 6 segments a request: the last 2 code segments get lost.
+                    Dim lMeter As Global.NORLANIA.dMAP110.Server.SimulatedMeter = DownloadMeter(main)
+                    lMeter.SetValue("FirmwareDownload", "SegmentsPerRequest", "6")
+                    lMeter.SetValue("FirmwareDownload", "MeterSpecificParameterList", "8,16,40")
+                    Dim lBefore As String = lMeter.Firmware
+                    RunCommand(main, "FirmwareDownloadV2", GuiCmdBase.CommandTypes.ExecuteCmd)
+                    For Each lOperation As String In {"InitiateDownload", "DownloadCode", "DownloadData", "SendMissingCodeAndDataSegments", "UpdateMeterSpecificParmeterList", "VerifyCode", "VerifyData", "ActivateDownload", "CheckVersion"}
+                        Assert.Equal(lOperation & " Successful", lOperation & " " & lRun.States(lOperation))
+                    Next
+                    Assert.Equal(lBefore & " -> FW-4.02", lRun.Messages("CheckVersion"))
+                    Assert.Equal("FW-4.02", lMeter.Firmware)
+                    Assert.Equal(lImage, lMeter.GetValue("FirmwareDownload", "ReceivedCode"))
+                Finally
+                    CloseMainWindow(main)
+                End Try
+            End Using
+        Finally
+            File.Delete(lCode)
+            File.Delete(lData)
+        End Try
+    End Sub
+
+
+    <Fact>
+    Public Sub TheSegmentDownloadV2StopsAtAParameterListTheMeterRefusesAndKeepsTheFirmware()
+        Dim lImage As String = Nothing
+        Dim lCode As String = WriteCodeFile("FW-4.03", 8, lImage)
+        Dim lRun As New DownloadRun
+        Dim lDialog As Func(Of Form, Boolean) = AnsweringDownload(lCode, Nothing, lRun)
+        Try
+            Using watcher As New ModalFormWatcher(Function(f)
+                                                      If ModalFormWatcher.MessageBoxText(f) Is Nothing Then Return lDialog(f)
+                                                      f.DialogResult = DialogResult.Yes
+                                                      Return True
+                                                  End Function)
+                Dim main As dMAP110 = StartMainWindow(watcher)
+                SetUserGroup(main, LicenseClass.UserGroups.Engineering)
+                Try
+                    ' Entry 2 (41) is no short name: the meter reports "object not found" for it.
+                    Dim lMeter As Global.NORLANIA.dMAP110.Server.SimulatedMeter = DownloadMeter(main)
+                    lMeter.SetValue("FirmwareDownload", "MeterSpecificParameterList", "8,16,41")
+                    Dim lBefore As String = lMeter.Firmware
+                    RunCommand(main, "FirmwareDownloadV2", GuiCmdBase.CommandTypes.ExecuteCmd)
+                    Assert.Equal("Successful", lRun.States("SendMissingCodeAndDataSegments"))
+                    Assert.Equal("Failed", lRun.States("UpdateMeterSpecificParmeterList"))
+                    Assert.EndsWith(" : 2", lRun.Messages("UpdateMeterSpecificParmeterList"))
+                    Assert.Equal("Ready", lRun.States("ActivateDownload"))
+                    Assert.Equal(lBefore, lMeter.Firmware)
+                Finally
+                    CloseMainWindow(main)
+                End Try
+            End Using
+        Finally
+            File.Delete(lCode)
+        End Try
+    End Sub
+
+#End Region
+
 End Class

@@ -305,4 +305,119 @@ Public Class ProfileTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheSpecialEventBufferShowsItsHeaderAndItsEventsWithTheirFormats()
+        Using watcher As New ModalFormWatcher(Function(f) False)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "SpecialEventBuffer", GuiCmdBase.CommandTypes.ReadCmd)
+                Dim shown As dlgSpecialEventBuffer = Assert.IsType(Of dlgSpecialEventBuffer)(ResultWindow(main))
+                ' The meter keeps 120 six-hourly events: the header counts them, the grid shows them oldest first.
+                Dim header As DataGridView = ResultGrid(shown.ctrlBufferHeader)
+                Assert.Equal("Number of events", header.Columns(2).HeaderText)
+                Assert.Equal("120", Convert.ToString(header.Rows(0).Cells(2).Value, CultureInfo.InvariantCulture))
+                Dim events As DataGridView = ResultGrid(shown.ctrlBufferData)
+                Assert.Equal(120, events.Rows.Count)
+                Assert.True(CDate(events.Rows(0).Cells(1).Value) < CDate(events.Rows(119).Cells(1).Value))
+                ' The duration is shown as a time span under its substituted caption, the voltage with its unit.
+                Assert.Equal("Duration", events.Columns(3).HeaderText)
+                Assert.Matches("^\d\d:\d\d:\d\d$", CStr(events.Rows(0).Cells(3).Value))
+                Assert.Contains("[V]", events.Columns(4).HeaderText)
+                ' The header's total duration is the sum of the events' durations.
+                Dim total As TimeSpan = TimeSpan.Zero
+                For Each row As DataGridViewRow In events.Rows
+                    total += TimeSpan.Parse(CStr(row.Cells(3).Value), CultureInfo.InvariantCulture)
+                Next
+                Assert.Equal(total, TimeSpan.Parse(CStr(header.Rows(0).Cells(3).Value), CultureInfo.InvariantCulture))
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheSignalStrengthLogIsShownAndItsPrintingEndsInAnErrorWithoutWpf()
+        Using watcher As New ModalFormWatcher(PickAllEntries())
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "CUSignalStrengthLog", GuiCmdBase.CommandTypes.ReadCmd)
+                ' Named, not typed: the log's control needs the System.Printing references at compile time.
+                Dim shown As Form = ResultWindow(main)
+                Assert.Equal("dlgCUSignalStrengthLogBuffer", shown.GetType().Name)
+                Dim log As DataGridView = CType(shown.Controls.Find("gvArray", True).Single(), DataGridView)
+                Assert.Equal(120, log.Rows.Count)
+                Assert.True(CDate(log.Rows(0).Cells(1).Value) < CDate(log.Rows(119).Cells(1).Value))
+                ' Printing goes through WPF, which Mono lacks: an error, and the log stays shown.
+                Dim failure As Exception = Assert.ThrowsAny(Of Exception)(Sub() CType(shown, ICommandResultTool).Print())
+                Assert.Contains("Presentation", failure.ToString())
+                Assert.False(shown.IsDisposed)
+                Assert.Equal(120, log.Rows.Count)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>Answers the IEC date-range selector with yesterday 06:00 to aToHour:00 (and a block size when given).</summary>
+    Private Shared Function PickIecRange(ByVal aToHour As Integer, ByVal aBlockSize As String, ByVal aCancel As Boolean) As Func(Of Form, Boolean)
+        Return Function(f As Form)
+                   Dim selector As dlgDateRangeSelector = TryCast(f, dlgDateRangeSelector)
+                   If selector Is Nothing Then Return False
+                   Dim day As Date = Date.Today.AddDays(-1)
+                   selector.ctrlDateSelector.RadioButtonFromTo_Checked = True
+                   selector.ctrlDateSelector.DateTimeFrom = day.AddHours(6)
+                   selector.ctrlDateSelector.DateTimeTo = day.AddHours(aToHour)
+                   selector.chkBlockSize.Checked = aBlockSize IsNot Nothing
+                   If aBlockSize IsNot Nothing Then selector.txtBlockSize.Text = aBlockSize
+                   selector.BeginInvoke(New MethodInvoker(Sub()
+                                                              selector.cmdOk.PerformClick()
+                                                              If aCancel AndAlso selector.Visible Then selector.cmdCancel.PerformClick()
+                                                          End Sub))
+                   Return True
+               End Function
+    End Function
+
+    <Fact>
+    Public Sub TheIecProfileBufferShowsTheEntriesOfThePickedRangeInBlocks()
+        Using watcher As New ModalFormWatcher(PickIecRange(12, "8", False))
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                Dim logged As String = RunCommand(main, "IECProfileBuffer", GuiCmdBase.CommandTypes.ReadCmd, DeviceCommunicationDataSet.SessionProtocolNames.IEC)
+                Dim shown As dlgIECProfileBuffer = Assert.IsType(Of dlgIECProfileBuffer)(ResultWindow(main))
+                Dim rows As DataTable = shown.Model.GridData.Items
+                ' 06:00 to 12:00 in 15-minute periods, both ends included, sent in blocks of 8 entries.
+                Assert.Equal(25, rows.Rows.Count)
+                Dim day As String = Date.Today.AddDays(-1).ToString("yyyy-MM-dd", CultureInfo.InvariantCulture)
+                Assert.Equal(day & " 06:00:00", CStr(rows.Rows(0)(1)))
+                ' Entries after a block's first get their time from the capture period (marked).
+                Assert.Equal(day & " 06:15:00 *", CStr(rows.Rows(1)(1)))
+                Assert.Equal(day & " 08:00:00", CStr(rows.Rows(8)(1)))
+                Assert.Equal(day & " 11:45:00 *", CStr(rows.Rows(23)(1)))
+                Assert.Equal(day & " 12:00:00", CStr(rows.Rows(24)(1)))
+                Assert.True(Double.Parse(CStr(rows.Rows(24)(3)), CultureInfo.InvariantCulture) > Double.Parse(CStr(rows.Rows(0)(3)), CultureInfo.InvariantCulture))
+                Assert.Contains(day & " 06:00:00", logged)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheIecRangeSelectorRefusesAnEndBeforeTheStartAndABadBlockSize()
+        Dim cases = {Tuple.Create(PickIecRange(3, Nothing, True), "IDS_RANGE_END_BEFORE_START"), Tuple.Create(PickIecRange(12, "0", True), "IDS_BLOCK_SIZE_INVALID")}
+        For Each refusal In cases
+            Using watcher As New ModalFormWatcher(refusal.Item1)
+                Dim main As dMAP110 = Professional(watcher)
+                Try
+                    Dim logged As String = RunCommand(main, "IECProfileBuffer", GuiCmdBase.CommandTypes.ReadCmd, DeviceCommunicationDataSet.SessionProtocolNames.IEC)
+                    Assert.Single(watcher.Messages.Where(Function(m) m.Contains(NORLANIA.dMAP110.Common.MessageCenter.GetMessage(refusal.Item2))))
+                    Assert.Null(TryCast(ResultWindow(main), dlgIECProfileBuffer))
+                    Assert.Contains(NORLANIA.dMAP110.Common.MessageCenter.GetMessage("IDS_CANCELLED"), logged)
+                Finally
+                    CloseMainWindow(main)
+                End Try
+            End Using
+        Next
+    End Sub
+
 End Class

@@ -237,4 +237,81 @@ Public Class ReadoutTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The device description: the read shows the meter's objects in the explorer without the
+    ''' variant buttons; the execute item offers them, and a variant chosen reads the description
+    ''' again and shows it once more, until the explorer is closed.
+    ''' </summary>
+    <Fact>
+    Public Sub DeviceDescriptionShowsTheMetersObjectsAndReadsAgainInTheVariantChosen()
+        Dim shown As New List(Of String)
+        Dim unit As SimulatedMeter = Nothing
+        Using watcher As New ModalFormWatcher(Function(f)
+                                                  Dim view As NORLANIA.MAP.Client.GUILayer.Windows.DeviceModel.DeviceDescriptionExplorerForm = TryCast(f, NORLANIA.MAP.Client.GUILayer.Windows.DeviceModel.DeviceDescriptionExplorerForm)
+                                                  If view Is Nothing Then Return False
+                                                  Dim data As NORLANIA.MAP.Common.DeviceDescriptionDataSet = DirectCast(view.DataSource, NORLANIA.MAP.Common.DeviceDescriptionDataSet)
+                                                  shown.Add(String.Join(",", data.Objects.Select(Function(o) o.ObjectName)) & "/" & data.Fields.Single(Function(r) r.FieldName = "8_0000010000FF.3.0").FieldValue & "/" & view.TransmissionCommandsAllowed)
+                                                  Dim noSecret As Button = AllButtons(view).FirstOrDefault(Function(b) b.Text = "No secret")
+                                                  If view.TransmissionCommandsAllowed AndAlso shown.Count = 2 Then
+                                                      unit.SetValue("DeviceDescription", "TIME_ZONE", "120")
+                                                      noSecret.PerformClick()
+                                                  Else
+                                                      view.DialogResult = DialogResult.Cancel
+                                                  End If
+                                                  Return True
+                                              End Function)
+            WithMainWindow(watcher, Sub(main)
+                                        unit = Meter(main)
+                                        Dim node = TreeNodes(main).Single(Function(n) n.CommandName = "DeviceDescription" AndAlso n.CommandType = GuiCmdBase.CommandTypes.ReadCmd)
+                                        Assert.Equal("Read device description/Readouts and status", node.Text & "/" & node.Parent.Text)
+                                        Assert.Contains("Device description read.", RunCommand(main, "DeviceDescription", GuiCmdBase.CommandTypes.ReadCmd))
+                                        Assert.Contains("Device description read.", RunCommand(main, "DeviceDescription", GuiCmdBase.CommandTypes.ExecuteCmd))
+                                    End Sub)
+        End Using
+        Dim objects As String = "1_0000600100FF,1_0100000200FF,8_0000010000FF"
+        Assert.Equal({objects & "/60/False", objects & "/60/True", objects & "/120/True"}, shown)
+    End Sub
+
+    Private Shared Function AllButtons(ByVal aParent As Control) As IEnumerable(Of Button)
+        Dim result As New List(Of Button)
+        For Each c As Control In aParent.Controls
+            If TypeOf c Is Button Then result.Add(DirectCast(c, Button))
+            result.AddRange(AllButtons(c))
+        Next
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' The grid network type finds its feature in the feature library beside the program (the
+    ''' framework stands under that name) and ends where the WPF view would open, with that
+    ''' error in the log instead of a null reference.
+    ''' </summary>
+    <Fact>
+    Public Sub GridNetworkTypeFindsItsFeatureAndEndsInTheWpfError()
+        Using watcher As New ModalFormWatcher()
+            WithMainWindow(watcher, Sub(main)
+                                        Dim logged As String = RunCommand(main, "GridNetwokType", GuiCmdBase.CommandTypes.ReadCmd)
+                                        Assert.Contains("Grid network type could not be read.", logged)
+                                        Assert.Contains("WPF is not available under Mono", logged)
+                                        Assert.Contains("(GridNetworkTypeFeature)", logged)
+                                    End Sub)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Picasso dip table: the meter answers the read, but Mono's chart control is empty shells, so
+    ''' the table-and-chart dialog can't be built; the command ends in its error in the log and the
+    ''' program goes on (the next read works).
+    ''' </summary>
+    <Fact>
+    Public Sub DipTablePicassoEndsInTheChartErrorAndTheProgramGoesOn()
+        Using watcher As New ModalFormWatcher()
+            WithMainWindow(watcher, Sub(main)
+                                        Dim logged As String = RunCommand(main, "ReadDIPTablePicasso", GuiCmdBase.CommandTypes.ReadCmd)
+                                        Assert.Contains("Voltage dip table (DIP) could not be read." & vbLf & "The method or operation is not implemented", logged)
+                                        Assert.Contains("Voltage dip table read.", RunCommand(main, "ReadDIPTable", GuiCmdBase.CommandTypes.ReadCmd))
+                                    End Sub)
+        End Using
+    End Sub
+
 End Class

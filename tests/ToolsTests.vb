@@ -461,6 +461,10 @@ Public Class ToolsTests
                 ' The program's own dialogs and the framework's forms are listed through the grid.
                 Assert.Contains(GetType(dlgSimple).FullName, valid)
                 Assert.Contains(GetType(NORLANIA.MAP.Client.GUILayer.Windows.CommandExecutionDialog).FullName, valid)
+                ' So are the orphan screens that nothing else opens.
+                For Each orphan As Type In {GetType(dlgRelayState), GetType(dlgInHomeUnit), GetType(dlgListOfWirelessDevices)}
+                    Assert.Contains(orphan.FullName, valid)
+                Next
                 ' A form without a parameterless constructor is listed as invalid.
                 Dim noDefault As Type = GetType(dMAP110).Assembly.GetTypes().First(Function(t) t.IsSubclassOf(GetType(Form)) AndAlso Not t.IsAbstract AndAlso t.GetConstructor(Type.EmptyTypes) Is Nothing)
                 Assert.Contains(noDefault.Name, invalid)
@@ -492,6 +496,110 @@ Public Class ToolsTests
                 CloseMainWindow(main)
                 ExcelStandIn.Application.OutputFolder = Nothing
                 If Directory.Exists(folder) Then Directory.Delete(folder, True)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClosingIsRefusedWhileACommandRunsAndTheSplitterPositionsAreKept()
+        Dim tree As Integer = Global.NORLANIA.dMAP110.Client.Forms.My.MySettings.Default.TreeSplitterDistance
+        Dim detail As Integer = Global.NORLANIA.dMAP110.Client.Forms.My.MySettings.Default.DetailViewSplitterDistance
+        Using watcher As New ModalFormWatcher()
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                ' The user closes the main window (File, Exit) while the next read runs: the read
+                ' starts by closing the last result, and Exit is clicked right then.
+                main.ExecuteCommand("IECReadout", Iec(), GuiCmdBase.CommandTypes.ReadCmd)
+                Dim asked As Integer = 0
+                AddHandler main.FormClosing, Sub(s, e) asked += 1
+                AddHandler ResultWindow(Of frmChild)(main).FormClosed, Sub(s, e) main.ExitToolStripMenuItem.PerformClick()
+                main.ExecuteCommand("IECReadout", Iec(), GuiCmdBase.CommandTypes.ReadCmd)
+                Assert.Equal(1, asked)
+                Assert.False(main.IsDisposed)
+                Assert.Contains("1.8.0", ResultWindow(Of frmChild)(main).GetTextContent())
+
+                ' Once the command is done, closing stores the splitter positions; the next start restores them.
+                main.spcMain.SplitterDistance = 345
+                main.spcCmdResult.SplitterDistance = 210
+                main.Close()
+                Assert.True(main.IsDisposed)
+                Assert.Equal(345, Global.NORLANIA.dMAP110.Client.Forms.My.MySettings.Default.TreeSplitterDistance)
+                Assert.Equal(210, Global.NORLANIA.dMAP110.Client.Forms.My.MySettings.Default.DetailViewSplitterDistance)
+                main = StartMainWindow(watcher)
+                Assert.Equal(345, main.spcMain.SplitterDistance)
+                Assert.Equal(210, main.spcCmdResult.SplitterDistance)
+            Finally
+                CloseMainWindow(main)
+                Global.NORLANIA.dMAP110.Client.Forms.My.MySettings.Default.TreeSplitterDistance = tree
+                Global.NORLANIA.dMAP110.Client.Forms.My.MySettings.Default.DetailViewSplitterDistance = detail
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnOptionChangedInTheOptionsModelIsStoredAndAskedForByTheNextWrite()
+        Using watcher As New ModalFormWatcher(Function(f)
+                                                  Dim confirmation As CommandConfirmationDialog = TryCast(f, CommandConfirmationDialog)
+                                                  Dim dialog As dlgSimple = TryCast(f, dlgSimple)
+                                                  If dialog IsNot Nothing Then
+                                                      dialog.pnlControls.Controls.Find("MyValue", True).Single().Text = "777"
+                                                      dialog.btnOk.PerformClick()
+                                                  ElseIf confirmation IsNot Nothing Then
+                                                      confirmation.Cancel_Button.PerformClick()
+                                                  Else
+                                                      Return False
+                                                  End If
+                                                  Return True
+                                              End Function)
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                ' The options dialog's view is WPF (not here); its model and view model are not: the
+                ' check box sets the model's option, OK saves the model through the options management.
+                Dim model As New dMAP110OptionsModel(main.Options)
+                Using viewModel As New NORLANIA.dMAP110.WPF.dMAP110OptionsViewModel(model)
+                    viewModel.UpdateModelValues()
+                    GetType(dMAP110OptionsModel).GetProperty("WriteCommandConfirmationEnabled", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(model, True)
+                    viewModel.SaveModelValues()
+                End Using
+                Assert.True(main.Settings.Options_WriteCmdConfirmationEnabled)
+
+                ' After a restart the stored option is loaded and the next write asks first; cancelled, nothing is written.
+                CloseMainWindow(main)
+                main = StartMainWindow(watcher)
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                RunCommand(main, "DemandThreshold", GuiCmdBase.CommandTypes.WriteCmd)
+                Assert.Contains("CommandConfirmationDialog", watcher.FormsSeen)
+                Assert.DoesNotContain("777", RunCommand(main, "DemandThreshold", GuiCmdBase.CommandTypes.ReadCmd))
+            Finally
+                DirectCast(main.Options, dMAP110OptionsManagement).WriteCmdConfirmationEnabled = False
+                main.Options.SetAppSettings()
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecentFilesAreKeptInTheUserSettingsAcrossARestart()
+        Dim file As String = TempFile(".xml")
+        Using watcher As New ModalFormWatcher(Function(f) AnswerFileDialog(f, file))
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                main.ExecuteCommand("IECReadout", Iec(), GuiCmdBase.CommandTypes.ReadCmd)
+                Dim values As String = ResultWindow(Of frmChild)(main).GetTextContent()
+                ResultWindow(Of frmChild)(main).SaveAs(file)
+                Click(main.cmdOpenResult)
+                CloseMainWindow(main)
+
+                main = StartMainWindow(watcher)
+                Assert.Equal(file, main.MRUFiles(0))
+                Click(main.RecentFilesToolStripMenuItem.DropDownItems(0))
+                Assert.Equal(values, ResultWindow(Of frmChild)(main).GetTextContent())
+            Finally
+                CloseMainWindow(main)
+                IO.File.Delete(file)
             End Try
         End Using
     End Sub

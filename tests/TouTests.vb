@@ -172,6 +172,12 @@ Public Class TouTests
                                 End Sub)
                 Return True
             End Function
+        ' Mono's file dialog now and then fails to paint its file list (GDI+ GenericError); unhandled,
+        ' that ends in Application.Exit, which closes the open dialog unanswered. Such paint errors
+        ' are collected here; any other error of the window thread fails the test.
+        Dim threadErrors As New List(Of Exception)
+        Dim onThreadError As Threading.ThreadExceptionEventHandler = Sub(o, ev) threadErrors.Add(ev.Exception)
+        AddHandler Application.ThreadException, onThreadError
         Using watcher As New ModalFormWatcher(answer)
             Dim main As dMAP110 = Professional(watcher)
             Try
@@ -184,8 +190,10 @@ Public Class TouTests
             Finally
                 CloseMainWindow(main)
                 IO.File.Delete(file)
+                RemoveHandler Application.ThreadException, onThreadError
             End Try
         End Using
+        Assert.All(threadErrors, Sub(ex) Assert.Contains("GDI+", ex.Message))
     End Sub
 
     <Fact>
@@ -354,6 +362,222 @@ Public Class TouTests
                 CloseMainWindow(main)
             End Try
         End Using
+    End Sub
+
+    ''' <summary>The rows of one day table (time and signals), in time order.</summary>
+    Private Shared Function DayText(ByVal aData As NORLANIA.MAP.Common.TOUData, ByVal aType As String, ByVal aNumber As Integer) As String
+        Return String.Join(";", aData.DAY.Where(Function(r) r.ActivePassive = aType AndAlso r.Number = aNumber).OrderBy(Function(r) r.Valid_from).Select(Function(r) String.Join("|", r.ItemArray.Skip(2).Select(Function(o) Convert.ToString(o, Globalization.CultureInfo.InvariantCulture)))))
+    End Function
+
+    ''' <summary>The seasons of the active or passive calendar, in order of their begin.</summary>
+    Private Shared Function SeasonText(ByVal aData As NORLANIA.MAP.Common.TOUData, ByVal aType As String) As String
+        Return String.Join(";", aData.SEASON.Where(Function(r) r.ActivePassive = aType).OrderBy(Function(r) r.Begin).Select(Function(r) String.Join("|", r.ItemArray.Skip(1).Select(Function(o) Convert.ToString(o, Globalization.CultureInfo.InvariantCulture)))))
+    End Function
+
+    ''' <summary>Opens a context menu's items as the right mouse button does (its Popup).</summary>
+    Private Shared Sub Popup(ByVal aMenu As ContextMenu)
+        GetType(ContextMenu).GetMethod("OnPopup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(aMenu, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' Copy and paste through the tables' context menus: day table 1 into day table 3, the active
+    ''' seasons into the passive calendar; paste is offered only for a table of the same kind. The
+    ''' pasted tables are written and read back.
+    ''' </summary>
+    <Fact>
+    Public Sub RowsCopiedAndPastedBetweenTouTablesAreWrittenAndReadBack()
+        Dim runs As Integer = 0
+        Dim copied As New List(Of String)
+        Dim offered As New List(Of Boolean)
+        Dim readBack As New List(Of String)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim confirmation As CommandConfirmationDialog = TryCast(f, CommandConfirmationDialog)
+                If confirmation IsNot Nothing Then confirmation.OK_Button.PerformClick() : Return True
+                Dim dlg As TouDlg = TryCast(f, TouDlg)
+                If dlg Is Nothing Then Return False
+                runs += 1
+                Dim data As NORLANIA.MAP.Common.TOUData = dlg.TouData
+                If runs = 1 Then
+                    Dim days As DayTablesCtrl = dlg.DayTablesCtrl
+                    days.DayTableTC.SelectedIndex = 0
+                    copied.Add(DayText(data, "ACTIVE", 0))
+                    copied.Add(DayText(data, "ACTIVE", 2))
+                    copied.Add(SeasonText(data, "ACTIVE"))
+                    copied.Add(SeasonText(data, "PASSIVE"))
+                    days.MenuItemCopy.PerformClick()
+                    days.DayTableTC.SelectedIndex = 2
+                    Popup(days.ContextMenuDayTable)
+                    offered.Add(days.MenuItemPaste.Enabled)
+                    days.MenuItemPaste.PerformClick()
+
+                    dlg.SeasonTableCtrl.MenuItemCopy.PerformClick()
+                    ' A season table is no day table.
+                    Popup(days.ContextMenuDayTable)
+                    offered.Add(days.MenuItemPaste.Enabled)
+                    dlg.SeasonTabCtrl.SelectedIndex = 1
+                    Popup(dlg.SeasonTableCtrl.ContextMenuSeasonTable)
+                    offered.Add(dlg.SeasonTableCtrl.MenuItemPaste.Enabled)
+                    dlg.SeasonTableCtrl.MenuItemPaste.PerformClick()
+                    f.DialogResult = DialogResult.OK
+                Else
+                    readBack.Add(DayText(data, "ACTIVE", 2))
+                    readBack.Add(SeasonText(data, "PASSIVE"))
+                    f.DialogResult = DialogResult.Cancel
+                End If
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                Assert.Contains("written", RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd))
+                RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+        Assert.Equal({True, False, True}, offered)
+        ' The tables differed before; after the paste the target holds the copied rows.
+        Assert.NotEqual(copied(0), copied(1))
+        Assert.NotEqual(copied(2), copied(3))
+        Assert.Equal({copied(0), copied(2)}, readBack)
+    End Sub
+
+    ''' <summary>
+    ''' An emptied standing charge of the tariff dialog is refused on leaving the field: it is marked
+    ''' with the error, and the charge written and read back is the one before.
+    ''' </summary>
+    <Fact>
+    Public Sub AnEmptyStandingChargeIsRefusedInTheTariffDialogAndTheChargeStays()
+        Dim seen As New List(Of String)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim confirmation As CommandConfirmationDialog = TryCast(f, CommandConfirmationDialog)
+                If confirmation IsNot Nothing Then confirmation.OK_Button.PerformClick() : Return True
+                Dim dlg As dlgTariffTableDS = TryCast(f, dlgTariffTableDS)
+                If dlg Is Nothing Then Return False
+                Dim charge As MaskedTextBox = dlg.mtbCurrentStandingCharge
+                seen.Add(charge.Text.Trim())
+                If seen.Count = 1 Then
+                    Dim before As String = charge.Text
+                    charge.Text = ""
+                    seen.Add(dlg.ValidateChildren().ToString() & "/" & (dlg.erpTariff.GetError(charge) <> ""))
+                    charge.Text = before
+                    f.DialogResult = DialogResult.OK
+                Else
+                    f.DialogResult = DialogResult.Cancel
+                End If
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "TariffTableDS", GuiCmdBase.CommandTypes.WriteCmd)
+                RunCommand(main, "TariffTableDS", GuiCmdBase.CommandTypes.WriteCmd)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+        Assert.Equal("False/True", seen(1))
+        Assert.Equal(seen(0), seen(2))
+        Assert.NotEqual("", seen(0))
+    End Sub
+
+    ''' <summary>
+    ''' The reset-date codes: every day at 14:00 is "FFFFFFFFFF" with time "0E000000", the 15th of
+    ''' each month "FFFFFF0FFF", a disabled schedule all zeros; each code is read back into the
+    ''' dialog as the same choice.
+    ''' </summary>
+    <Fact>
+    Public Sub ResetDatesAreCodedForTheMeterAndDecodedBackIntoTheDialog()
+        Dim opened As Integer = 0
+        Dim shown As New List(Of String)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim dlg As dlgMeterReset = TryCast(f, dlgMeterReset)
+                If dlg Is Nothing Then Return False
+                opened += 1
+                shown.Add(dlg.cbenableall.Checked & "/" & dlg.rbEveryDay.Checked & "/" & dlg.rbFollowingDays.Checked & "/" & dlg.cbotime.SelectedIndex & "/" & dlg.cboday1.SelectedIndex)
+                Select Case opened
+                    Case 1
+                        dlg.rbEveryDay.Checked = True
+                        dlg.cbotime.SelectedIndex = 14
+                    Case 2
+                        dlg.rbFollowingDays.Checked = True
+                        dlg.cbday1.Checked = True
+                        dlg.cboday1.SelectedIndex = 14
+                        dlg.cbday2.Checked = False
+                    Case 3
+                        dlg.cbenableall.Checked = False
+                End Select
+                f.DialogResult = If(opened < 4, DialogResult.OK, DialogResult.Cancel)
+                Return True
+            End Function
+        Dim codes As New List(Of String)
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                Dim unit As NORLANIA.dMAP110.Server.SimulatedMeter = CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter
+                For run As Integer = 1 To 4
+                    RunCommand(main, "MeterReset", GuiCmdBase.CommandTypes.WriteCmd)
+                    codes.Add(unit.GetValue("MeterReset", "TimeDateArray_Date_0") & "/" & unit.GetValue("MeterReset", "TimeDateArray_Time_0"))
+                Next
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+        Assert.Equal({"FFFFFFFFFF/0E000000", "FFFFFF0FFF/0E000000", "0000000000/00000000", "0000000000/00000000"}, codes)
+        Assert.Equal("True/True/False/14/", shown(1).Substring(0, shown(1).LastIndexOf("/"c) + 1))
+        Assert.Equal("True/False/True/14/14", shown(2))
+        Assert.Equal("False", shown(3).Split("/"c)(0))
+    End Sub
+
+    ''' <summary>
+    ''' The activation time of the passive calendar: the meter's date (1 January 2025) is shown; a
+    ''' date chosen is written as a DLMS date and time (year, month, day, weekday) and read back as
+    ''' that date; switched off it is written open (FFFF...) and read back as not used with
+    ''' 1 January 2037.
+    ''' </summary>
+    <Fact>
+    Public Sub ThePassiveCalendarsActivationDateIsCodedAsDlmsDateAndReadBack()
+        Dim opened As Integer = 0
+        Dim shown As New List(Of String)
+        Dim written As New List(Of String)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim confirmation As CommandConfirmationDialog = TryCast(f, CommandConfirmationDialog)
+                If confirmation IsNot Nothing Then confirmation.OK_Button.PerformClick() : Return True
+                Dim dlg As TouDlg = TryCast(f, TouDlg)
+                If dlg Is Nothing Then Return False
+                opened += 1
+                shown.Add(dlg.activatePassiveTOUcb.Checked & "/" & dlg.ActivationDate.Value.ToString("yyyy-MM-dd", Globalization.CultureInfo.InvariantCulture))
+                Select Case opened
+                    Case 1
+                        dlg.activatePassiveTOUcb.Checked = True
+                        dlg.ActivationDate.Value = New Date(2027, 3, 1)
+                    Case 2
+                        dlg.activatePassiveTOUcb.Checked = False
+                End Select
+                Dim text As String = CalendarText(dlg)
+                Dim start As Integer = text.IndexOf("<ACTIVATION_TIME>") + "<ACTIVATION_TIME>".Length
+                written.Add(text.Substring(start, text.IndexOf("</ACTIVATION_TIME>") - start))
+                f.DialogResult = If(opened < 3, DialogResult.OK, DialogResult.Cancel)
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                For run As Integer = 1 To 3
+                    RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd)
+                Next
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+        Assert.Equal({"True/2025-01-01", "True/2027-03-01", "False/2037-01-01"}, shown)
+        ' 2027 = 07EB, March 1st, a Monday (weekday 1).
+        Assert.StartsWith("07EB030101", written(0))
+        Assert.Equal("FFFFFFFFFFFFFFFFFF8000FF", written(1))
     End Sub
 
 End Class

@@ -24,7 +24,7 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
         ''' <summary>All names, in column order.</summary>
         Public Shared ReadOnly All() As String = {ObjectLogicalName, VisibleObjectLogicalName, ObjectClassId, ObjectClassSubtypeId, AttributeIndex,
                                                  DeviceSpecificAttributeReference, FieldType, FieldUnit, FieldMultiplicator, FieldStructDataIndex,
-                                                 DataType, Format, SpecialCaption, SpecialColor, SpecialFormat, SpecialShowUnit}
+                                                 DataType, Format, SpecialCaption}
     End Class
 
     ''' <summary>

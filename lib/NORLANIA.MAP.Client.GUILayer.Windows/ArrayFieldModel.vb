@@ -258,22 +258,57 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
                 lColumn.DefaultValue = "-1"
                 lGridData.TableInfos.Columns.Add(lColumn)
             End If
+            ' The column-info columns are built by the overridable InitArrayColumnInfoTable on a
+            ' scratch data set, then those missing here are added, so a derived model's extra
+            ' columns are added once to a new, loaded or re-used data set alike.
+            Dim lOwn As ArrayFieldDataSet = m_GridData
+            Dim lScratch As New ArrayFieldDataSet()
+            m_GridData = lScratch
+            Try
+                InitArrayColumnInfoTable()
+            Finally
+                m_GridData = lOwn
+            End Try
+            For Each lTemplate As DataColumn In lScratch.ColumnInfos.Columns
+                If Not lGridData.ColumnInfos.Columns.Contains(lTemplate.ColumnName) Then
+                    Dim lColumn As New DataColumn(lTemplate.ColumnName, lTemplate.DataType)
+                    lColumn.ColumnMapping = lTemplate.ColumnMapping
+                    lColumn.DefaultValue = lTemplate.DefaultValue
+                    lGridData.ColumnInfos.Columns.Add(lColumn)
+                    lColumn.AllowDBNull = lTemplate.AllowDBNull
+                End If
+            Next
+            lScratch.Dispose()
+        End Sub
+
+        ''' <summary>
+        ''' Adds the column-info columns (one per ColumnInfoNames member) to GridData.ColumnInfos;
+        ''' derived models add their own after calling this. Returns the number of columns.
+        ''' </summary>
+        Public Overridable Function InitArrayColumnInfoTable() As Integer
             For Each lName As String In ColumnInfoNames.All
-                If Not lGridData.ColumnInfos.Columns.Contains(lName) Then
+                If Not GridData.ColumnInfos.Columns.Contains(lName) Then
                     Dim lColumn As New DataColumn(lName, GetType(String))
                     lColumn.ColumnMapping = MappingType.Attribute
                     If lName <> ColumnInfoNames.FieldUnit Then
                         lColumn.DefaultValue = String.Empty
                     End If
-                    lGridData.ColumnInfos.Columns.Add(lColumn)
+                    GridData.ColumnInfos.Columns.Add(lColumn)
                 End If
             Next
-        End Sub
+            Return GridData.ColumnInfos.Columns.Count
+        End Function
+
+        ''' <summary>Name given to the grid's data set (GridData.DataSetName) when it is bound; empty keeps the default.</summary>
+        Public Overridable Property ArrayFieldDataSetName As String = String.Empty
 
         ''' <summary>Binds the model to aGridData (or a new, empty data set).</summary>
         Public Overridable Sub InitDataBinding(Optional ByVal aGridData As ArrayFieldDataSet = Nothing, Optional ByVal aDoResumeLayout As Boolean = False)
             m_GridData = If(aGridData, New ArrayFieldDataSet())
             InitArrayInfoTable(m_GridData)
+            If Not String.IsNullOrEmpty(ArrayFieldDataSetName) Then
+                m_GridData.DataSetName = ArrayFieldDataSetName
+            End If
             RaiseEvent DataBindingInitialized(Me, New BooleanValueEventArgs(aDoResumeLayout))
         End Sub
 
@@ -334,6 +369,11 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
                 End If
                 Dim lColumn As DataColumn = CreateDataColumnAt(lColumnIndex, lTemplate(lIndex), Not EditEnabled)
                 If Not m_GridData.Items.Columns.Contains(lColumn.ColumnName) Then
+                    ' A derived model may change the column's data type in its column info after
+                    ' the base created the column (e.g. to text for a special format).
+                    If lColumn.DataType IsNot GridColumnDataType(lColumnIndex) AndAlso Not String.IsNullOrEmpty(GetInfo(lColumnIndex, ColumnInfoNames.DataType)) Then
+                        lColumn.DataType = GridColumnDataType(lColumnIndex)
+                    End If
                     m_GridData.Items.Columns.Add(lColumn)
                 End If
             Next

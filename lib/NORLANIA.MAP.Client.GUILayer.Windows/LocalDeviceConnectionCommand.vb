@@ -85,6 +85,14 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             Public Sub AbortSession() Implements ILocalDeviceConnection.AbortSession
                 m_Command.Disconnect()
             End Sub
+
+            Public Sub UngetSession() Implements ILocalDeviceConnection.UngetSession
+                m_Command.Disconnect()
+            End Sub
+
+            Public Sub ResetSessionError() Implements ILocalDeviceConnection.ResetSessionError
+                m_Command.SetError(Nothing)
+            End Sub
         End Class
 
     End Class

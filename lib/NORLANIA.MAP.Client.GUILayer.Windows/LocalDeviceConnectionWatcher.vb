@@ -22,6 +22,8 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
 
         Public Property ErrorHandlingSilentModeRequired As Boolean = False Implements IDeviceConnectionWatchingBase.ErrorHandlingSilentModeRequired
 
+        Public Property ShowCancelCommunicationAsError As Boolean = True Implements ILocalDeviceConnectionWatching.ShowCancelCommunicationAsError
+
         Public ReadOnly Property LocalConnectionState As ILocalDeviceConnectionWatching.LocalConnectionStates Implements ILocalDeviceConnectionWatching.LocalConnectionState
             Get
                 If m_Command Is Nothing Then Return ILocalDeviceConnectionWatching.LocalConnectionStates.LocalConnectionDisconnected

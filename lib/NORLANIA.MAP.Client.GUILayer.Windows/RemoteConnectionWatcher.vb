@@ -7,6 +7,7 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
     ''' connected or disconnected.
     ''' </summary>
     Public Class RemoteConnectionWatcher
+        Implements IRemoteDeviceConnectionWatching
 
         Private m_IsRemoteConnectionConnected As Boolean = False
         Private m_RemoteConnectionErrorMessage As String = Nothing
@@ -14,7 +15,16 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
         Public Event IsRemoteConnectionConnectedChanged(ByVal sender As Object, ByVal e As BooleanValueEventArgs)
         Public Event IsRemoteConnectionDisconnectedChanged(ByVal sender As Object, ByVal e As BooleanValueEventArgs)
 
-        Public ReadOnly Property IsRemoteConnectionConnected As Boolean
+        Public Property ErrorHandlingSilentModeRequired As Boolean = False Implements IDeviceConnectionWatchingBase.ErrorHandlingSilentModeRequired
+
+        Public ReadOnly Property IsRemoteConnectionConnected As Boolean Implements IRemoteDeviceConnectionWatching.IsRemoteConnectionConnected
+            Get
+                Return m_IsRemoteConnectionConnected
+            End Get
+        End Property
+
+        ''' <summary>An open remote connection may be hung up by the user.</summary>
+        Public ReadOnly Property IsRemoteConnectionAbortAllowed As Boolean Implements IRemoteDeviceConnectionWatching.IsRemoteConnectionAbortAllowed
             Get
                 Return m_IsRemoteConnectionConnected
             End Get

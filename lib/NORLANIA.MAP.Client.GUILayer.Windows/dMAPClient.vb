@@ -166,6 +166,8 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             m_Session = GetNewClientSession()
             If m_Session Is Nothing Then m_Session = New dMAPClientSession(Me, False)
 
+            LoadMRUList()
+
             m_IsBaseInitialized = True
         End Sub
 
@@ -620,7 +622,33 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             UpdateMRUMenu()
         End Sub
 
-        Private Sub UpdateMRUMenu()
+        ''' <summary>
+        ''' Reads the recently used files from the user settings (as the last run saved them; the
+        ''' settings are read from the file once per process).
+        ''' </summary>
+        Private Sub LoadMRUList()
+            Try
+                If dMAPClientSettings.Default.MRUFiles IsNot Nothing Then m_MRUFiles.AddRange(dMAPClientSettings.Default.MRUFiles.Cast(Of String)().Take(MRU_MAX_COUNT))
+            Catch ex As Exception
+                m_Tracer.Trace(String.Format("LoadMRUList ERROR: {0}", ex.Message), TracingDataSet.VerboseLevels.Fail)
+            End Try
+            UpdateMRUMenu(False)
+        End Sub
+
+        ''' <summary>
+        ''' Shows the recently used files in the menu and, when aSave, keeps them in the user settings.
+        ''' </summary>
+        Private Sub UpdateMRUMenu(Optional ByVal aSave As Boolean = True)
+            If aSave Then
+                Try
+                    Dim files As New Specialized.StringCollection()
+                    files.AddRange(m_MRUFiles.ToArray())
+                    dMAPClientSettings.Default.MRUFiles = files
+                    dMAPClientSettings.Default.Save()
+                Catch ex As Exception
+                    m_Tracer.Trace(String.Format("Saving the recent files ERROR: {0}", ex.Message), TracingDataSet.VerboseLevels.Fail)
+                End Try
+            End If
             RecentFilesToolStripMenuItem.DropDownItems.Clear()
             For i As Integer = 0 To m_MRUFiles.Count - 1
                 Dim fileName As String = m_MRUFiles(i)

@@ -147,6 +147,20 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             UpdateGuiState(New Nullable(Of Boolean)())
         End Sub
 
+        ''' <summary>
+        ''' Hangs up the remote connection when it is up, else dials the address of the selected
+        ''' connection.
+        ''' </summary>
+        Public Sub ChangeRemoteConnectionState()
+            If m_RemoteConnectionWatcher.IsRemoteConnectionConnected OrElse m_RemoteConnectionWatcher.IsRemoteConnectionAbortAllowed Then
+                m_ThreadedRemoteConnection.Disconnect()
+            Else
+                Dim lConnection As DeviceCommunicationDataSet.DeviceCommunicationChannelRelationsRow = m_DeviceConnectionSettings.SelectedConnection
+                m_ThreadedRemoteConnection.Connect(If(lConnection Is Nothing, String.Empty, lConnection.ActivePhysicalRemoteAddress))
+            End If
+            UpdateGuiState(New Nullable(Of Boolean)())
+        End Sub
+
 #End Region
 
 #Region " GUI state "

@@ -13,6 +13,10 @@ Namespace NORLANIA.MAP.Common
             DateTime = 0
             [Date] = 1
             Time = 2
+            ''' <summary>Date and time in local time (as DateTime).</summary>
+            LocalTime = 3
+            ''' <summary>The local time of day only (as Time).</summary>
+            CosemLocalTime = 4
         End Enum
 
         ''' <summary>Byte value of a subfield that is "not specified".</summary>
@@ -249,7 +253,7 @@ Namespace NORLANIA.MAP.Common
             Select Case aResultType
                 Case ToTextResultTypes.Date
                     Return lValue.Value.ToString("d", CultureInfo.CurrentCulture)
-                Case ToTextResultTypes.Time
+                Case ToTextResultTypes.Time, ToTextResultTypes.CosemLocalTime
                     Return lValue.Value.ToString("T", CultureInfo.CurrentCulture)
                 Case Else
                     Return lValue.Value.ToString("G", CultureInfo.CurrentCulture)

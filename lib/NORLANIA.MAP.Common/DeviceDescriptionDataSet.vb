@@ -726,7 +726,7 @@ Namespace NORLANIA.MAP.Common
                 Columns.Add("AttributeLocalName", GetType(String))
                 Columns.Add("AttributeValueExpression", GetType(String))
                 Columns.Add("AccessRight", GetType(String))
-                Columns.Add("AttributeAccessSelector", GetType(Integer))
+                Columns.Add("AttributeAccessSelector", GetType(String))
                 Columns.Add("Selected", GetType(Boolean))
                 Constraints.Add(New UniqueConstraint(TableName & "Key", lId, True))
             End Sub
@@ -762,25 +762,25 @@ Namespace NORLANIA.MAP.Common
                 Return Nothing
             End Function
 
-            ''' <summary>The first error text of the attribute, its fields and their child fields ("" if none).</summary>
+            ''' <summary>The first error text of the attribute, its fields and their child fields (Nothing if none, as the callers test).</summary>
             Public Shared Function GetFirstError(ByVal aRow As DataRow) As String
-                If aRow Is Nothing Then Return String.Empty
+                If aRow Is Nothing Then Return Nothing
                 If aRow.HasErrors Then Return FirstErrorOf(aRow)
                 Dim lAttr As AttributesRow = TryCast(aRow, AttributesRow)
                 If lAttr IsNot Nothing Then
                     For Each lField As FieldsRow In lAttr.ChildFields
                         Dim lText As String = GetFirstError(lField)
-                        If lText.Length > 0 Then Return lText
+                        If Not String.IsNullOrEmpty(lText) Then Return lText
                     Next
                 End If
                 Dim lFieldRow As FieldsRow = TryCast(aRow, FieldsRow)
                 If lFieldRow IsNot Nothing Then
                     For Each lChild As FieldsRow In lFieldRow.ChildFields
                         Dim lText As String = GetFirstError(lChild)
-                        If lText.Length > 0 Then Return lText
+                        If Not String.IsNullOrEmpty(lText) Then Return lText
                     Next
                 End If
-                Return String.Empty
+                Return Nothing
             End Function
 
             Protected Overrides Function NewRowFromBuilder(ByVal aBuilder As DataRowBuilder) As DataRow
@@ -854,12 +854,12 @@ Namespace NORLANIA.MAP.Common
             End Property
 
             ''' <summary>Selective access selector of the next read (1 = range, 2 = entry); null = whole attribute.</summary>
-            Public Property AttributeAccessSelector As Integer
+            Public Property AttributeAccessSelector As String
                 Get
-                    Return GetInt(Me, "AttributeAccessSelector")
+                    Return GetString(Me, "AttributeAccessSelector")
                 End Get
-                Set(value As Integer)
-                    Me("AttributeAccessSelector") = value
+                Set(value As String)
+                    Me("AttributeAccessSelector") = If(value Is Nothing, CObj(DBNull.Value), value)
                 End Set
             End Property
             Public Function IsAttributeAccessSelectorNull() As Boolean
@@ -904,7 +904,7 @@ Namespace NORLANIA.MAP.Common
             ''' <summary>True when the attribute or one of its fields carries a row error.</summary>
             Public ReadOnly Property HasOwnOrChildErrors As Boolean
                 Get
-                    Return AttributesDataTable.GetFirstError(Me).Length > 0 OrElse HasErrors
+                    Return Not String.IsNullOrEmpty(AttributesDataTable.GetFirstError(Me)) OrElse HasErrors
                 End Get
             End Property
         End Class
@@ -973,7 +973,7 @@ Namespace NORLANIA.MAP.Common
             ''' </summary>
             Public Function GetSelectorParameterFieldAt(ByVal aAttribute As AttributesRow, ByVal aSelector As Integer) As FieldsRow
                 If aAttribute Is Nothing Then Return Nothing
-                Return FindByFieldName(aAttribute.AttributeName & ".Selector" & aSelector.ToString(CultureInfo.InvariantCulture))
+                Return FindByFieldNameOf(aAttribute, aAttribute.AttributeName & ".Selector" & aSelector.ToString(CultureInfo.InvariantCulture))
             End Function
 
             ''' <summary>
@@ -982,7 +982,7 @@ Namespace NORLANIA.MAP.Common
             ''' </summary>
             Public Function GetSelectorResponseFieldAt(ByVal aAttribute As AttributesRow, ByVal aSelector As Integer) As FieldsRow
                 If aAttribute Is Nothing Then Return Nothing
-                Dim lRow As FieldsRow = FindByFieldName(aAttribute.AttributeName & ".Selector" & aSelector.ToString(CultureInfo.InvariantCulture) & "Response")
+                Dim lRow As FieldsRow = FindByFieldNameOf(aAttribute, aAttribute.AttributeName & ".Selector" & aSelector.ToString(CultureInfo.InvariantCulture) & "Response")
                 If lRow Is Nothing Then
                     Dim lFields As FieldsRow() = aAttribute.ChildFields
                     If lFields.Length > 0 Then lRow = lFields(0)

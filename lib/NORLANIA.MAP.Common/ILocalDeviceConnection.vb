@@ -21,6 +21,16 @@ Namespace NORLANIA.MAP.Common
         ''' </summary>
         Sub AbortSession()
 
+        ''' <summary>
+        ''' Releases the session the connection holds, so that the next command opens a new one.
+        ''' </summary>
+        Sub UngetSession()
+
+        ''' <summary>
+        ''' Clears the error the last session left on the connection.
+        ''' </summary>
+        Sub ResetSessionError()
+
     End Interface
 
 End Namespace

@@ -26,6 +26,8 @@ Namespace NORLANIA.MAP.Common
         ReadOnly Property IsLocalConnectionAbortAllowed As Boolean
         ''' <summary>The last connection error, or Nothing.</summary>
         ReadOnly Property LocalConnectionErrorMessage As String
+        ''' <summary>True: a communication the user cancelled is reported as an error.</summary>
+        Property ShowCancelCommunicationAsError As Boolean
 
         Event LocalConnectionStateChanged As EventHandler(Of LocalConnectionStateEventArgs)
         Event IsLocalConnectionAbortAllowedChanged As EventHandler(Of BooleanValueEventArgs)

@@ -10,6 +10,10 @@ Namespace NORLANIA.MAP.Server
         Public Enum WriteModes
             ''' <summary>The description as it is (with its schema, so that Open reads it back).</summary>
             Normal = 0
+            ''' <summary>Like Normal (the schema is always written).</summary>
+            WriteSchema = Normal
+            ''' <summary>Like Normal (file names in the description stay relative).</summary>
+            Relativ = Normal
         End Enum
 
         ''' <summary>

@@ -21,6 +21,8 @@ Namespace NORLANIA.MAP.Server
             keep
             ''' <summary>Objects are kept or dropped attribute by attribute (only the selected ones are written).</summary>
             Attribute
+            ''' <summary>Like Attribute (only the selected attributes are written).</summary>
+            Full = Attribute
         End Enum
 
         ''' <summary>Which model file is taken and how it is put into the target.</summary>
@@ -61,6 +63,7 @@ Namespace NORLANIA.MAP.Server
             If lFileName Is Nothing Then
                 Trace(aTracer, String.Format(CultureInfo.InvariantCulture, "No model file for model '{0}', firmware '{1}' ({2}).", aModelID, aFirmware, aModelType))
                 If Not lKeep Then aTarget.Clear()
+                lLoaded = LoadClassTemplates(aModelType, aSourceDescription, aTarget)
             Else
                 lLoaded = DeviceDescriptionDocument.Open(lFileName, aTarget, aTracer, 0, aProgress, ModelFilterResolutions.None, lKeep)
             End If

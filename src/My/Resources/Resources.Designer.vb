@@ -2285,5 +2285,77 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend ReadOnly Property IDS_MBUS_PRIMARY_ADDRESS() As String
+            Get
+                Return ResourceManager.GetString("IDS_MBUS_PRIMARY_ADDRESS", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_MBUS_IDENTIFICATION_NUMBER() As String
+            Get
+                Return ResourceManager.GetString("IDS_MBUS_IDENTIFICATION_NUMBER", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_MBUS_CAPTURE_PERIOD() As String
+            Get
+                Return ResourceManager.GetString("IDS_MBUS_CAPTURE_PERIOD", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_MBUS_PRIMARY_ADDRESS_RANGE() As String
+            Get
+                Return ResourceManager.GetString("IDS_MBUS_PRIMARY_ADDRESS_RANGE", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_MBUS_IDENTIFICATION_DIGITS() As String
+            Get
+                Return ResourceManager.GetString("IDS_MBUS_IDENTIFICATION_DIGITS", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_MBUS_SCHEDULER_ENABLED() As String
+            Get
+                Return ResourceManager.GetString("IDS_MBUS_SCHEDULER_ENABLED", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_MBUS_SCHEDULER_TIME() As String
+            Get
+                Return ResourceManager.GetString("IDS_MBUS_SCHEDULER_TIME", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_MBUS_SCHEDULER_TIME_FORMAT() As String
+            Get
+                Return ResourceManager.GetString("IDS_MBUS_SCHEDULER_TIME_FORMAT", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_MBUS_CONFIGURATION() As String
+            Get
+                Return ResourceManager.GetString("IDS_MBUS_CONFIGURATION", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_COMM_SETTINGS_TITLE() As String
+            Get
+                Return ResourceManager.GetString("IDS_COMM_SETTINGS_TITLE", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_COMM_SETTINGS_HANDSHAKE() As String
+            Get
+                Return ResourceManager.GetString("IDS_COMM_SETTINGS_HANDSHAKE", resourceCulture)
+            End Get
+        End Property
+
+        Friend ReadOnly Property IDS_COMM_SETTINGS_RANGE() As String
+            Get
+                Return ResourceManager.GetString("IDS_COMM_SETTINGS_RANGE", resourceCulture)
+            End Get
+        End Property
+
     End Module
 End Namespace
