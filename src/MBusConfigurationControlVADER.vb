@@ -147,7 +147,8 @@ Public Class MBusConfigurationControlVADER
         m_ParentDialog.TabControl1.TabPages(0).ImageIndex = -1
         ' Only controls inside grpConfigMBus are checked, and any error text among them blocks OK
         ' and marks the first tab.
-        For Each actControl As Control In grpConfigMBus.Controls
+        ' (Mono's ErrorProvider adds its icon controls to the parent when asked: loop over a copy, skip them.)
+        For Each actControl As Control In grpConfigMBus.Controls.Cast(Of Control)().Where(Function(c) c.GetType().DeclaringType IsNot GetType(ErrorProvider)).ToArray()
             Dim errorText As String = MBusConfigErrorProvider.GetError(actControl)
             If Not String.IsNullOrEmpty(errorText) Then
                 m_ParentDialog.OK_Button.Enabled = False

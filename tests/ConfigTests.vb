@@ -10,27 +10,6 @@ Imports NORLANIA.MAP.Licensing
 <Collection("Main window")>
 Public Class ConfigTests
 
-    ''' <summary>
-    ''' Answers the n-th dialog of type T with the n-th of aAnswers (which clicks its button or
-    ''' closes it), a dialog beyond them with Cancel, and the write confirmation with OK.
-    ''' </summary>
-    Private Shared Function Answer(Of T As Form)(ByVal ParamArray aAnswers As Action(Of T)()) As Func(Of Form, Boolean)
-        Dim count As Integer = 0
-        Return Function(f As Form)
-                   Dim dialog As T = TryCast(f, T)
-                   Dim confirmation As CommandConfirmationDialog = TryCast(f, CommandConfirmationDialog)
-                   If dialog IsNot Nothing Then
-                       count += 1
-                       If count <= aAnswers.Length Then aAnswers(count - 1)(dialog) Else dialog.DialogResult = DialogResult.Cancel
-                   ElseIf confirmation IsNot Nothing Then
-                       confirmation.OK_Button.PerformClick()
-                   Else
-                       Return False
-                   End If
-                   Return True
-               End Function
-    End Function
-
     ''' <summary>Starts the main window as a professional user, runs aJob and closes the window.</summary>
     Private Shared Sub WithMainWindow(ByVal aWatcher As ModalFormWatcher, ByVal aJob As Action(Of dMAP110))
         Dim main As dMAP110 = StartMainWindow(aWatcher)
@@ -373,6 +352,57 @@ Public Class ConfigTests
         Assert.Equal({False, False, False, True, False, False, True}, okEnabled)
         Assert.Equal({"", "The primary address must be a whole number from 0 to 250.", "The identification number must have 8 digits."}, messages)
         Assert.Equal("5|02:00:00", shown)
+    End Sub
+
+    ''' <summary>Configuration ID, address and each register's row and unit of the E355 M-Bus dialog.</summary>
+    Private Shared Function VaderValues(ByVal aDialog As dlgMBusConfigurationVADER) As String
+        Dim config As MBusConfigurationControlVADER = DirectCast(aDialog.TabControl1.TabPages(0).Controls(0), MBusConfigurationControlVADER)
+        Dim text As String = config.lblConfigIDValue.Text & "|" & config.tbMBusAddress.Text
+        For i As Integer = 1 To 4
+            Dim register As MBusRegisterControlVADER = DirectCast(aDialog.TabControl1.TabPages(i).Controls(0), MBusRegisterControlVADER)
+            text &= "|" & register.cboMBusValue.SelectedIndex & " " & register.Unit
+        Next
+        Return text
+    End Function
+
+    <Fact>
+    Public Sub MBusConfigurationOfAnE355IsReadBackAndAnUnknownPortBlocksOk()
+        Dim shown As New List(Of String)
+        Dim portError As String = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgMBusConfigurationVADER)(
+            Sub(d)
+                shown.Add(VaderValues(d))
+                DirectCast(d.TabControl1.TabPages(0).Controls(0), MBusConfigurationControlVADER).tbMBusAddress.Text = "17"
+                ' Register 3 becomes row 13: energy in kWh, scaler 1, no VIFE (stored empty).
+                DirectCast(d.TabControl1.TabPages(3).Controls(0), MBusRegisterControlVADER).cboMBusValue.SelectedIndex = 13
+                d.OK_Button.PerformClick()
+            End Sub,
+            Sub(d)
+                shown.Add(VaderValues(d))
+                d.Cancel_Button.PerformClick()
+            End Sub,
+            Sub(d)
+                Dim config As MBusConfigurationControlVADER = DirectCast(d.TabControl1.TabPages(0).Controls(0), MBusConfigurationControlVADER)
+                portError = config.MBusConfigErrorProvider.GetError(config.cboPort) & "|" & d.OK_Button.Enabled
+                config.tbMBusAddress.Text = "20"
+                d.OK_Button.PerformClick()
+                d.Cancel_Button.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        Dim meter As NORLANIA.dMAP110.Server.SimulatedMeter = CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter
+                                        meter.ModelId = "E355A01"
+                                        Assert.Contains("M-Bus device 1 configuration written.", RunCommand(main, "MBusConfig1", GuiCmdBase.CommandTypes.WriteCmd))
+                                        RunCommand(main, "MBusConfig1", GuiCmdBase.CommandTypes.WriteCmd)
+                                        ' A wireless port ("w") on a meter without wireless M-Bus is flagged and OK stays off.
+                                        meter.SetValue("MBusConfig1E355", "ConfigId", "6E63644930303077")
+                                        RunCommand(main, "MBusConfig1", GuiCmdBase.CommandTypes.WriteCmd)
+                                        Assert.Equal("17", meter.GetValue("MBusConfig1E355", "PrimaryAddress"))
+                                        Assert.Equal("", meter.GetValue("MBusConfig1E355", "VIFE3"))
+                                    End Sub)
+        End Using
+        Assert.Equal({"ncdI000W|5|1 Volume|2 CorrectedVolume|11 EnergyWattHour|0 NoUnit",
+                      "ncdI000W|17|1 Volume|2 CorrectedVolume|13 EnergyWattHour|0 NoUnit"}, shown)
+        Assert.Equal("Value OUT OF Range|False", portError)
     End Sub
 
     <Fact>

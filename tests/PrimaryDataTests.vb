@@ -13,27 +13,6 @@ Public Class PrimaryDataTests
     Private Const PVA As String = "PrimaryValuesAdaption"
 
     ''' <summary>
-    ''' Answers the n-th dialog of type T with the n-th of aAnswers, a dialog beyond them with
-    ''' Cancel, and the write confirmation with OK.
-    ''' </summary>
-    Private Shared Function Answer(Of T As Form)(ByVal ParamArray aAnswers As Action(Of T)()) As Func(Of Form, Boolean)
-        Dim count As Integer = 0
-        Return Function(f As Form)
-                   Dim dialog As T = TryCast(f, T)
-                   Dim confirmation As CommandConfirmationDialog = TryCast(f, CommandConfirmationDialog)
-                   If dialog IsNot Nothing Then
-                       count += 1
-                       If count <= aAnswers.Length Then aAnswers(count - 1)(dialog) Else dialog.DialogResult = DialogResult.Cancel
-                   ElseIf confirmation IsNot Nothing Then
-                       confirmation.OK_Button.PerformClick()
-                   Else
-                       Return False
-                   End If
-                   Return True
-               End Function
-    End Function
-
-    ''' <summary>
     ''' Starts the main window as a professional user with a transformer-operated meter of one
     ''' measuring element (model E650C05: primary values, losses), runs aJob and closes the window.
     ''' </summary>

@@ -142,6 +142,12 @@ Namespace NORLANIA.MAP.Common
             REACTIVE_ENERGY = 2
             ApparentEnergy = 3
             APPARENT_ENERGY = 3
+            ' Units of the M-Bus registers, numbered as the DLMS unit codes.
+            Volume = 13
+            CorrectedVolume = 14
+            EnergyJoule = 25
+            EnergyWattHour = 30
+            NoUnit = 255
         End Enum
 
         ''' <summary>Attribute indexes of the profile generic class.</summary>

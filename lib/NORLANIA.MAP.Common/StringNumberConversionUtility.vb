@@ -28,7 +28,10 @@ Namespace NORLANIA.MAP.Common
         Private Shared Function Hex2ULong(ByVal aHex As String) As ULong
             If String.IsNullOrEmpty(aHex) Then Return 0UL
             Dim lValue As ULong
-            If ULong.TryParse(aHex.Trim().Replace(" ", ""), NumberStyles.HexNumber, CultureInfo.InvariantCulture, lValue) Then Return lValue
+            Dim lHex As String = aHex.Trim().Replace(" ", "")
+            ' A VB ("&H4C") or C ("0x4C") hex prefix is allowed.
+            If lHex.StartsWith("&H", StringComparison.OrdinalIgnoreCase) OrElse lHex.StartsWith("0x", StringComparison.OrdinalIgnoreCase) Then lHex = lHex.Substring(2)
+            If ULong.TryParse(lHex, NumberStyles.HexNumber, CultureInfo.InvariantCulture, lValue) Then Return lValue
             Return 0UL
         End Function
 
