@@ -444,7 +444,7 @@ Namespace NORLANIA.dMAP110.Server
             For Each lValue As KeyValuePair(Of String, String) In aValues
                 Dim lRefusal As String = CheckValue(aCommandName, lFields, lValue.Key, lValue.Value)
                 If lRefusal IsNot Nothing Then
-                    Return String.Format(CultureInfo.InvariantCulture, "The device refused the value ({0}).", lRefusal)
+                    Return RefusalText(lRefusal)
                 End If
             Next
 
@@ -504,9 +504,24 @@ Namespace NORLANIA.dMAP110.Server
             Return Nothing
         End Function
 
-        Private Shared Function UnknownCommandText(ByVal aCommandName As String) As String
+        Friend Shared Function UnknownCommandText(ByVal aCommandName As String) As String
             Return String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", aCommandName, READ_ERROR_UNKNOWN)
         End Function
+
+        Friend Shared Function RefusalText(ByVal aRefusal As String) As String
+            Return String.Format(CultureInfo.InvariantCulture, "The device refused the value ({0}).", aRefusal)
+        End Function
+
+        ''' <summary>Sets (or adds) the header parameter aLabel; a value of Nothing leaves it as it is.</summary>
+        Friend Shared Sub SetParameter(ByVal aCmdHeader As CmdDataSet, ByVal aLabel As String, ByVal aValue As String)
+            If aValue Is Nothing Then Return
+            Dim lParameter As CmdDataSet.ParametersRow = aCmdHeader.Parameters.FindByLabel(aLabel)
+            If lParameter Is Nothing Then
+                aCmdHeader.Parameters.AddParametersRow(aCmdHeader.Command, aLabel, aValue)
+            Else
+                lParameter.StringValue = aValue
+            End If
+        End Sub
 
         ''' <summary>
         ''' Sorts a request type (a CmdDataSet.CmdTypes name) into read, write, execute or internal.

@@ -21,7 +21,7 @@ Namespace NORLANIA.dMAP110.Server
 
         Public Sub Execute(ByVal aMeter As SimulatedMeter, ByVal aCommandType As String, ByVal aCmdHeader As CmdDataSet, ByRef aCmdData As DataSet) Implements IMeterCommandHandler.Execute
             If Not aMeter.KnowsCommand(CMD_DIP_TABLE_PICASSO) Then
-                aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", CMD_DIP_TABLE_PICASSO, BlController.READ_ERROR_UNKNOWN))
+                aCmdHeader.Errors.AddErrorsRow("MAP", "", BlController.UnknownCommandText(CMD_DIP_TABLE_PICASSO))
                 Return
             End If
             Dim lValueBands As String = If(aMeter.GetValue(CMD_DIP_TABLE_PICASSO, "ValueBands"), "")

@@ -163,14 +163,6 @@ Namespace NORLANIA.dMAP110.Server
             Return Nothing
         End Function
 
-        Friend Shared Function UnknownCommandText(ByVal aCommandName As String) As String
-            Return String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", aCommandName, BlController.READ_ERROR_UNKNOWN)
-        End Function
-
-        Friend Shared Function RefusalText(ByVal aRefusal As String) As String
-            Return String.Format(CultureInfo.InvariantCulture, "The device refused the value ({0}).", aRefusal)
-        End Function
-
         ''' <summary>True for the request types that change the meter.</summary>
         Friend Shared Function IsWrite(ByVal aCommandType As String) As Boolean
             Dim lType As String = If(aCommandType, "").ToUpperInvariant()
@@ -220,7 +212,7 @@ Namespace NORLANIA.dMAP110.Server
         Public Sub Execute(ByVal aMeter As SimulatedMeter, ByVal aCommandType As String, ByVal aCmdHeader As CmdDataSet, ByRef aCmdData As DataSet) Implements IMeterCommandHandler.Execute
             Dim lCommandName As String = aCmdHeader.Command.CommandName
             If Not aMeter.KnowsCommand(lCommandName) Then
-                AddError(aCmdHeader, MeterClock.UnknownCommandText(lCommandName))
+                AddError(aCmdHeader, BlController.UnknownCommandText(lCommandName))
                 Return
             End If
 
@@ -263,7 +255,7 @@ Namespace NORLANIA.dMAP110.Server
                     End If
             End Select
 
-            If lRefusal IsNot Nothing Then AddError(aCmdHeader, MeterClock.RefusalText(lRefusal))
+            If lRefusal IsNot Nothing Then AddError(aCmdHeader, BlController.RefusalText(lRefusal))
         End Sub
 
 #Region "Time and date"
@@ -446,7 +438,7 @@ Namespace NORLANIA.dMAP110.Server
                 Return
             End If
             If MeterClock.IsWrite(aCommandType) Then
-                aErrors.Add(New KeyValuePair(Of String, String)("MAP", MeterClock.RefusalText("the command only reads the clock")))
+                aErrors.Add(New KeyValuePair(Of String, String)("MAP", BlController.RefusalText("the command only reads the clock")))
                 Return
             End If
             Dim lClock As DateTime = aMeter.Clock

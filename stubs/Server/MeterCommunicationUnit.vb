@@ -31,14 +31,14 @@ Namespace NORLANIA.dMAP110.Server
         Public Sub Execute(ByVal aMeter As SimulatedMeter, ByVal aCommandType As String, ByVal aCmdHeader As CmdDataSet, ByRef aCmdData As DataSet) Implements IMeterCommandHandler.Execute
             Dim lCommandName As String = aCmdHeader.Command.CommandName
             If Not aMeter.KnowsCommand(lCommandName) Then
-                aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", lCommandName, BlController.READ_ERROR_UNKNOWN))
+                aCmdHeader.Errors.AddErrorsRow("MAP", "", BlController.UnknownCommandText(lCommandName))
                 Return
             End If
             Dim lType As String = If(aCommandType, "").ToUpperInvariant()
             If lType.Contains("WRITE") OrElse lType.Contains("SET") OrElse lType.Contains("EXECUTE") Then
                 Dim lRefusal As String = Write(aMeter, lCommandName, TryCast(aCmdData, CmdKeyValueDataSet))
                 If lRefusal IsNot Nothing Then
-                    aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device refused the value ({0}).", lRefusal))
+                    aCmdHeader.Errors.AddErrorsRow("MAP", "", BlController.RefusalText(lRefusal))
                 End If
             Else
                 Dim lData As New CmdKeyValueDataSet
@@ -178,7 +178,7 @@ Namespace NORLANIA.dMAP110.Server
             If lType.Contains("WRITE") OrElse lType.Contains("SET") OrElse lType.Contains("EXECUTE") Then
                 Dim lRefusal As String = Send(aMeter, aRequest)
                 If lRefusal IsNot Nothing Then
-                    aErrors.Add(New KeyValuePair(Of String, String)("MAP", "The device refused the value (" & lRefusal & ")."))
+                    aErrors.Add(New KeyValuePair(Of String, String)("MAP", BlController.RefusalText(lRefusal)))
                     Return
                 End If
             Else

@@ -38,14 +38,14 @@ Namespace NORLANIA.dMAP110.Server
         Public Sub Execute(ByVal aMeter As SimulatedMeter, ByVal aCommandType As String, ByVal aCmdHeader As CmdDataSet, ByRef aCmdData As DataSet) Implements IMeterCommandHandler.Execute
             Dim lCommandName As String = aCmdHeader.Command.CommandName
             If Not aMeter.KnowsCommand(lCommandName) Then
-                aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", lCommandName, BlController.READ_ERROR_UNKNOWN))
+                aCmdHeader.Errors.AddErrorsRow("MAP", "", BlController.UnknownCommandText(lCommandName))
                 Return
             End If
 
             If IsWrite(aCommandType) Then
                 Dim lRefusal As String = Write(aMeter, lCommandName, aCmdHeader, TryCast(aCmdData, DeviceDescriptionDataSet))
                 If lRefusal IsNot Nothing Then
-                    aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device refused the value ({0}).", lRefusal))
+                    aCmdHeader.Errors.AddErrorsRow("MAP", "", BlController.RefusalText(lRefusal))
                 End If
             Else
                 aCmdData = Read(aMeter, lCommandName, aCmdHeader)
@@ -196,7 +196,7 @@ Namespace NORLANIA.dMAP110.Server
 
         Public Sub Execute(ByVal aMeter As SimulatedMeter, ByVal aCommandType As String, ByVal aCmdHeader As CmdDataSet, ByRef aCmdData As DataSet) Implements IMeterCommandHandler.Execute
             If Not aMeter.KnowsCommand(COMMAND_NAME) Then
-                aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", COMMAND_NAME, BlController.READ_ERROR_UNKNOWN))
+                aCmdHeader.Errors.AddErrorsRow("MAP", "", BlController.UnknownCommandText(COMMAND_NAME))
                 Return
             End If
 

@@ -44,7 +44,7 @@ Namespace NORLANIA.dMAP110.Server
         Public Sub Execute(ByVal aMeter As SimulatedMeter, ByVal aCommandType As String, ByVal aCmdHeader As CmdDataSet, ByRef aCmdData As DataSet) Implements IMeterCommandHandler.Execute
             Dim lCommandName As String = aCmdHeader.Command.CommandName
             If Not aMeter.KnowsCommand(lCommandName) Then
-                aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", lCommandName, BlController.READ_ERROR_UNKNOWN))
+                aCmdHeader.Errors.AddErrorsRow("MAP", "", BlController.UnknownCommandText(lCommandName))
                 Return
             End If
 
@@ -52,7 +52,7 @@ Namespace NORLANIA.dMAP110.Server
                 Case RequestKind.Write
                     Dim lRefusal As String = Write(aMeter, lCommandName, aCmdHeader, TryCast(aCmdData, DeviceDescriptionDataSet))
                     If lRefusal IsNot Nothing Then
-                        aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device refused the value ({0}).", lRefusal))
+                        aCmdHeader.Errors.AddErrorsRow("MAP", "", BlController.RefusalText(lRefusal))
                     End If
                 Case RequestKind.Read
                     aCmdData = Read(aMeter, lCommandName, aCmdHeader)
@@ -72,7 +72,7 @@ Namespace NORLANIA.dMAP110.Server
             For Each lValue As KeyValuePair(Of String, String) In aMeter.GetValues(aCommandName)
                 If lValue.Key.StartsWith(MODEL_PREFIX, StringComparison.Ordinal) OrElse lValue.Key.StartsWith(ACCESS_PREFIX, StringComparison.Ordinal) Then Continue For
                 If lValue.Key.StartsWith(PARAMETER_PREFIX, StringComparison.Ordinal) Then
-                    SetParameter(aCmdHeader, lValue.Key.Substring(PARAMETER_PREFIX.Length), lValue.Value)
+                    BlController.SetParameter(aCmdHeader, lValue.Key.Substring(PARAMETER_PREFIX.Length), lValue.Value)
                     Continue For
                 End If
 
@@ -86,15 +86,6 @@ Namespace NORLANIA.dMAP110.Server
             lData.AcceptChanges()
             Return lData
         End Function
-
-        Private Shared Sub SetParameter(ByVal aCmdHeader As CmdDataSet, ByVal aLabel As String, ByVal aValue As String)
-            Dim lParameter As CmdDataSet.ParametersRow = aCmdHeader.Parameters.FindByLabel(aLabel)
-            If lParameter Is Nothing Then
-                aCmdHeader.Parameters.AddParametersRow(aCmdHeader.Command, aLabel, aValue)
-            Else
-                lParameter.StringValue = aValue
-            End If
-        End Sub
 
         ''' <summary>
         ''' Adds the object, attribute and first field that a model ID names: "class_LN.attr" (an

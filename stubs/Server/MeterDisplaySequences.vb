@@ -32,31 +32,21 @@ Namespace NORLANIA.dMAP110.Server
 
         Public Sub Execute(ByVal aMeter As SimulatedMeter, ByVal aCommandType As String, ByVal aCmdHeader As CmdDataSet, ByRef aCmdData As DataSet) Implements IMeterCommandHandler.Execute
             If Not aMeter.KnowsCommand(COMMAND_NAME) Then
-                aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", COMMAND_NAME, BlController.READ_ERROR_UNKNOWN))
+                aCmdHeader.Errors.AddErrorsRow("MAP", "", BlController.UnknownCommandText(COMMAND_NAME))
                 Return
             End If
 
-            SetParameter(aCmdHeader, MAX_LENGTH, aMeter.GetValue(COMMAND_NAME, MeterConfigDeviceDescriptionHandler.PARAMETER_PREFIX & MAX_LENGTH))
-            SetParameter(aCmdHeader, TIMEOUT_MAX, aMeter.GetValue(COMMAND_NAME, MeterConfigDeviceDescriptionHandler.PARAMETER_PREFIX & TIMEOUT_MAX))
+            BlController.SetParameter(aCmdHeader, MAX_LENGTH, aMeter.GetValue(COMMAND_NAME, MeterConfigDeviceDescriptionHandler.PARAMETER_PREFIX & MAX_LENGTH))
+            BlController.SetParameter(aCmdHeader, TIMEOUT_MAX, aMeter.GetValue(COMMAND_NAME, MeterConfigDeviceDescriptionHandler.PARAMETER_PREFIX & TIMEOUT_MAX))
 
             Dim lType As String = If(aCommandType, "").ToUpperInvariant()
             If lType.Contains("SET") OrElse lType.Contains("WRITE") Then
                 Dim lRefusal As String = Write(aMeter, TryCast(aCmdData, CmdDisplaySequencesDataSet))
                 If lRefusal IsNot Nothing Then
-                    aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device refused the value ({0}).", lRefusal))
+                    aCmdHeader.Errors.AddErrorsRow("MAP", "", BlController.RefusalText(lRefusal))
                 End If
             Else
                 aCmdData = Read(aMeter)
-            End If
-        End Sub
-
-        Private Shared Sub SetParameter(ByVal aCmdHeader As CmdDataSet, ByVal aLabel As String, ByVal aValue As String)
-            If aValue Is Nothing Then Return
-            Dim lParameter As CmdDataSet.ParametersRow = aCmdHeader.Parameters.FindByLabel(aLabel)
-            If lParameter Is Nothing Then
-                aCmdHeader.Parameters.AddParametersRow(aCmdHeader.Command, aLabel, aValue)
-            Else
-                lParameter.StringValue = aValue
             End If
         End Sub
 

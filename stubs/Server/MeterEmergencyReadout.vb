@@ -35,7 +35,7 @@ Namespace NORLANIA.dMAP110.Server
             ElseIf TypeOf aCmdHeader Is CmdHeaderLoadProfileAnalysisDataSet Then
                 lRefusal = LoadProfileAnalysis(aMeter, DirectCast(aCmdHeader, CmdHeaderLoadProfileAnalysisDataSet), aCmdData)
             Else
-                lRefusal = String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", aCmdHeader.Command.CommandName, BlController.READ_ERROR_UNKNOWN)
+                lRefusal = BlController.UnknownCommandText(aCmdHeader.Command.CommandName)
             End If
             If lRefusal IsNot Nothing Then aCmdHeader.Errors.AddErrorsRow("MAP", "", lRefusal)
         End Sub
@@ -94,7 +94,7 @@ Namespace NORLANIA.dMAP110.Server
                 Return Nothing
             End If
             If Not s_Profiles.ContainsKey(lName) Then
-                Return String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", lName, BlController.READ_ERROR_UNKNOWN)
+                Return BlController.UnknownCommandText(lName)
             End If
 
             ' The buffer reads go out as GetProfileBuffer requests; the answer names them a read

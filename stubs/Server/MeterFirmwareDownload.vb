@@ -102,9 +102,9 @@ Namespace NORLANIA.dMAP110.Server
                         Return
                     End If
                     aCmdData = CreateModel(aMeter, lHeaderV2 IsNot Nothing)
-                    SetParameter(aCmdHeader, CmdHeaderFirmwareDownloadDataSet.PARAM_RESERVED_PROGRAM_CODE_BYTES, CodeBytes(aMeter).ToString(CultureInfo.InvariantCulture))
-                    SetParameter(aCmdHeader, CmdHeaderFirmwareDownloadDataSet.PARAM_RESERVED_ACTIVE_PARAMETER_DATA_BYTES, DataBytes(aMeter).ToString(CultureInfo.InvariantCulture))
-                    SetParameter(aCmdHeader, CmdHeaderFirmwareDownloadDataSet.PARAM_ACTIVATION_TIME_IN_SECONDS, If(aMeter.GetValue(CMD_FIRMWARE_DOWNLOAD, CmdHeaderFirmwareDownloadDataSet.PARAM_ACTIVATION_TIME_IN_SECONDS), "0"))
+                    BlController.SetParameter(aCmdHeader, CmdHeaderFirmwareDownloadDataSet.PARAM_RESERVED_PROGRAM_CODE_BYTES, CodeBytes(aMeter).ToString(CultureInfo.InvariantCulture))
+                    BlController.SetParameter(aCmdHeader, CmdHeaderFirmwareDownloadDataSet.PARAM_RESERVED_ACTIVE_PARAMETER_DATA_BYTES, DataBytes(aMeter).ToString(CultureInfo.InvariantCulture))
+                    BlController.SetParameter(aCmdHeader, CmdHeaderFirmwareDownloadDataSet.PARAM_ACTIVATION_TIME_IN_SECONDS, If(aMeter.GetValue(CMD_FIRMWARE_DOWNLOAD, CmdHeaderFirmwareDownloadDataSet.PARAM_ACTIVATION_TIME_IN_SECONDS), "0"))
                     Return
                 End If
                 lState.TakenInRequest = 0
@@ -129,15 +129,6 @@ Namespace NORLANIA.dMAP110.Server
         Private Shared Function DataBytes(ByVal aMeter As SimulatedMeter) As Integer
             Return GetSize(aMeter, CmdHeaderFirmwareDownloadDataSet.PARAM_RESERVED_ACTIVE_PARAMETER_DATA_BYTES, DEFAULT_DATA_BYTES)
         End Function
-
-        Private Shared Sub SetParameter(ByVal aCmdHeader As CmdDataSet, ByVal aLabel As String, ByVal aValue As String)
-            Dim lRow As CmdDataSet.ParametersRow = aCmdHeader.Parameters.FindByLabel(aLabel)
-            If lRow Is Nothing Then
-                aCmdHeader.Parameters.AddParametersRow(aCmdHeader.Command, aLabel, aValue)
-            Else
-                lRow.StringValue = aValue
-            End If
-        End Sub
 
 #Region "Model"
 

@@ -28,7 +28,7 @@ Namespace NORLANIA.dMAP110.Server
             Dim lIsE355 As Boolean = aMeter.ModelId.StartsWith(E355_SUFFIX, StringComparison.OrdinalIgnoreCase)
             Dim lStoreName As String = If(lIsE355, lCommandName & E355_SUFFIX, lCommandName)
             If Not aMeter.KnowsCommand(lStoreName) Then
-                aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", lCommandName, BlController.READ_ERROR_UNKNOWN))
+                aCmdHeader.Errors.AddErrorsRow("MAP", "", BlController.UnknownCommandText(lCommandName))
                 Return
             End If
 
@@ -43,7 +43,7 @@ Namespace NORLANIA.dMAP110.Server
                 For Each lValue As KeyValuePair(Of String, String) In lValues
                     Dim lRefusal As String = CheckValue(aMeter, lStoreName, lIsE355, lValue.Key, lValue.Value)
                     If lRefusal IsNot Nothing Then
-                        aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device refused the value ({0}).", lRefusal))
+                        aCmdHeader.Errors.AddErrorsRow("MAP", "", BlController.RefusalText(lRefusal))
                         Return
                     End If
                 Next

@@ -23,7 +23,7 @@ Namespace NORLANIA.dMAP110.Server
         Public Sub Execute(ByVal aMeter As SimulatedMeter, ByVal aCommandType As String, ByVal aCmdHeader As CmdDataSet, ByRef aCmdData As DataSet) Implements IMeterCommandHandler.Execute
             Dim lHeader As CmdHeaderPDADataSet = TryCast(aCmdHeader, CmdHeaderPDADataSet)
             If Not aMeter.HasValues(COMMAND_NAME) OrElse lHeader Is Nothing Then
-                aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", COMMAND_NAME, BlController.READ_ERROR_UNKNOWN))
+                aCmdHeader.Errors.AddErrorsRow("MAP", "", BlController.UnknownCommandText(COMMAND_NAME))
                 Return
             End If
 
@@ -35,7 +35,7 @@ Namespace NORLANIA.dMAP110.Server
                 Next
                 Dim lRefusal As String = CheckWrite(lValues)
                 If lRefusal IsNot Nothing Then
-                    aCmdHeader.Errors.AddErrorsRow("MAP", "", "The device refused the value (" & lRefusal & ").")
+                    aCmdHeader.Errors.AddErrorsRow("MAP", "", BlController.RefusalText(lRefusal))
                     Return
                 End If
                 For Each lValue As KeyValuePair(Of String, String) In lValues

@@ -37,7 +37,7 @@ Namespace NORLANIA.dMAP110.Server
             If lType.Contains("WRITE") OrElse lType.Contains("SET") Then
                 Dim lRefusal As String = CheckWrite(aMeter, aRequest)
                 If lRefusal IsNot Nothing Then
-                    aErrors.Add(New KeyValuePair(Of String, String)("MAP", "The device refused the value (" & lRefusal & ")."))
+                    aErrors.Add(New KeyValuePair(Of String, String)("MAP", BlController.RefusalText(lRefusal)))
                     Return
                 End If
                 For Each lValue As KeyValuePair(Of String, String) In aRequest

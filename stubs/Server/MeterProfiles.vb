@@ -342,7 +342,7 @@ Namespace NORLANIA.dMAP110.Server
             Dim lHeader As CmdHeaderReadProfileBufferDataSet = TryCast(aCmdHeader, CmdHeaderReadProfileBufferDataSet)
             Dim lBuffer As MeterBuffer = MeterBuffer.ForCommand(aMeter, lName)
             If lHeader Is Nothing OrElse lBuffer Is Nothing Then
-                aCmdHeader.Errors.AddErrorsRow("READERROR", "", String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", lName, BlController.READ_ERROR_UNKNOWN))
+                aCmdHeader.Errors.AddErrorsRow("READERROR", "", BlController.UnknownCommandText(lName))
                 Return
             End If
 

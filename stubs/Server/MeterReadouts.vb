@@ -33,7 +33,7 @@ Namespace NORLANIA.dMAP110.Server
         Public Sub Execute(ByVal aMeter As SimulatedMeter, ByVal aCommandType As String, ByVal aCmdHeader As CmdDataSet, ByRef aCmdData As DataSet) Implements IMeterCommandHandler.Execute
             Dim lName As String = aCmdHeader.Command.CommandName
             If Not aMeter.KnowsCommand(lName) Then
-                aCmdHeader.Errors.AddErrorsRow("MAP", "", String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", lName, BlController.READ_ERROR_UNKNOWN))
+                aCmdHeader.Errors.AddErrorsRow("MAP", "", BlController.UnknownCommandText(lName))
                 Return
             End If
             Select Case lName

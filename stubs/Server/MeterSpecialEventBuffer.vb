@@ -43,7 +43,7 @@ Namespace NORLANIA.dMAP110.Server
         Public Sub Execute(ByVal aMeter As SimulatedMeter, ByVal aCommandType As String, ByVal aCmdHeader As CmdDataSet, ByRef aCmdData As DataSet) Implements IMeterCommandHandler.Execute
             Dim lHeader As CmdHeaderReadSpecialEventHeaderDataSet = TryCast(aCmdHeader, CmdHeaderReadSpecialEventHeaderDataSet)
             If lHeader Is Nothing Then
-                aCmdHeader.Errors.AddErrorsRow("READERROR", "", String.Format(CultureInfo.InvariantCulture, "The device does not support the command {0} ({1}).", COMMAND_NAME, BlController.READ_ERROR_UNKNOWN))
+                aCmdHeader.Errors.AddErrorsRow("READERROR", "", BlController.UnknownCommandText(COMMAND_NAME))
                 Return
             End If
 
