@@ -82,6 +82,16 @@ Namespace NORLANIA.General.Client.GUILayer.Windows
             End Select
         End Function
 
+        ' Constructor used by the communication-unit settings tabs.
+
+        ''' <summary>
+        ''' A field of the class aValidationType in either casing, without space, with the editing
+        ''' and clipboard keys.
+        ''' </summary>
+        Public Sub New(ByVal aValidationType As CharValidationTypes)
+            Me.New(aValidationType, CharacterCasing.Normal, False, True, True)
+        End Sub
+
     End Class
 
 End Namespace

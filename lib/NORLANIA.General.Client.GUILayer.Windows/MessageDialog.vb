@@ -100,6 +100,11 @@ Namespace NORLANIA.General.Client.GUILayer.Windows
             Return ShowCore(aOwner, aTitle, aText, aException, aLevel, aStartPosition)
         End Function
 
+        ''' <summary>The text of a message ID of the message resources (the ID itself when unknown).</summary>
+        Public Shared Function GetMessage(ByVal aMessageId As String) As String
+            Return NORLANIA.dMAP110.Common.MessageCenter.GetMessage(aMessageId)
+        End Function
+
     End Class
 
 End Namespace

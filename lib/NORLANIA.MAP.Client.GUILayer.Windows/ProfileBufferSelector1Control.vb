@@ -158,6 +158,41 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
 
 #End Region
 
+        ' The range fields of the selection (added by helper emerg, see ProfileBufferSelector1Model.emerg.vb).
+
+        Public ReadOnly Property FromDateTimeField As DeviceDescriptionDataSet.FieldsRow
+            Get
+                Return m_Model.FromDateTimeField
+            End Get
+        End Property
+
+        Public ReadOnly Property ToDateTimeField As DeviceDescriptionDataSet.FieldsRow
+            Get
+                Return m_Model.ToDateTimeField
+            End Get
+        End Property
+
+        ' The range of the selection as the date fields show it (added by helper wpf2 for the
+        ' profile buffer commands, which write it into the command header and the command message).
+
+        Public Const VISIBLE_DATE_TIME_FORMAT As String = "yyyy-MM-dd HH:mm"
+
+        ''' <summary>The start of the range as shown, e.g. "2024-03-01 00:00".</summary>
+        <Browsable(False)>
+        Public ReadOnly Property Selector1ParameterFromVisibleValue As String
+            Get
+                Return Selector1ParameterFromValue.ToString(VISIBLE_DATE_TIME_FORMAT, CultureInfo.InvariantCulture)
+            End Get
+        End Property
+
+        ''' <summary>The end of the range as shown.</summary>
+        <Browsable(False)>
+        Public ReadOnly Property Selector1ParameterToVisibleValue As String
+            Get
+                Return Selector1ParameterToValue.ToString(VISIBLE_DATE_TIME_FORMAT, CultureInfo.InvariantCulture)
+            End Get
+        End Property
+
     End Class
 
 End Namespace

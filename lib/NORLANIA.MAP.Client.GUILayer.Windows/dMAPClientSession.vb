@@ -212,6 +212,21 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             UpdateGuiState(New Nullable(Of Boolean)())
         End Sub
 
+        Private m_Translation As NORLANIA.General.Common.Translation = Nothing
+
+        ''' <summary>
+        ''' Translation context of the session (general layer), made when first asked for and then
+        ''' kept for the life of the session.
+        ''' </summary>
+        Public ReadOnly Property Translation As NORLANIA.General.Common.Translation
+            Get
+                If IsNothing(m_Translation) Then
+                    m_Translation = New NORLANIA.General.Common.Translation()
+                End If
+                Return m_Translation
+            End Get
+        End Property
+
     End Class
 
 End Namespace

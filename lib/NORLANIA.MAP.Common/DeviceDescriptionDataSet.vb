@@ -1,6 +1,7 @@
 Option Strict On
 
 Imports System.Globalization
+Imports System.Text
 
 Namespace NORLANIA.MAP.Common
 
@@ -1208,6 +1209,724 @@ Namespace NORLANIA.MAP.Common
         End Function
 #End Region
 
+        ' Members the communication-statistics model uses (added by helper charts).
+
+        ''' <summary>When the value expressions of the description are brought up to date.</summary>
+        Public Enum ValueExpressionUpdateModes
+            ''' <summary>Not updated (while a description is being built).</summary>
+            UpdateSuspended = 0
+            ''' <summary>Updated once, when the description is first read from outside.</summary>
+            UpdateOnceAtFirstExternalAccess = 1
+        End Enum
+
+        ''' <summary>How the description's value expressions are updated.</summary>
+        Public Property ValueExpressionUpdateMode As ValueExpressionUpdateModes = ValueExpressionUpdateModes.UpdateOnceAtFirstExternalAccess
+
+        Partial Public Class ObjectsRow
+
+            ''' <summary>The device description the object belongs to.</summary>
+            Public ReadOnly Property DDDataSet As DeviceDescriptionDataSet
+                Get
+                    Return TryCast(Table.DataSet, DeviceDescriptionDataSet)
+                End Get
+            End Property
+
+            ''' <summary>The DD row of the object's description (a description has one).</summary>
+            Public ReadOnly Property ParentDD As DDsRow
+                Get
+                    Return If(DDDataSet Is Nothing, Nothing, DDDataSet.SingletonDD)
+                End Get
+            End Property
+
+        End Class
+
+        Partial Public Class AttributesDataTable
+
+            ''' <summary>The attribute aAttributeIndex of the object named aObjectName (see ObjectsRow.FindAttributeBy).</summary>
+            Public Function FindByAttribute(ByVal aObjectName As String, ByVal aAttributeIndex As Integer,
+                                            Optional ByVal aThrowIfMissing As Boolean = False, Optional ByVal aIncludeDeleted As Boolean = False) As AttributesRow
+                Dim lSet As DeviceDescriptionDataSet = TryCast(DataSet, DeviceDescriptionDataSet)
+                Dim lObject As ObjectsRow = If(lSet Is Nothing, Nothing, lSet.Objects.FindByObjectName(aObjectName))
+                If lObject IsNot Nothing Then Return lObject.FindAttributeBy(aAttributeIndex, aThrowIfMissing, aIncludeDeleted)
+                If aThrowIfMissing Then Throw New KeyNotFoundException(String.Format(Globalization.CultureInfo.InvariantCulture, "Object '{0}' not found in the device description.", aObjectName))
+                Return Nothing
+            End Function
+
+            ''' <summary>
+            ''' Adds an attribute with the parts of a full description. This data set keeps the name,
+            ''' local name, index, value expression, access right, access selector and selection; the
+            ''' other parts (Nothing from every caller) are not held.
+            ''' </summary>
+            Public Function AddAttributesRow(ByVal aParentObject As ObjectsRow, ByVal aAttributeName As String, ByVal aAttributeLocalName As String,
+                                             ByVal aAttributeIndex As Integer, ByVal aAttributeVisibleName As String, ByVal aAttributeDescription As String,
+                                             ByVal aAttributeValueExpression As String, ByVal aAccessRight As String, ByVal aAttributeAccessSelector As String,
+                                             ByVal aAttributeUnit As String, ByVal aSelected As Boolean, ByVal aStatus As Object,
+                                             ByVal aMinimum As Object, ByVal aMaximum As Object, ByVal aDefault As Object,
+                                             ByVal aScaler As Object, ByVal aSubset As Object) As AttributesRow
+                Dim lRow As AttributesRow = AddAttributesRow(aParentObject, aAttributeIndex, aAttributeName, aAttributeLocalName)
+                If aAttributeValueExpression IsNot Nothing Then lRow.AttributeValueExpression = aAttributeValueExpression
+                If aAccessRight IsNot Nothing Then lRow.AccessRight = aAccessRight
+                If aAttributeAccessSelector IsNot Nothing Then lRow.AttributeAccessSelector = aAttributeAccessSelector
+                lRow.Selected = aSelected
+                Return lRow
+            End Function
+
+        End Class
+
+        Partial Public Class FieldsDataTable
+
+            ''' <summary>
+            ''' Adds a field behind the last child of aParentField (or behind the attribute's last
+            ''' top-level field): its index is the number of children already there. This data set
+            ''' keeps name, type, value, unit, multiplicator and dynamic-type flag; the local name
+            ''' (taken from the name) and the other parts are not held.
+            ''' </summary>
+            Public Function AddFieldsRow(ByVal aAttribute As AttributesRow, ByVal aParentField As FieldsRow, ByVal aFieldName As String,
+                                         ByVal aFieldLocalName As String, ByVal aFieldType As CosemTypes.CosemDataTypes, ByVal aFieldValue As String,
+                                         ByVal aFieldUnit As String, ByVal aFieldMultiplicator As Object, ByVal aFieldHasDynamicType As Object,
+                                         ByVal aFieldVisibleName As String, ByVal aFieldDescription As String, ByVal aFieldValueExpression As String,
+                                         ByVal aStatus As Object) As FieldsRow
+                Dim lIndex As Integer = If(aParentField IsNot Nothing, aParentField.ChildFieldsCount,
+                                           If(aAttribute IsNot Nothing, aAttribute.ChildFields.Count, 0))
+                Dim lRow As FieldsRow = AddFieldsRow(aAttribute, aParentField, lIndex, aFieldName, aFieldType, aFieldValue)
+                If aFieldUnit IsNot Nothing Then lRow.FieldUnit = aFieldUnit
+                If aFieldMultiplicator IsNot Nothing Then lRow.FieldMultiplicator = Convert.ToDouble(aFieldMultiplicator, Globalization.CultureInfo.InvariantCulture)
+                If aFieldHasDynamicType IsNot Nothing Then lRow.FieldHasDynamicType = Convert.ToBoolean(aFieldHasDynamicType, Globalization.CultureInfo.InvariantCulture)
+                Return lRow
+            End Function
+
+        End Class
+
+        Partial Public Class FieldsRow
+
+            ''' <summary>The table the field belongs to.</summary>
+            Public ReadOnly Property Fields As FieldsDataTable
+                Get
+                    Return CType(Table, FieldsDataTable)
+                End Get
+            End Property
+
+        End Class
+
+        ''' <summary>
+        ''' An attribute row under its older, singular name: callers declare a variable of this type
+        ''' and assign an <see cref="AttributesRow"/> to it.
+        ''' </summary>
+        Public NotInheritable Class AttributeRow
+
+            Private ReadOnly m_Row As AttributesRow
+
+            Private Sub New(ByVal aRow As AttributesRow)
+                m_Row = aRow
+            End Sub
+
+            ''' <summary>The attribute row this name stands for.</summary>
+            Public ReadOnly Property Row As AttributesRow
+                Get
+                    Return m_Row
+                End Get
+            End Property
+
+            Public Shared Widening Operator CType(ByVal aRow As AttributesRow) As AttributeRow
+                If aRow Is Nothing Then Return Nothing
+                Return New AttributeRow(aRow)
+            End Operator
+
+        End Class
+
+        ' Members of the emergency readout (added by helper emerg): the profile generic class, the
+        ' clearing and merging of values before a read, and the class template of a profile object
+        ' that a model is built from when no model file exists.
+
+        ''' <summary>COSEM interface classes.</summary>
+        Public Enum ClassIDs
+            ProfileGeneric = 7
+        End Enum
+
+        ''' <summary>Which values of an attribute ClearValue clears: the values read from the device (Current, All); request parameters stay.</summary>
+        Public Enum AttributeValueSelectionTypes
+            Current
+            All
+        End Enum
+
+        ''' <summary>Whether setting a field value raises the table's change events.</summary>
+        Public Enum FieldValueSettingNotificationMode
+            [RaiseEvent]
+            None
+        End Enum
+
+        Partial Public Class AttributesDataTable
+
+            Public ReadOnly Property AttributeAccessSelectorColumn As DataColumn
+                Get
+                    Return Columns("AttributeAccessSelector")
+                End Get
+            End Property
+
+        End Class
+
+        Partial Public Class AttributesRow
+
+            Public ReadOnly Property ChildFieldsCount As Integer
+                Get
+                    Return ChildFields.Length
+                End Get
+            End Property
+
+            ''' <summary>
+            ''' Clears the values read from the device: every field of the attribute except the
+            ''' selector parameters ("&lt;attribute&gt;.Selector&lt;n&gt;"), which are request values.
+            ''' </summary>
+            Public Sub ClearValue(ByVal aSelection As AttributeValueSelectionTypes, ByVal aNotification As FieldValueSettingNotificationMode, ByVal aAcceptChanges As Boolean)
+                For Each lField As FieldsRow In ChildFields
+                    If Not IsSelectorParameter(lField) Then lField.ClearValueRecursive()
+                Next
+                If aAcceptChanges Then AcceptChanges()
+            End Sub
+
+            Private Function IsSelectorParameter(ByVal aField As FieldsRow) As Boolean
+                If aField.IsFieldNameNull OrElse IsAttributeNameNull Then Return False
+                Dim lPrefix As String = AttributeName & ".Selector"
+                If Not aField.FieldName.StartsWith(lPrefix, StringComparison.OrdinalIgnoreCase) Then Return False
+                Dim lNumber As Integer
+                Return Integer.TryParse(aField.FieldName.Substring(lPrefix.Length), NumberStyles.None, CultureInfo.InvariantCulture, lNumber)
+            End Function
+
+        End Class
+
+        Partial Public Class FieldsDataTable
+
+            ''' <summary>Starts loading many rows (constraints and events off); aAcceptPendingChanges takes the pending changes first.</summary>
+            Public Overloads Sub BeginLoadData(ByVal aAcceptPendingChanges As Boolean, ByVal aSuspendValidation As Boolean)
+                If aAcceptPendingChanges Then AcceptChanges()
+                MyBase.BeginLoadData()
+            End Sub
+
+            ''' <summary>Ends the load; aAcceptChanges takes the loaded rows as unchanged.</summary>
+            Public Overloads Sub EndLoadData(ByVal aAcceptChanges As Boolean, ByVal aValidate As Boolean)
+                MyBase.EndLoadData()
+                If aAcceptChanges Then AcceptChanges()
+            End Sub
+
+        End Class
+
+        Partial Public Class FieldsRow
+
+            Public Sub SetFieldValueNull()
+                Me("FieldValue") = DBNull.Value
+            End Sub
+
+            Friend Sub ClearValueRecursive()
+                For Each lChild As FieldsRow In ChildFields
+                    lChild.ClearValueRecursive()
+                Next
+                If Not IsFieldValueNull() Then SetFieldValueNull()
+            End Sub
+
+            ''' <summary>
+            ''' Takes the value and type of aSource and, element by element, of its child fields
+            ''' (as far as both have them).
+            ''' </summary>
+            Public Sub MergeCurrentValuesRecursive(ByVal aSource As FieldsRow, ByVal aSourceType As SourceDataSetTypes)
+                If aSource Is Nothing Then Return
+                FieldType = aSource.FieldType
+                If aSource.IsFieldValueNull() Then
+                    If Not IsFieldValueNull() Then SetFieldValueNull()
+                Else
+                    FieldValue = aSource.FieldValue
+                End If
+                Dim lSources As FieldsRow() = aSource.ChildFields
+                Dim lTargets As FieldsRow() = ChildFields
+                For lIndex As Integer = 0 To Math.Min(lSources.Length, lTargets.Length) - 1
+                    lTargets(lIndex).MergeCurrentValuesRecursive(lSources(lIndex), aSourceType)
+                Next
+            End Sub
+
+        End Class
+
+        Partial Public Class ObjectsRow
+
+            ''' <summary>
+            ''' Adds the attributes and fields of the object's interface class (named
+            ''' "&lt;object name&gt;.&lt;index&gt;"); False for a class without template. A profile
+            ''' generic: logical_name (1); buffer (2) with the entries (field 0), the selector 1
+            ''' parameter (field 1: restricting object {class, logical name, attribute, data
+            ''' index}, from_value, to_value, selected_values) and its response (field 2);
+            ''' capture_objects (3); capture_period (4).
+            ''' </summary>
+            Friend Function AddClassTemplateAttributes() As Boolean
+                If ClassID <> ClassIDs.ProfileGeneric Then Return False
+                Dim lSet As DeviceDescriptionDataSet = CType(Table.DataSet, DeviceDescriptionDataSet)
+                Dim lAttributes As AttributesDataTable = lSet.Attributes
+                Dim lFields As FieldsDataTable = lSet.Fields
+                Dim lName As String = ObjectName & "."
+
+                Dim lLogicalName As AttributesRow = lAttributes.AddAttributesRow(Me, 1, lName & "1", "logical_name")
+                lFields.AddFieldsRow(lLogicalName, Nothing, 0, lName & "1.0", CosemTypes.CosemDataTypes.OctetString, If(IsObjectLogicalNameNull(), Nothing, ObjectLogicalName))
+
+                Dim lBuffer As AttributesRow = lAttributes.AddAttributesRow(Me, 2, lName & "2", "buffer")
+                lFields.AddFieldsRow(lBuffer, Nothing, 0, lName & "2.0", CosemTypes.CosemDataTypes.Array, Nothing)
+                Dim lSelector As FieldsRow = lFields.AddFieldsRow(lBuffer, Nothing, 1, lName & "2.Selector1", CosemTypes.CosemDataTypes.Structure, Nothing)
+                Dim lRestricting As FieldsRow = lFields.AddFieldsRow(Nothing, lSelector, 0, lSelector.FieldName & ".restricting_object", CosemTypes.CosemDataTypes.Structure, Nothing)
+                lFields.AddFieldsRow(Nothing, lRestricting, 0, lRestricting.FieldName & ".class_id", CosemTypes.CosemDataTypes.LONG_UNSIGNED, Nothing)
+                lFields.AddFieldsRow(Nothing, lRestricting, 1, lRestricting.FieldName & ".logical_name", CosemTypes.CosemDataTypes.OctetString, Nothing)
+                lFields.AddFieldsRow(Nothing, lRestricting, 2, lRestricting.FieldName & ".attribute_index", CosemTypes.CosemDataTypes.int_8, Nothing)
+                lFields.AddFieldsRow(Nothing, lRestricting, 3, lRestricting.FieldName & ".data_index", CosemTypes.CosemDataTypes.LONG_UNSIGNED, Nothing)
+                lFields.AddFieldsRow(Nothing, lSelector, 1, lSelector.FieldName & ".FromValue", CosemTypes.CosemDataTypes.OctetString, Nothing)
+                lFields.AddFieldsRow(Nothing, lSelector, 2, lSelector.FieldName & ".ToValue", CosemTypes.CosemDataTypes.OctetString, Nothing)
+                lFields.AddFieldsRow(Nothing, lSelector, 3, lSelector.FieldName & ".selected_values", CosemTypes.CosemDataTypes.Array, Nothing)
+                lFields.AddFieldsRow(lBuffer, Nothing, 2, lName & "2.Selector1Response", CosemTypes.CosemDataTypes.Array, Nothing)
+
+                Dim lCaptureObjects As AttributesRow = lAttributes.AddAttributesRow(Me, 3, lName & "3", "capture_objects")
+                lFields.AddFieldsRow(lCaptureObjects, Nothing, 0, lName & "3.0", CosemTypes.CosemDataTypes.Array, Nothing)
+                Dim lCapturePeriod As AttributesRow = lAttributes.AddAttributesRow(Me, 4, lName & "4", "capture_period")
+                lFields.AddFieldsRow(lCapturePeriod, Nothing, 0, lName & "4.0", CosemTypes.CosemDataTypes.DOUBLE_LONG_UNSIGNED, Nothing)
+                Return True
+            End Function
+
+        End Class
+
+        Private m_ImageIdentifiers As DeviceImageIdentifierDataSet = Nothing
+
+        ''' <summary>The image identifiers the model's firmware accepts (filled by the model's loader).</summary>
+        Public ReadOnly Property ImageIdentifiers As DeviceImageIdentifierDataSet
+            Get
+                If m_ImageIdentifiers Is Nothing Then m_ImageIdentifiers = New DeviceImageIdentifierDataSet()
+                Return m_ImageIdentifiers
+            End Get
+        End Property
+
+        Partial Public Class DDsRow
+
+            ''' <summary>
+            ''' The image identifiers of the active firmware, as a view whose texts follow aPattern
+            ''' (undefined keeps the current pattern).
+            ''' </summary>
+            Public Function GetFirmwareSpecificImageIdentifiers(ByVal aPattern As DeviceImageIdentifierDataSet.TextPatterns) As DataView
+                Dim lSet As DeviceImageIdentifierDataSet = CType(Table.DataSet, DeviceDescriptionDataSet).ImageIdentifiers
+                If aPattern <> DeviceImageIdentifierDataSet.TextPatterns.undefined Then lSet.TextPattern = aPattern
+                Return New DataView(lSet.FirmwareSpecificImageIdentifiers)
+            End Function
+
+            ''' <summary>
+            ''' Fills the parameters of image_transfer_initiate (method 1 of the image transfer
+            ''' object, class 18): the identifier as octet string (hex of its characters) and the
+            ''' image size in bytes.
+            ''' </summary>
+            Public Sub SetPredefinedImageTransferInitiateService(ByVal aImageIdentifier As String, ByVal aImageSize As Integer)
+                Dim lSet As DeviceDescriptionDataSet = CType(Table.DataSet, DeviceDescriptionDataSet)
+                Dim lObject As ObjectsRow = lSet.Objects.FindByClassID(CosemClassImageTransfer)
+                If lObject Is Nothing Then Throw New KeyNotFoundException("The model has no image transfer object.")
+                Dim lMethod As AttributesRow = lObject.FindAttributeBy(-1, True)
+                Dim lParameters As FieldsRow = lMethod.ChildFields(0)
+                Dim lHex As New StringBuilder
+                For Each lByte As Byte In Encoding.ASCII.GetBytes(If(aImageIdentifier, String.Empty))
+                    lHex.Append(lByte.ToString("X2", CultureInfo.InvariantCulture))
+                Next
+                lParameters.ChildFields(0).FieldValue = lHex.ToString()
+                lParameters.ChildFields(1).FieldValue = aImageSize.ToString(CultureInfo.InvariantCulture)
+            End Sub
+        End Class
+
+        ''' <summary>COSEM interface class of the image transfer object.</summary>
+        Public Const CosemClassImageTransfer As Integer = 18
+
+        Partial Public Class AttributesDataTable
+
+            ''' <summary>Marks the rows AddAttributeListCopy made (AttributeLocalName).</summary>
+            Public Const ATTRIBUTE_LIST_MARK As String = "#AttributeList"
+
+            ''' <summary>
+            ''' A copy of aSource with its fields (values included), selected, that one request
+            ''' sends together with others; DestroyAttributeList removes all such copies.
+            ''' </summary>
+            Public Function AddAttributeListCopy(ByVal aSource As AttributesRow) As AttributesRow
+                Dim lSet As DeviceDescriptionDataSet = CType(DataSet, DeviceDescriptionDataSet)
+                Dim lCopy As AttributesRow = AddAttributesRow(aSource.ParentObject, aSource.AttributeIndex, aSource.AttributeName, ATTRIBUTE_LIST_MARK)
+                For Each lField As FieldsRow In aSource.ChildFields
+                    CopyField(lSet, lField, lCopy, Nothing)
+                Next
+                lCopy.Selected = True
+                Return lCopy
+            End Function
+
+            Private Shared Sub CopyField(ByVal aSet As DeviceDescriptionDataSet, ByVal aSource As FieldsRow, ByVal aAttribute As AttributesRow, ByVal aParent As FieldsRow)
+                Dim lCopy As FieldsRow = aSet.Fields.AddFieldsRow(If(aParent Is Nothing, aAttribute, Nothing), aParent, aSource.FieldIndex, aSource.FieldName, aSource.FieldTypeValue, If(aSource.IsFieldValueNull, Nothing, aSource.FieldValue))
+                For Each lChild As FieldsRow In aSource.ChildFields
+                    CopyField(aSet, lChild, aAttribute, lCopy)
+                Next
+            End Sub
+
+            ''' <summary>Removes the attribute copies of AddAttributeListCopy and their fields.</summary>
+            Public Sub DestroyAttributeList()
+                Dim lSet As DeviceDescriptionDataSet = CType(DataSet, DeviceDescriptionDataSet)
+                Dim lCopies As New List(Of AttributesRow)
+                For Each lRow As AttributesRow In Me
+                    If lRow.RowState <> DataRowState.Deleted AndAlso ATTRIBUTE_LIST_MARK = lRow.AttributeLocalName Then lCopies.Add(lRow)
+                Next
+                For Each lRow As AttributesRow In lCopies
+                    For Each lField As FieldsRow In lSet.Fields.Select("AttributeID = " & lRow.AttributeID.ToString(CultureInfo.InvariantCulture))
+                        lField.Delete()
+                    Next
+                    lRow.Delete()
+                Next
+                lSet.AcceptChanges()
+            End Sub
+        End Class
+
+        Partial Public Class AttributesRow
+
+            ''' <summary>The typed error of the row (type None and code 0 when it has none).</summary>
+            Public ReadOnly Property TypedRowError As DeviceRowError
+                Get
+                    Return DeviceRowError.Parse(AttributesDataTable.GetFirstError(Me))
+                End Get
+            End Property
+
+            Public ReadOnly Property RowErrorType As DeviceRowError.RowErrorTypes
+                Get
+                    Return TypedRowError.RowErrorType
+                End Get
+            End Property
+
+            Public ReadOnly Property RowErrorCode As Integer
+                Get
+                    Return TypedRowError.RowErrorCode
+                End Get
+            End Property
+
+            ''' <summary>The text of the first error of the attribute or its fields ("" if none).</summary>
+            Public ReadOnly Property FirstError As String
+                Get
+                    Return TypedRowError.Text
+                End Get
+            End Property
+
+            ''' <summary>Puts a typed error on the row (the business layer's answer).</summary>
+            Public Sub SetTypedRowError(ByVal aType As DeviceRowError.RowErrorTypes, ByVal aCode As Integer, ByVal aText As String)
+                RowError = New DeviceRowError(aType, aCode, aText).ToString()
+            End Sub
+        End Class
+
+        ''' <summary>
+        ''' The set that holds the attribute copies of CreateAttributeList: this set itself, so
+        ''' that one request sends them together with the rest of the model.
+        ''' </summary>
+        Public ReadOnly Property AttributeListDataSet As DeviceDescriptionDataSet
+            Get
+                Return Me
+            End Get
+        End Property
+
+        Partial Public Class AttributesDataTable
+
+            ''' <summary>
+            ''' aCount selected copies of aSource (fields and access selector included) that one
+            ''' request sends in this order; aSource itself is deselected. DestroyAttributeList
+            ''' removes them.
+            ''' </summary>
+            Public Function CreateAttributeList(ByVal aSource As AttributesRow, ByVal aCount As Integer) As AttributesRow()
+                Dim lList As New List(Of AttributesRow)
+                For lIndex As Integer = 1 To aCount
+                    Dim lCopy As AttributesRow = AddAttributeListCopy(aSource)
+                    If Not aSource.IsAttributeAccessSelectorNull Then lCopy.AttributeAccessSelector = aSource.AttributeAccessSelector
+                    lList.Add(lCopy)
+                Next
+                aSource.Selected = False
+                Return lList.ToArray()
+            End Function
+        End Class
+
+        Partial Public Class FieldsDataTable
+
+            ''' <summary>
+            ''' The field named aFieldName among the fields of aAttribute (copies of an attribute
+            ''' carry the same field names), else the first field of that name in the table.
+            ''' </summary>
+            Private Function FindByFieldNameOf(ByVal aAttribute As AttributesRow, ByVal aFieldName As String) As FieldsRow
+                For Each lRow As FieldsRow In aAttribute.GetChildRows("Attributes_Fields")
+                    If lRow.RowState <> DataRowState.Deleted AndAlso String.Equals(lRow.FieldName, aFieldName, StringComparison.OrdinalIgnoreCase) Then Return lRow
+                Next
+                Return FindByFieldName(aFieldName)
+            End Function
+        End Class
+
+        Partial Public Class DDsRow
+
+            ''' <summary>
+            ''' The objects of the description, in the order they were added (a description holds
+            ''' the objects of its one DD row).
+            ''' </summary>
+            Public ReadOnly Property ChildObjects As RowList(Of ObjectsRow)
+                Get
+                    Dim lSet As DeviceDescriptionDataSet = TryCast(Table.DataSet, DeviceDescriptionDataSet)
+                    Dim lList As New List(Of ObjectsRow)
+                    If lSet IsNot Nothing Then
+                        For Each lRow As ObjectsRow In lSet.Objects
+                            If lRow.RowState <> DataRowState.Deleted AndAlso lRow.RowState <> DataRowState.Detached Then lList.Add(lRow)
+                        Next
+                        lList.Sort(Function(a, b) a.ObjectID.CompareTo(b.ObjectID))
+                    End If
+                    Return New RowList(Of ObjectsRow)(lList)
+                End Get
+            End Property
+
+        End Class
+
+        Partial Public Class ObjectsDataTable
+
+            ''' <summary>The attributes of the description the objects belong to.</summary>
+            Public ReadOnly Property Attributes As AttributesDataTable
+                Get
+                    Dim lSet As DeviceDescriptionDataSet = TryCast(DataSet, DeviceDescriptionDataSet)
+                    Return If(lSet Is Nothing, Nothing, lSet.Attributes)
+                End Get
+            End Property
+
+            ''' <summary>
+            ''' Adds an object of the description aParentDD (named aObjectName, e.g. "DD.Profile").
+            ''' Empty name parts (Nothing) stay null; the selection flag applies to the attributes
+            ''' added to the object later through its table, so it is not stored on the object.
+            ''' </summary>
+            Public Function AddObjectsRow(ByVal aParentDD As DDsRow, ByVal aObjectName As String, ByVal aObjectLogicalName As String,
+                                          ByVal aObjectVisibleName As String, ByVal aObjectLocalName As String, ByVal aObjectDescription As String,
+                                          ByVal aObjectValueExpression As String, ByVal aClassID As Integer, ByVal aClassVersion As Integer,
+                                          ByVal aClassSubtypeID As Integer, ByVal aClassSubtypeVersion As Integer, ByVal aSelected As Boolean,
+                                          ByVal aStatus As Object) As ObjectsRow
+                If aParentDD IsNot Nothing AndAlso aParentDD.Table.DataSet IsNot DataSet Then
+                    Throw New ArgumentException("The DD row belongs to another device description.", "aParentDD")
+                End If
+                Dim lRow As ObjectsRow = AddObjectsRow(aClassID, aObjectLogicalName, aObjectName, aClassVersion, aClassSubtypeID, aClassSubtypeVersion)
+                If aObjectLogicalName Is Nothing Then lRow("ObjectLogicalName") = DBNull.Value
+                If aObjectVisibleName IsNot Nothing Then lRow.ObjectVisibleName = aObjectVisibleName
+                Return lRow
+            End Function
+
+        End Class
+
+        Partial Public Class ObjectsRow
+
+            ''' <summary>
+            ''' The object's name without its description prefix: the last part of the dotted
+            ''' object name ("DD.Profile" gives "Profile"); Nothing without a name.
+            ''' </summary>
+            Public ReadOnly Property ObjectLocalName As String
+                Get
+                    Dim lName As String = ObjectName
+                    If lName Is Nothing Then Return Nothing
+                    Dim lDot As Integer = lName.LastIndexOf("."c)
+                    Return If(lDot < 0, lName, lName.Substring(lDot + 1))
+                End Get
+            End Property
+
+        End Class
+
+        Partial Public Class AttributesDataTable
+
+            Private m_ByAttributeName As Dictionary(Of String, AttributesRow) = Nothing
+
+            ''' <summary>Sets the selection flag of every attribute to aSelected.</summary>
+            Public Sub ResetAllSelection(ByVal aSelected As Boolean)
+                For Each lRow As AttributesRow In Me
+                    If lRow.RowState <> DataRowState.Deleted AndAlso lRow.Selected <> aSelected Then lRow.Selected = aSelected
+                Next
+            End Sub
+
+            ''' <summary>
+            ''' Starts a series of look-ups of attributes by name: the attributes present now are
+            ''' indexed for FindByAttributeName, attributes added later are found by search.
+            ''' </summary>
+            Public Sub BeginFindByAttribute()
+                m_ByAttributeName = New Dictionary(Of String, AttributesRow)(StringComparer.OrdinalIgnoreCase)
+                For Each lRow As AttributesRow In Me
+                    If lRow.RowState = DataRowState.Deleted OrElse lRow.IsAttributeNameNull Then Continue For
+                    If Not m_ByAttributeName.ContainsKey(lRow.AttributeName) Then m_ByAttributeName.Add(lRow.AttributeName, lRow)
+                Next
+            End Sub
+
+            ''' <summary>Attribute by full name through the index of BeginFindByAttribute, Nothing when it isn't indexed.</summary>
+            Private Function FindIndexed(ByVal aAttributeName As String) As AttributesRow
+                Dim lRow As AttributesRow = Nothing
+                If m_ByAttributeName IsNot Nothing AndAlso aAttributeName IsNot Nothing AndAlso
+                   m_ByAttributeName.TryGetValue(aAttributeName, lRow) AndAlso
+                   lRow.RowState <> DataRowState.Deleted AndAlso lRow.RowState <> DataRowState.Detached Then
+                    Return lRow
+                End If
+                Return Nothing
+            End Function
+
+        End Class
+
+        Partial Public Class FieldsRow
+
+            ''' <summary>Deletes the field's child fields (depth first), then the field itself.</summary>
+            Public Sub DeleteRecursive()
+                For Each lChild As FieldsRow In ChildFields
+                    lChild.DeleteRecursive()
+                Next
+                If RowState <> DataRowState.Deleted AndAlso RowState <> DataRowState.Detached Then Delete()
+            End Sub
+
+        End Class
+
+        Partial Public Class FieldsRow
+
+            ''' <summary>The name a grid shows for the field: its name, "" when it has none.</summary>
+            Public ReadOnly Property FieldLocalName As String
+                Get
+                    Return If(IsFieldNameNull(), String.Empty, FieldName)
+                End Get
+            End Property
+
+            ''' <summary>The text of the first error of the field or its child fields ("" if none).</summary>
+            Public ReadOnly Property FirstError As String
+                Get
+                    Return AttributesDataTable.GetFirstError(Me)
+                End Get
+            End Property
+
+        End Class
+
+        ' The error report of a device description (added by helper profiles2 for the profile-buffer
+        ' read, which shows it to development users when the read left row errors).
+
+        ''' <summary>One line per row that carries an error: table, row name and error text.</summary>
+        Public Function GetErrorReport() As String
+            Dim lReport As New StringBuilder()
+            For Each lTable As DataTable In Me.Tables
+                For Each lRow As DataRow In lTable.GetErrors()
+                    Dim lName As String = String.Empty
+                    For Each lColumn As String In {"FieldName", "AttributeName", "ObjectName", "DDName"}
+                        If lTable.Columns.Contains(lColumn) AndAlso Not lRow.IsNull(lColumn) Then
+                            lName = CStr(lRow(lColumn))
+                            Exit For
+                        End If
+                    Next
+                    lReport.AppendLine(String.Format("{0} '{1}': {2}", lTable.TableName, lName, lRow.RowError))
+                Next
+            Next
+            Return lReport.ToString()
+        End Function
+
+        ''' <summary>How a field leaves the table: marked deleted (Delete) or removed at once (Remove).</summary>
+        Public Enum DataRowRemovalModes
+            Delete = 0
+            Remove = 1
+            ''' <summary>Marked deleted, as Delete; for an array item the items after it move up (DeleteArrayItem).</summary>
+            UpdateLoadOrder = 2
+        End Enum
+
+        Partial Public Class FieldsDataTable
+
+            ''' <summary>
+            ''' Deletes an array item (a child field of an array) with its sub-fields; the items after it
+            ''' move up one index.
+            ''' </summary>
+            Public Sub DeleteArrayItem(ByVal aItem As FieldsRow, ByVal aMode As DataRowRemovalModes)
+                Dim lParent As FieldsRow = aItem.ParentField
+                Dim lIndex As Integer = aItem.FieldIndex
+                RemoveField(aItem, aMode)
+                If lParent Is Nothing Then Return
+                For Each lSibling As FieldsRow In lParent.ChildFields
+                    If lSibling.FieldIndex > lIndex Then lSibling.FieldIndex -= 1
+                Next
+            End Sub
+
+            Private Sub RemoveField(ByVal aField As FieldsRow, ByVal aMode As DataRowRemovalModes)
+                For Each lChild As FieldsRow In aField.ChildFields.ToArray()
+                    RemoveField(lChild, aMode)
+                Next
+                If aMode = DataRowRemovalModes.Remove Then
+                    Me.Rows.Remove(aField)
+                Else
+                    aField.Delete()
+                End If
+            End Sub
+
+            ''' <summary>
+            ''' Inserts a copy of the array's item at aIndex (its structure, values cleared unless
+            ''' aCopyValues) before that index; the items from there on move down one index.
+            ''' </summary>
+            Public Function InsertArrayItemAt(ByVal aArray As FieldsRow, ByVal aIndex As Integer, ByVal aCopyValues As Boolean) As FieldsRow
+                Dim lItems As FieldsRow() = aArray.ChildFields.ToArray()
+                Dim lTemplate As FieldsRow = lItems.FirstOrDefault(Function(f) f.FieldIndex = aIndex)
+                If lTemplate Is Nothing AndAlso lItems.Length > 0 Then lTemplate = lItems(lItems.Length - 1)
+                For Each lItem As FieldsRow In lItems
+                    If lItem.FieldIndex >= aIndex Then lItem.FieldIndex += 1
+                Next
+                Return CopyField(lTemplate, aArray, aIndex, aCopyValues)
+            End Function
+
+            Private Function CopyField(ByVal aTemplate As FieldsRow, ByVal aParent As FieldsRow, ByVal aIndex As Integer, ByVal aCopyValues As Boolean) As FieldsRow
+                If aTemplate Is Nothing Then
+                    Return AddFieldsRow(Nothing, aParent, aIndex, aIndex.ToString(Globalization.CultureInfo.InvariantCulture), CosemTypes.CosemDataTypes.Structure, Nothing)
+                End If
+                Dim lCopy As FieldsRow = AddFieldsRow(Nothing, aParent, aIndex, aTemplate.FieldName, aTemplate.FieldTypeValue, If(aCopyValues AndAlso Not aTemplate.IsFieldValueNull, aTemplate.FieldValue, Nothing))
+                For Each lChild As FieldsRow In aTemplate.ChildFields
+                    CopyField(lChild, lCopy, lChild.FieldIndex, aCopyValues)
+                Next
+                Return lCopy
+            End Function
+
+        End Class
+
+        Partial Public Class AttributesRow
+
+            ''' <summary>The name of the object the attribute belongs to ("DD.&lt;model ID&gt;"); Nothing without one.</summary>
+            Public ReadOnly Property ObjectName As String
+                Get
+                    Dim lObject As ObjectsRow = ParentObject
+                    Return If(lObject Is Nothing, Nothing, lObject.ObjectName)
+                End Get
+            End Property
+
+        End Class
+
+    End Class
+
+    ''' <summary>
+    ''' The kind and code of an error the business layer puts on a row of a device description
+    ''' (RowError "#Type#Code#Text"); a row without such a prefix has type None and code 0.
+    ''' </summary>
+    Public Class DeviceRowError
+
+        Public Enum RowErrorTypes
+            None = 0
+            DataAccess
+            Communication
+            Conversion
+        End Enum
+
+        Private Const MARK As Char = "#"c
+
+        Public Sub New(ByVal aType As RowErrorTypes, ByVal aCode As Integer, ByVal aText As String)
+            RowErrorType = aType
+            RowErrorCode = aCode
+            Text = If(aText, String.Empty)
+        End Sub
+
+        Public ReadOnly Property RowErrorType As RowErrorTypes
+        Public ReadOnly Property RowErrorCode As Integer
+        Public ReadOnly Property Text As String
+
+        ''' <summary>The RowError text that carries type, code and text.</summary>
+        Public Overrides Function ToString() As String
+            Return String.Format(CultureInfo.InvariantCulture, "{0}{1}{0}{2}{0}{3}", MARK, RowErrorType, RowErrorCode, Text)
+        End Function
+
+        ''' <summary>Reads a RowError text; plain text gives type None and code 0.</summary>
+        Public Shared Function Parse(ByVal aRowError As String) As DeviceRowError
+            If String.IsNullOrEmpty(aRowError) Then Return New DeviceRowError(RowErrorTypes.None, 0, String.Empty)
+            If aRowError(0) = MARK Then
+                Dim lParts As String() = aRowError.Split(New Char() {MARK}, 4)
+                Dim lType As RowErrorTypes
+                Dim lCode As Integer
+                If lParts.Length = 4 AndAlso [Enum].TryParse(lParts(1), lType) AndAlso Integer.TryParse(lParts(2), NumberStyles.Integer, CultureInfo.InvariantCulture, lCode) Then
+                    Return New DeviceRowError(lType, lCode, lParts(3))
+                End If
+            End If
+            Return New DeviceRowError(RowErrorTypes.None, 0, aRowError)
+        End Function
     End Class
 
 End Namespace

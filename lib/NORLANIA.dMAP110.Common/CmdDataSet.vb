@@ -675,6 +675,51 @@ Namespace NORLANIA.dMAP110.Common
 
 #End Region
 
+    ''' <summary>
+    ''' Takes the value of each model-mapped device description field (aModelInfo: logical ID →
+    ''' row, as GetModelReferences builds it) into the mapping row's Value. Rows that map to no
+    ''' field keep the value they have.
+    ''' </summary>
+    Public Sub InitializeModelFields(ByVal aModelInfo As Dictionary(Of String, DataRow))
+      If aModelInfo Is Nothing Then Return
+      For Each lMapping As ModelMappingRow In Me.ModelMapping
+        Dim lRow As DataRow = Nothing
+        If Not aModelInfo.TryGetValue(lMapping.LogicalID, lRow) Then Continue For
+        Dim lField As NORLANIA.MAP.Common.DeviceDescriptionDataSet.FieldsRow = TryCast(lRow, NORLANIA.MAP.Common.DeviceDescriptionDataSet.FieldsRow)
+        If lField IsNot Nothing AndAlso Not lField.IsFieldValueNull() Then lMapping.Value = lField.FieldValue
+      Next
+    End Sub
+
+    ' Members of the typed CmdDataSet that the WPF commands use (added by helper wpf2).
+
+    Partial Public Class ModelMappingRow
+
+      ''' <summary>
+      ''' Clears the mapped value (the column becomes DBNull).
+      ''' </summary>
+      Public Sub SetValueNull()
+        Me.SetColumnValue("Value", Nothing)
+      End Sub
+
+    End Class
+
+    ' Members of the typed CmdDataSet that the WPF commands G-O use (added by helper wpfGO).
+
+    Partial Public Class ModelMappingRow
+
+      ''' <summary>
+      ''' The display mask of the mapped register (IEC register resolution), from the column
+      ''' "Mask" where the business layer sends one; Nothing otherwise.
+      ''' </summary>
+      Public ReadOnly Property Mask() As String
+        Get
+          If Not Me.Table.Columns.Contains("Mask") OrElse Me.IsNull("Mask") Then Return Nothing
+          Return CStr(Me("Mask"))
+        End Get
+      End Property
+
+    End Class
+
   End Class
 
 End Namespace

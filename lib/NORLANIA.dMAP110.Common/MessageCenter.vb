@@ -83,6 +83,30 @@ Namespace NORLANIA.dMAP110.Common
         Public Shared Function HasMessage(ByVal aMessageId As String) As Boolean
             Return Not String.IsNullOrEmpty(aMessageId) AndAlso Not String.Equals(GetMessage(aMessageId), aMessageId, StringComparison.Ordinal)
         End Function
+
+        ''' <summary>The length of the longest of the given messages (to align a summary in columns).</summary>
+        Public Shared Function GetMaxStringLength(ByVal ParamArray aMessageIds As String()) As Integer
+            Dim lMax As Integer = 0
+            For Each lId As String In aMessageIds
+                lMax = Math.Max(lMax, GetMessage(lId).Length)
+            Next
+            Return lMax
+        End Function
+
+        ' Message IDs that the commands name as members (added by helper profiles2 for the
+        ' profile-buffer read: cancelled and no-data notes).
+
+        ''' <summary>Message IDs; the member name is the resource key.</summary>
+        Public Enum TextIds
+            IDS_CANCELLED
+            IDS_NoData
+        End Enum
+
+        ''' <summary>The text of message <paramref name="aTextId"/>.</summary>
+        Public Shared Function GetMessage(ByVal aTextId As TextIds) As String
+            Return GetMessage(aTextId.ToString())
+        End Function
+
     End Class
 
 End Namespace

@@ -132,6 +132,45 @@ Namespace NORLANIA.dMAP110.Common
 
 #End Region
 
+    ''' <summary>
+    ''' A Lanterel meter: the model IDs the main window counts as Lanterel (E360K01, E360L01,
+    ''' E360K02, E360L02) or a model of the Lanterel variant prefix of DeviceInformation.
+    ''' </summary>
+    Public ReadOnly Property IsLanterel As Boolean
+      Get
+        If ModelId Is Nothing Then Return False
+        For Each lModel As String In {"E360K01", "E360L01", "E360K02", "E360L02"}
+          If ModelId.IndexOf(lModel, StringComparison.OrdinalIgnoreCase) >= 0 Then Return True
+        Next
+        Return HasVariantPrefix("Lanterel")
+      End Get
+    End Property
+
+    ''' <summary>An OBTENEX meter: a model of the OBTENEX variant prefix of DeviceInformation.</summary>
+    Public ReadOnly Property IsOBTENEX As Boolean
+      Get
+        Return HasVariantPrefix("OBTENEX")
+      End Get
+    End Property
+
+    Private Function HasVariantPrefix(ByVal aVariant As String) As Boolean
+      Dim lPrefix As String = Nothing
+      Return ModelId IsNot Nothing AndAlso
+             NORLANIA.MAP.Common.DeviceInformation.PicassoVariantPrefixes.TryGetValue(aVariant, lPrefix) AndAlso
+             ModelId.StartsWith(lPrefix, StringComparison.OrdinalIgnoreCase)
+    End Function
+
+    ''' <summary>
+    ''' A Picasso meter: model ID starting with "E", except the E355 family (as
+    ''' DeviceInformation.isPicassoFirmware).
+    ''' </summary>
+    Public ReadOnly Property IsPICASSO As Boolean
+      Get
+        Return ModelId IsNot Nothing AndAlso ModelId.StartsWith("E", StringComparison.OrdinalIgnoreCase) AndAlso
+               Not ModelId.StartsWith("E355", StringComparison.OrdinalIgnoreCase)
+      End Get
+    End Property
+
   End Class
 
   ''' <summary>

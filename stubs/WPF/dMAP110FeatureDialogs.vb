@@ -121,6 +121,13 @@ Namespace NORLANIA.dMAP110.WPF
       m_Feature = Nothing
     End Sub
 
+    ''' <summary>Whether the OK button is enabled (set by ButtonOkIsEnabled).</summary>
+    Public ReadOnly Property IsBtnOKEnabled As Boolean
+      Get
+        Return m_ButtonOkEnabled
+      End Get
+    End Property
+
   End Class
 
   ''' <summary>
