@@ -55,7 +55,7 @@ Public Class GuiCmdTransceiverConfiguration
     Private Sub InitFeatureNames()
         Dim devId As String = DeviceModelID()
 
-        m_EthernetInterfaceFeature = GetType(NORLANIA.E360.Client.WPF.TransceiverConfigurationFeature).Name()
+        m_EthernetInterfaceFeature = GetType(NORLANIA.dMAP110.WPF.TransceiverConfigurationFeature).Name()
         ' An empty model ID, or one shorter than 7 characters, keeps the type-derived name.
         ' Otherwise only the first 4 characters are compared.
         If String.IsNullOrEmpty(devId) Then

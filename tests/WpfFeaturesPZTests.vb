@@ -99,4 +99,57 @@ Public Class WpfFeaturesPZTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub TheFeaturesLookedUpByNameAreFoundAndEachTreeCommandEndsAtTheWpfBoundary()
+        ' Tree item of each command (A-Z) and the feature class its code looks up by name.
+        Dim features As New Dictionary(Of String, String) From {
+            {"DLMS_ReadCmd_BillingDataProfile", "StoredBillingValuesProfileFeature"},
+            {"DLMS_ReadCmd_ClientSecuritySettings", "DefinitionAccessRoleFeatureV1"},
+            {"DLMS_WriteCmd_ClientSecuritySettings", "DefinitionAccessRoleFeatureV1"},
+            {"DLMS_ReadCmd_CoordinatedAndOffsets", "AstronomicalEventFeature"},
+            {"DLMS_WriteCmd_CoordinatedAndOffsets", "AstronomicalEventFeature"},
+            {"DLMS_ReadCmd_CurrentUnbalanceMonitorThresholds", "CurrentUnbalanceMonitoringFeature"},
+            {"DLMS_WriteCmd_CurrentUnbalanceMonitorThresholds", "CurrentUnbalanceMonitoringFeature"},
+            {"DLMS_ReadCmd_DailySnapshotProfile", "DailySnapshotFeature"},
+            {"DLMS_ReadCmd_DisableTerminalCoverOpening", "DisableTerminalCoverOpeningFeature"},
+            {"DLMS_WriteCmd_DisableTerminalCoverOpening", "DisableTerminalCoverOpeningFeature"},
+            {"DLMS_ReadCmd_HourlySnapshotProfile", "HourlySnapshotFeature"},
+            {"DLMS_ReadCmd_IntegrationPeriodPicasso", "IntegrationPeriodFeatureV2"},
+            {"DLMS_ReadCmd_LoadProfileWPF", "GeneralValuesProfileFeature"},
+            {"DLMS_ReadCmd_MonthlySnapshotProfile", "MonthlySnapshotFeature"},
+            {"DLMS_ReadCmd_PDA_E360", "NetworkCTVTFeatureV2"},
+            {"DLMS_WriteCmd_PDA_E360", "NetworkCTVTFeatureV2"},
+            {"DLMS_ReadCmd_QoSFrequencyMonitoringThresholds", "QoSFrequencyMonitoringFeature"},
+            {"DLMS_WriteCmd_QoSFrequencyMonitoringThresholds", "QoSFrequencyMonitoringFeature"},
+            {"DLMS_ReadCmd_QoSInstantaneousValues", "QoSInstantaneousValuesFeature"},
+            {"DLMS_ReadCmd_STSTokenID", "STSTokenIDFeature"},
+            {"DLMS_ReadCmd_TransceiverConfiguration", "TransceiverConfigurationFeature"},
+            {"DLMS_WriteCmd_TransceiverConfiguration", "TransceiverConfigurationFeature"},
+            {"DLMS_ReadCmd_VoltageMonitorThresholds", "QoSVoltageMonitoringFeature"},
+            {"DLMS_WriteCmd_VoltageMonitorThresholds", "QoSVoltageMonitoringFeature"},
+            {"DLMS_ReadCmd_VoltageUnbalanceMonitorThresholds", "VoltageUnbalanceMonitoringFeature"},
+            {"DLMS_WriteCmd_VoltageUnbalanceMonitorThresholds", "VoltageUnbalanceMonitoringFeature"},
+            {"DLMS_ReadCmd_IoTTechnologySelection", "IoTTechnologySelectionSchedulerFeature"}}
+        Using watcher As New ModalFormWatcher(Function(f) False)
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                Dim nodes = TreeNodes(main)
+                For Each feature In features
+                    ' The IoT technology selection names a feature for E360 models only.
+                    If feature.Value = "IoTTechnologySelectionSchedulerFeature" Then Meter(main).ModelId = "E360M01"
+                    Dim node = nodes.First(Function(n) n.Name = feature.Key)
+                    Dim log As String = RunCommand(main, node.CommandName, node.CommandType, node.CommandProtocol)
+                    Assert.Contains(NO_WPF & ": the control of feature '" & node.Text & "' (" & feature.Value & ")", log)
+                    Assert.DoesNotContain("Object reference", log)
+                Next
+
+                ' The program goes on: the next command reads the meter.
+                Assert.Contains("MTR-4711", RunCommand(main, "Identification", GuiCmdBase.CommandTypes.ReadCmd))
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
 End Class

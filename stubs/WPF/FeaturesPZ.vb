@@ -636,14 +636,6 @@ End Namespace
 
 Namespace NORLANIA.E360.Client.WPF
 
-  ''' <summary>Transceiver configuration of E360 meters.</summary>
-  Public Class TransceiverConfigurationFeature
-    Inherits NORLANIA.dMAP110.WPF.dMAP110ModelValuesFeature
-    Public Sub New(ByVal aTitle As String, ByVal aDeviceInfo As Object, ByVal aOwnerForm As Object, ByVal aModelReferences As Dictionary(Of String, DataRow), ByVal aParameters As Dictionary(Of String, String))
-      MyBase.New(aTitle, aDeviceInfo, aOwnerForm, aModelReferences, aParameters)
-    End Sub
-  End Class
-
   ''' <summary>Voltage quality indication of E360 meters.</summary>
   Public Class VoltageQualityIndicationFeature
     Inherits NORLANIA.dMAP110.WPF.dMAP110ModelValuesFeature
