@@ -184,7 +184,7 @@ Public Class dlgPrimaryDataAdaption
     End Sub
 
     Private Sub UpdateValues()
-        Me.ctrlNetwork.UpdateValues()
+        If CmdHeader.AllDeviceInfos.hasPrimaryValues Then Me.ctrlNetwork.UpdateValues()
         Me.ctrlRegisterResolution.UpdateValues()
         CmdHeader.UpdateEnergyDirection()
         CmdHeader.UpdateDiagnosticUnit()

@@ -81,8 +81,10 @@ Public Class CommandTests
             Try
                 SetUserGroup(main, LicenseClass.UserGroups.Professional)
                 main.Options.WriteCmdConfirmationEnabled = True
-                RunCommand(main, "DemandThreshold", GuiCmdBase.CommandTypes.WriteCmd)
+                ' The log names the write and that it was cancelled, without the value's placeholder.
+                Dim logged As String = RunCommand(main, "DemandThreshold", GuiCmdBase.CommandTypes.WriteCmd)
                 Assert.Contains("CommandConfirmationDialog", watcher.FormsSeen)
+                Assert.EndsWith("Demand threshold written:" & vbLf & MessageCenter.GetMessage("IDS_CANCELLED"), logged.Trim())
                 Dim read As String = RunCommand(main, "DemandThreshold", GuiCmdBase.CommandTypes.ReadCmd)
                 Assert.Contains("12500", read)
                 Assert.DoesNotContain("777", read)

@@ -53,6 +53,17 @@ Public Class PrimaryDataTests
     End Sub
 
     <Fact>
+    Public Sub PrimaryValuesReadShowsTheMetersValuesInTheResultWindow()
+        Using watcher As New ModalFormWatcher(Answer(Of dlgPrimaryValuesAdaption)(Sub(d) d.ButtonOk.PerformClick()))
+            WithMainWindow(watcher, Sub(main, meter)
+                                        Assert.Contains("Primary values read.", RunCommand(main, PVA, GuiCmdBase.CommandTypes.ReadCmd))
+                                        Dim result As dlgPrimaryValuesAdaption = DirectCast(ResultWindow(main), dlgPrimaryValuesAdaption)
+                                        Assert.Equal({"20000", "400", "0.5"}, {result.NetworkCtrl1.TextBoxVoltage.Text, result.NetworkCtrl1.TextBoxCurrent.Text, result.Losses1.TextBoxCopperRes.Text})
+                                    End Sub)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub PrimaryValuesCalculateFromTheTransformerAndRefuseEntriesOutOfRange()
         Dim shown As New List(Of String)
         Dim errors As New List(Of String)
@@ -109,6 +120,32 @@ Public Class PrimaryDataTests
                                     End Sub)
         End Using
         Assert.Equal("20000|400|0.5", shown)
+    End Sub
+
+    <Fact>
+    Public Sub PrimaryDataOfTheStartingMeterWithoutPrimaryValuesIsReadAndAChangedPulseConstantIsReadBack()
+        ' The meter the program starts with (model D12) has no primary values: the dialog leaves
+        ' the transformer page out and shows the pulse outputs.
+        Using watcher As New ModalFormWatcher(Answer(Of dlgPrimaryDataAdaption)(
+            Sub(d)
+                d.ctrlPulseOutput1.TextBoxPulse.Text = "20"
+                PressEnter(d.ctrlPulseOutput1.TextBoxPulse)
+                d.ButtonOk.PerformClick()
+            End Sub))
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                Assert.Contains("Primary data read.", RunCommand(main, PDA, GuiCmdBase.CommandTypes.ReadCmd))
+                Dim result As dlgPrimaryDataAdaption = DirectCast(ResultWindow(main), dlgPrimaryDataAdaption)
+                Assert.Equal("10", result.ctrlPulseOutput1.TextBoxPulse.Text)
+                Assert.False(result.TabCtrlPrimaryValues.TabPages.Contains(result.TabPageNetwork))
+                Assert.Contains("Primary data written.", RunCommand(main, PDA, GuiCmdBase.CommandTypes.WriteCmd))
+                RunCommand(main, PDA, GuiCmdBase.CommandTypes.ReadCmd)
+                Assert.Equal("20", DirectCast(ResultWindow(main), dlgPrimaryDataAdaption).ctrlPulseOutput1.TextBoxPulse.Text)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
     End Sub
 
     <Fact>

@@ -59,7 +59,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Identification written: %MyValue.
+        '''  Looks up a localized string similar to Identification written:\t%MyValue.
         '''</summary>
         Friend Shared ReadOnly Property Identification_Write() As String
             Get
@@ -77,7 +77,7 @@ Namespace My.Resources
         End Property
 
         '''<summary>
-        '''  Looks up a localized string similar to Demand threshold written: %MyValue W.
+        '''  Looks up a localized string similar to Demand threshold written:\t%MyValue W.
         '''</summary>
         Friend Shared ReadOnly Property DemandThreshold_Write() As String
             Get
