@@ -66,7 +66,8 @@ Public Class SpecialDayTableCtrl
         specDayDataGridTableStyle.GridColumnStyles.Add(yearColumnStyle)
         specDayDataGridTableStyle.GridColumnStyles.Add(dayTableColumnStyle)
 
-        SpecialDayTableDG.TableStyles.Add(specDayDataGridTableStyle)
+        ' The style is the designer's and already in the collection; Mono refuses adding it twice.
+        If Not SpecialDayTableDG.TableStyles.Contains(specDayDataGridTableStyle) Then SpecialDayTableDG.TableStyles.Add(specDayDataGridTableStyle)
 
     End Sub
 

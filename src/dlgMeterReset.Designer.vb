@@ -475,6 +475,7 @@ Partial Class dlgMeterReset
         '
         Me.cboweekdays.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         resources.ApplyResources(Me.cboweekdays, "cboweekdays")
+        Me.cboweekdays.Items.AddRange(New Object() {resources.GetString("cboweekdays.Items"), resources.GetString("cboweekdays.Items1"), resources.GetString("cboweekdays.Items2"), resources.GetString("cboweekdays.Items3"), resources.GetString("cboweekdays.Items4"), resources.GetString("cboweekdays.Items5"), resources.GetString("cboweekdays.Items6")})
         Me.cboweekdays.Name = "cboweekdays"
         '
         'DateTimePicker11

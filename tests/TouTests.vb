@@ -17,10 +17,14 @@ Public Class TouTests
 
     <Fact>
     Public Sub AWeeklyBillingResetIsWrittenAndReadBack()
+        Dim shownDays As New List(Of String)
         Dim answer As Func(Of Form, Boolean) =
             Function(f As Form)
                 If TypeOf f IsNot dlgMeterReset Then Return False
+                Dim weekdays As ComboBox = Control(Of ComboBox)(f, "cboweekdays")
+                shownDays.Add(weekdays.Text)
                 Control(Of RadioButton)(f, "rbWeekly").Checked = True
+                weekdays.SelectedIndex = weekdays.FindStringExact("Thursday")
                 f.DialogResult = DialogResult.OK
                 Return True
             End Function
@@ -29,7 +33,15 @@ Public Class TouTests
             Try
                 Assert.Contains("month", RunCommand(main, "MeterReset", GuiCmdBase.CommandTypes.ReadCmd))
                 RunCommand(main, "MeterReset", GuiCmdBase.CommandTypes.WriteCmd)
-                Assert.Contains("week", RunCommand(main, "MeterReset", GuiCmdBase.CommandTypes.ReadCmd))
+                Dim unit As NORLANIA.dMAP110.Server.SimulatedMeter = CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter
+                ' DLMS weekday 4 = Thursday.
+                Assert.Equal("FFFFFFFF04", unit.GetValue("MeterReset", "TimeDateArray_Date_0"))
+                Dim readBack As String = RunCommand(main, "MeterReset", GuiCmdBase.CommandTypes.ReadCmd)
+                Assert.Contains("week", readBack)
+                Assert.Contains("Thursday", readBack)
+                ' The dialog opened again shows the weekday read from the meter.
+                RunCommand(main, "MeterReset", GuiCmdBase.CommandTypes.WriteCmd)
+                Assert.Equal("Thursday", shownDays.Last())
             Finally
                 CloseMainWindow(main)
             End Try
@@ -233,6 +245,60 @@ Public Class TouTests
                 CloseMainWindow(main)
             End Try
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' A TOU document loaded with TouDlg's Load button (the meter's calendar with day table 1
+    ''' switching at 05:30 and the active calendar named LOADED) leaves OK enabled; OK writes it,
+    ''' and the calendar read back is the loaded one.
+    ''' </summary>
+    <Fact>
+    Public Sub ATouDocumentLoadedIntoTouDlgIsWrittenAndReadBack()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "toutests_" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.WriteAllText(file, "<TOU><ACTIVE_SEASON_TABLE><SEASON START_DATE=""01.01 - 31.03"" WEEK_TABLE=""00"" /><SEASON START_DATE=""01.04 - 31.12"" WEEK_TABLE=""01"" /></ACTIVE_SEASON_TABLE><PASSIVE_SEASON_TABLE><SEASON START_DATE=""01.01 - 31.12"" WEEK_TABLE=""00"" /></PASSIVE_SEASON_TABLE><ACTIVE_WEEK_TABLE><WEEK NAME=""00"" MO=""1"" TU=""1"" WD=""1"" TH=""1"" FR=""1"" SA=""2"" SU=""2"" /><WEEK NAME=""01"" MO=""1"" TU=""1"" WD=""1"" TH=""1"" FR=""1"" SA=""2"" SU=""2"" /></ACTIVE_WEEK_TABLE><PASSIVE_WEEK_TABLE><WEEK NAME=""00"" MO=""1"" TU=""1"" WD=""1"" TH=""1"" FR=""1"" SA=""2"" SU=""2"" /></PASSIVE_WEEK_TABLE><ACTIVE_DAY_TABLE><DAY ID=""1""><TIME_SPAN FROM=""00:00"" SCRIPT=""1"" /><TIME_SPAN FROM=""05:30"" SCRIPT=""2"" /><TIME_SPAN FROM=""22:00"" SCRIPT=""1"" /></DAY><DAY ID=""2""><TIME_SPAN FROM=""00:00"" SCRIPT=""1"" /></DAY></ACTIVE_DAY_TABLE><PASSIVE_DAY_TABLE><DAY ID=""1""><TIME_SPAN FROM=""00:00"" SCRIPT=""1"" /><TIME_SPAN FROM=""07:00"" SCRIPT=""2"" /><TIME_SPAN FROM=""21:00"" SCRIPT=""1"" /></DAY><DAY ID=""2""><TIME_SPAN FROM=""00:00"" SCRIPT=""1"" /></DAY></PASSIVE_DAY_TABLE><SPECIAL_DAY_TABLE><SPEC_DAY DATE=""FFFF0C19FFFFFFFFFF8000FF"" DAY_TABLE=""2"" /></SPECIAL_DAY_TABLE><CALENDAR_NAME_ACTIVE>LOADED</CALENDAR_NAME_ACTIVE><CALENDAR_NAME_PASSIVE>STD2025</CALENDAR_NAME_PASSIVE><ACTIVATION_TIME>07E9010103000000FF8000FF</ACTIVATION_TIME><EMERGENCY_SCRIPT>0</EMERGENCY_SCRIPT></TOU>")
+        Dim firstSeen As New Dictionary(Of Form, DateTime)
+        Dim okEnabled As Boolean = False
+        Dim shown As New List(Of String)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim confirmation As CommandConfirmationDialog = TryCast(f, CommandConfirmationDialog)
+                If confirmation IsNot Nothing Then confirmation.OK_Button.PerformClick() : Return True
+                Dim dlg As TouDlg = TryCast(f, TouDlg)
+                If dlg Is Nothing Then Return AnswerFileDialog(f, file, firstSeen)
+                If shown.Count = 0 Then
+                    dlg.BeginInvoke(Sub()
+                                        dlg.cmdLoad.PerformClick()
+                                        okEnabled = dlg.cmdOk.Enabled
+                                        shown.Add(CalendarText(dlg))
+                                        dlg.cmdOk.PerformClick()
+                                    End Sub)
+                Else
+                    shown.Add(CalendarText(dlg))
+                    dlg.DialogResult = DialogResult.Cancel
+                End If
+                Return True
+            End Function
+        ' Mono's file dialog now and then fails to paint its file list (see above).
+        Dim threadErrors As New List(Of Exception)
+        Dim onThreadError As Threading.ThreadExceptionEventHandler = Sub(o, ev) threadErrors.Add(ev.Exception)
+        AddHandler Application.ThreadException, onThreadError
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                Assert.Contains("written", RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd))
+                RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd)
+            Finally
+                CloseMainWindow(main)
+                IO.File.Delete(file)
+                RemoveHandler Application.ThreadException, onThreadError
+            End Try
+        End Using
+        Assert.All(threadErrors, Sub(ex) Assert.Contains("GDI+", ex.Message))
+        Assert.True(okEnabled)
+        Assert.Equal(2, shown.Count)
+        Assert.Contains("<TIME_SPAN FROM=""05:30"" SCRIPT=""2"" />", shown(0))
+        Assert.Contains("<CALENDAR_NAME_ACTIVE>LOADED</CALENDAR_NAME_ACTIVE>", shown(0))
+        Assert.Equal(shown(0), shown(1))
     End Sub
 
     ''' <summary>The price grid of the current tariff (rates by blocks, in currency units).</summary>
