@@ -256,7 +256,8 @@ Public Class CommandTreeNodeV1
 
     ''' <summary>
     ''' The text the tree shows: a stored text "%Name" takes the tree text of command Name; a
-    ''' command its tree text; a folder its folder text (by ID), else the stored text, else the ID.
+    ''' command its stored text (as the tree editor saved it), else its tree text; a folder its
+    ''' folder text (by ID), else the stored text, else the ID.
     ''' </summary>
     Public Function GetTreeText() As String
         Dim lText As String = Nothing
@@ -266,12 +267,8 @@ Public Class CommandTreeNodeV1
                 lText = m_CommandAndTreeTextManager.GetCommandText(m_TreeItemText.Substring(1), If(Me.IsFolder OrElse Me.IsExecutableFolder, GuiCmdBase.CommandTypes.ReadCmd, m_CommandType), dMAP110CommandAndTreeTextManager.TextTypes.TREE_TEXT)
             ElseIf Me.IsFolder OrElse Me.IsExecutableFolder Then
                 lText = m_CommandAndTreeTextManager.GetFolderText(m_TreeItemID, Nothing)
-            Else
+            ElseIf String.IsNullOrEmpty(m_TreeItemText) Then
                 lText = m_CommandAndTreeTextManager.GetCommandText(m_CommandName, m_CommandType, dMAP110CommandAndTreeTextManager.TextTypes.TREE_TEXT)
-                ' The text manager falls back to the command name itself; a stored text is better.
-                If String.Equals(lText, m_CommandName) AndAlso Not String.IsNullOrEmpty(m_TreeItemText) Then
-                    lText = m_TreeItemText
-                End If
             End If
         End If
 

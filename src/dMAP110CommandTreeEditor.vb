@@ -455,7 +455,9 @@ Public Class dMAP110CommandTreeEditor
                 Me.SetDataSourceFromGridTableData()
                 ' The backup holds m_ParentDataSource, which is not merged with the edits here;
                 ' merging happens only in the DataSource getter. Both files are written without
-                ' schema.
+                ' schema, with the tree item texts (the folder texts and the edited ones).
+                m_ParentDataSource.WriteTreeItemTextEnabled = True
+                Me.dsCommandTree.WriteTreeItemTextEnabled = True
                 m_ParentDataSource.WriteXml(IO.Path.Combine(IO.Path.GetDirectoryName(sLocalFilePath), IO.Path.GetFileNameWithoutExtension(sLocalFilePath) & "_bak.xml"), XmlWriteMode.IgnoreSchema)
                 Me.dsCommandTree.WriteXml(sLocalFilePath, XmlWriteMode.IgnoreSchema)
             End Using

@@ -396,7 +396,7 @@ Public Class dlgFormBrowser
             GetFormImage(aForm)
             ' The file is named after the form's Name, so two forms with the same Name overwrite
             ' each other's file.
-            formImage.Save(txtExportPath.Text & "\" & aForm.Name & filePostfix, System.Drawing.Imaging.ImageFormat.Jpeg)
+            formImage.Save(IO.Path.Combine(txtExportPath.Text, aForm.Name & filePostfix), System.Drawing.Imaging.ImageFormat.Jpeg)
         Catch ex As Exception
             ' Failures go only to the console; the loop continues with the next form.
             Console.WriteLine("Sth is strange: " & ex.Message)
@@ -425,13 +425,14 @@ Public Class dlgFormBrowser
 
     End Sub
 
-    Private Sub txtExportPath_LostFocus(sender As Object, e As EventArgs) Handles txtExportPath.LostFocus
+    Private Sub txtExportPath_LostFocus(sender As Object, e As EventArgs) Handles txtExportPath.LostFocus, txtExportPath.TextChanged
         CheckExportPath()
     End Sub
 
     Private Sub CheckExportPath()
-        ' Both export buttons depend on the folder existing. This is checked on LostFocus and
-        ' after browsing, not at load.
+        ' Both export buttons depend on the folder existing. This is checked whenever the path
+        ' changes (Mono raises LostFocus of a path box in the tool strip's overflow only after a
+        ' click on Export has run), on LostFocus and after browsing.
         If IO.Directory.Exists(txtExportPath.Text) Then
             epvFormBrowser.Clear()
             cmdExportAllForms.Enabled = True

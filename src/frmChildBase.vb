@@ -324,7 +324,10 @@ Public Class frmChildBase
         End Using
     End Function
 
-    ''' <summary>Prints the text export on as many pages as needed.</summary>
+    ''' <summary>
+    ''' Prints the text export on as many pages as needed. A print that fails (no printer
+    ''' installed, the printer refuses) ends in the error message; the program goes on.
+    ''' </summary>
     Public Sub Print() Implements ICommandResultTool.Print
         If Not PrintCommandSupported Then
             Return
@@ -334,14 +337,19 @@ Public Class frmChildBase
         Using lDocument As New Drawing.Printing.PrintDocument()
             lDocument.DocumentName = GetFileName()
             AddHandler lDocument.PrintPage, AddressOf PrintDocument_PrintPage
-            Using lDialog As New PrintDialog()
-                lDialog.Document = lDocument
-                lDialog.UseEXDialog = True
-                If lDialog.ShowDialog(Me) = DialogResult.OK Then
-                    lDocument.Print()
-                End If
-            End Using
-            RemoveHandler lDocument.PrintPage, AddressOf PrintDocument_PrintPage
+            Try
+                Using lDialog As New PrintDialog()
+                    lDialog.Document = lDocument
+                    lDialog.UseEXDialog = True
+                    If lDialog.ShowDialog(Me) = DialogResult.OK Then
+                        lDocument.Print()
+                    End If
+                End Using
+            Catch ex As Exception
+                MessageDialog.Show(Me.ParentForm(), "Print", ex, MessageDialog.ReportSeverityLevels.Error, FormStartPosition.CenterParent)
+            Finally
+                RemoveHandler lDocument.PrintPage, AddressOf PrintDocument_PrintPage
+            End Try
         End Using
     End Sub
 

@@ -402,4 +402,41 @@ Public Class CommandTreeEditorTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AnEditedTextIsSavedAndShownAfterARestartWithTheFolderTexts()
+        Dim copy As String = Path.GetTempFileName()
+        File.Copy(TreeFile, copy, True)
+        Try
+            Dim textOf As Func(Of dMAP110, String, String) =
+                Function(main, id) TreeNodes(main).First(Function(n) n.TreeItemID = id).Text
+            Using watcher As New ModalFormWatcher(AddressOf Answer)
+                Dim main As dMAP110 = StartAsDeveloper(watcher)
+                Try
+                    Assert.Equal("Communication unit", textOf(main, "CommunicationUnit"))
+                    WithEditor(main, Sub(editor)
+                                         GridRow(editor, "DLMS_ReadCmd_Identification").Cells("TreeItems_Text").Value = "Read ID edited"
+                                         editor.cmdSave.PerformClick()
+                                     End Sub)
+                Finally
+                    CloseMainWindow(main)
+                End Try
+            End Using
+            ' The backup of the tree before the save keeps the folder texts as well.
+            Assert.Contains("<Text>Communication unit</Text>", File.ReadAllText(Path.Combine(AppDataPath.LocalToProgramFiles, "CommandTreeV1_bak.xml")))
+
+            Using watcher As New ModalFormWatcher(AddressOf Answer)
+                Dim main As dMAP110 = StartAsDeveloper(watcher)
+                Try
+                    Assert.Equal("Read ID edited", textOf(main, "DLMS_ReadCmd_Identification"))
+                    Assert.Equal("Communication unit", textOf(main, "CommunicationUnit"))
+                    Assert.Equal("Commands", CType(main.CmdTreeViewControl.DataSource, CommandTreeDataSetV1).TreeItems.FindByID("Root").Text)
+                Finally
+                    CloseMainWindow(main)
+                End Try
+            End Using
+        Finally
+            RestoreTreeFile(copy)
+        End Try
+    End Sub
+
 End Class

@@ -282,6 +282,31 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub PrintingWithoutAPrinterShowsTheErrorAndTheProgramGoesOn()
+        Dim texts As New List(Of String)
+        Using watcher As New ModalFormWatcher(Function(f)
+                                                  If CloseMessageDialog(f, texts) Then Return True
+                                                  ' Mono's print dialog, answered with OK; no printer is installed here.
+                                                  If f.Text <> "Print" Then Return False
+                                                  AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+                                                  Return True
+                                              End Function)
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                main.ExecuteCommand("IECReadout", Iec(), GuiCmdBase.CommandTypes.ReadCmd)
+                Click(main.cmdPrintResult)
+                Assert.Contains(texts, Function(t) t.StartsWith("Print: ") AndAlso t.Contains("No printers are installed"))
+                Assert.True(main.Visible)
+                main.ExecuteCommand("IECShortReadout", Iec(), GuiCmdBase.CommandTypes.ReadCmd)
+                Assert.Contains("1.8.0", ResultWindow(Of frmChild)(main).GetTextContent())
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OptionsDialogEndsInAMessageAndChangedOptionsReachTheNextCommand()
         Dim texts As New List(Of String)
         Using watcher As New ModalFormWatcher(Function(f) CloseMessageDialog(f, texts))
@@ -322,7 +347,10 @@ Public Class ToolsTests
                 main.cmdHighlightAvailableCommands.Checked = True
                 Application.DoEvents()
                 Assert.Equal(main.ColorDisabledCommands.ToArgb(), NodeOf(main, "ManufacturerTestRegister").ForeColor.ToArgb())
-                Assert.Equal(Color.Black.ToArgb(), NodeOf(main, "Identification").ForeColor.ToArgb())
+                ' Offered are the commands the meter answers, by its values or by a handler.
+                For Each answered As String In {"Identification", "LoadProfile", "FirmwareUpdate", "FirmwareDownload", "TimeOfUse"}
+                    Assert.Equal(Color.Black.ToArgb(), NodeOf(main, answered).ForeColor.ToArgb())
+                Next
                 main.cmdHighlightAvailableCommands.Checked = False
                 Application.DoEvents()
                 Assert.Equal(Color.Black.ToArgb(), NodeOf(main, "ManufacturerTestRegister").ForeColor.ToArgb())
@@ -377,15 +405,15 @@ Public Class ToolsTests
                 Application.DoEvents()
                 Assert.Contains("LoadProfile", TreeNodes(main).Select(Function(n) n.CommandName))
 
-                ' User group menu: the entries are the enabled groups; picking one switches the tree's group.
+                ' User group menu: the entries are the enabled groups, there before it opens (Mono opens
+                ' a submenu on hover only then); picking one switches the tree's group and the status bar.
                 Assert.True(main.SwitchUserGroupAllowed)
-                main.UserGroupToolStripMenuItem.ShowDropDown()
-                Application.DoEvents()
+                Assert.Equal("Professional", main.UserGroupToolStripStatusLabel.Text)
                 Dim other As ToolStripItem = main.UserGroupToolStripMenuItem.DropDownItems.Cast(Of ToolStripItem)().
-                    First(Function(i) CType(i.Tag, LicenseClass.UserGroups) <> LicenseClass.UserGroups.Professional)
-                main.UserGroupToolStripMenuItem.HideDropDown()
+                    First(Function(i) CType(i.Tag, LicenseClass.UserGroups) = LicenseClass.UserGroups.Demo)
                 Click(other)
-                Assert.Equal(CType(other.Tag, LicenseClass.UserGroups), main.ActiveUserGroup)
+                Assert.Equal(LicenseClass.UserGroups.Demo, main.ActiveUserGroup)
+                Assert.Equal("Demo", main.UserGroupToolStripStatusLabel.Text)
 
                 ' The licence menu: no licence is found; the program says so and the user is unlicensed.
                 Click(main.LicenseToolStripMenuItem)
@@ -426,16 +454,24 @@ Public Class ToolsTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub FormGeneratorListsTheProgramsForms()
-        ' The generator loads the framework's forms by file name from the folder the program is
-        ' started from; here the framework holds both namespaces, copied under both names.
+    ''' <summary>
+    ''' A start folder for the form generator, which loads the framework's forms by file name from
+    ''' the folder the program is started from; here the framework holds both namespaces, copied
+    ''' under both names.
+    ''' </summary>
+    Private Shared Function FormGeneratorStartFolder() As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), "toolstests", Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
         Dim framework As String = GetType(NORLANIA.General.Client.GUILayer.Windows.MessageDialog).Assembly.Location
         For Each name As String In {"NORLANIA.General.Client.GUILayer.Windows.dll", "NORLANIA.MAP.Client.GUILayer.Windows.dll"}
             IO.File.Copy(framework, Path.Combine(folder, name))
         Next
+        Return folder
+    End Function
+
+    <Fact>
+    Public Sub FormGeneratorListsTheProgramsForms()
+        Dim folder As String = FormGeneratorStartFolder()
         Dim startFolder As String = Environment.CurrentDirectory
         Dim valid As New List(Of String)
         Dim invalid As New List(Of String)
@@ -469,6 +505,46 @@ Public Class ToolsTests
                 Dim noDefault As Type = GetType(dMAP110).Assembly.GetTypes().First(Function(t) t.IsSubclassOf(GetType(Form)) AndAlso Not t.IsAbstract AndAlso t.GetConstructor(Type.EmptyTypes) Is Nothing)
                 Assert.Contains(noDefault.Name, invalid)
                 Assert.DoesNotContain(noDefault.FullName, valid)
+            Finally
+                Environment.CurrentDirectory = startFolder
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FormGeneratorExportsTheSelectedFormIntoTheChosenFolderAndRefusesAMissingOne()
+        Dim startFolder As String = Environment.CurrentDirectory
+        Dim target As String = Path.Combine(Path.GetTempPath(), "toolstests", Guid.NewGuid().ToString("N"), "forms")
+        Directory.CreateDirectory(target)
+        Dim missing As String = Path.Combine(target, "missing")
+        Dim refused As String = Nothing
+        Dim exportable As Boolean = True
+        Using watcher As New ModalFormWatcher(Function(f)
+                                                  Dim browser As dlgFormBrowser = TryCast(f, dlgFormBrowser)
+                                                  If browser Is Nothing OrElse browser.dgvValidForms.Rows.Count = 0 OrElse browser.stsCockpit.Items(0).Text <> "Ready" Then Return False
+                                                  ' The user types a missing folder into the path box, then an existing one.
+                                                  browser.txtExportPath.Text = missing
+                                                  refused = browser.epvFormBrowser.GetError(browser.txtExportPath.Control)
+                                                  exportable = browser.cmdExportSelectedForms.Enabled
+                                                  browser.txtExportPath.Text = target
+                                                  Dim row As DataGridViewRow = browser.dgvValidForms.Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(browser.colValidFormsAssemblyName.Index).Value) = GetType(dlgSimple).FullName)
+                                                  browser.dgvValidForms.ClearSelection()
+                                                  row.Selected = True
+                                                  browser.cmdExportSelectedForms.PerformClick()
+                                                  f.Close()
+                                                  Return True
+                                              End Function)
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                Environment.CurrentDirectory = FormGeneratorStartFolder()
+                SetUserGroup(main, LicenseClass.UserGroups.NORLANIADevelopment)
+                Click(main.FormGeneratorToolStripMenuItem)
+                Assert.Equal("Directory doesn't exist", refused)
+                Assert.False(exportable)
+                ' The image lies in the folder, nothing beside it.
+                Assert.Equal({"dlgSimple.jpg"}, Directory.GetFiles(target).Select(Function(p) Path.GetFileName(p)).ToArray())
+                Assert.Equal({target}, Directory.GetFileSystemEntries(Path.GetDirectoryName(target)))
             Finally
                 Environment.CurrentDirectory = startFolder
                 CloseMainWindow(main)

@@ -687,14 +687,19 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             End If
         End Sub
 
+        ''' <summary>
+        ''' The status bar names the active user group (the one whose tree is shown); the user
+        ''' group menu gets its entries now, so that it opens on hover as a submenu does.
+        ''' </summary>
         Private Sub UpdateUserGroupStatus()
             If License Is Nothing Then Return
             If License.IsLoggedIn Then
-                UserGroupToolStripStatusLabel.Text = License.UserGroupName
+                UserGroupToolStripStatusLabel.Text = LicenseClass.UserGroupToStringFull(ActiveUserGroup)
             Else
                 UserGroupToolStripStatusLabel.Text = "Not registered"
             End If
             UserGroupToolStripMenuItem.Visible = SwitchUserGroupAllowed
+            FillUserGroupMenu()
         End Sub
 
         Private Sub ShowCommunicationLog(ByVal aVisible As Boolean)
@@ -806,7 +811,12 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             HandleLicenseChanged()
         End Sub
 
-        Private Sub UserGroupToolStripMenuItem_DropDownOpening(ByVal sender As Object, ByVal e As EventArgs) Handles UserGroupToolStripMenuItem.DropDownOpening
+        ''' <summary>
+        ''' One entry per enabled user group, the active one checked. Mono raises DropDownOpening
+        ''' only for an item that already has entries, so the list is made whenever the group or
+        ''' licence changes, not when it opens.
+        ''' </summary>
+        Private Sub FillUserGroupMenu()
             UserGroupToolStripMenuItem.DropDownItems.Clear()
             For Each row As UserGroupsDataSet.UserGroupTableRow In License.UserGroupTable
                 If row.Enabled Then
@@ -815,10 +825,6 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
                     UserGroupToolStripMenuItem.DropDownItems.Add(item)
                 End If
             Next
-        End Sub
-
-        Private Sub UserGroupToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles UserGroupToolStripMenuItem.Click
-            If UserGroupToolStripMenuItem.DropDownItems.Count = 0 Then UserGroupToolStripMenuItem_DropDownOpening(sender, e)
         End Sub
 
         Private Sub mnuImageFileGeneratorToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuImageFileGeneratorToolStripMenuItem.Click

@@ -547,11 +547,14 @@ Namespace NORLANIA.dMAP110.Server
 #Region "Look-ups"
 
         ''' <summary>
-        ''' A command is available on a device of the meter's model when the meter implements it.
+        ''' A command is available on a device of the meter's model when the stand-in answers it:
+        ''' the meter holds values for it, or a handler answers it (profiles, firmware, the XML time
+        ''' of use). The device-description features answer only the commands the meter lists.
         ''' </summary>
         Public Function CheckCommandAvailability(ByVal aCommandName As String, ByVal aCommandType As CmdDataSet.CmdTypes, ByVal aDeviceInformation As IDeviceInformation, ByVal aAllVersions As Boolean, ByRef aConditionally As Boolean) As Boolean Implements IBlController.CheckCommandAvailability
             aConditionally = False
-            If Not m_Meter.KnowsCommand(aCommandName) Then Return False
+            If Not m_Meter.KnowsCommand(aCommandName) AndAlso Not s_XmlHandlers.Exists(Function(h) h.CanHandle(aCommandName)) AndAlso
+                Not s_Handlers.Exists(Function(h) h.CanHandle(aCommandName) AndAlso TypeOf h IsNot MeterDeviceDescriptionHandler) Then Return False
             If aDeviceInformation Is Nothing OrElse String.IsNullOrEmpty(aDeviceInformation.ModelId) Then Return True
             Return String.Equals(aDeviceInformation.ModelId, m_Meter.ModelId, StringComparison.OrdinalIgnoreCase)
         End Function
