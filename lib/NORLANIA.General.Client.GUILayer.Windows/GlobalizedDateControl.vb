@@ -38,7 +38,8 @@ Namespace NORLANIA.General.Client.GUILayer.Windows
             m_Day = New NumericUpDown()
             m_Day.Width = 42
             m_Day.Margin = New Padding(0, 0, 2, 0)
-            m_Day.TextAlign = HorizontalAlignment.Right
+            ' Left-aligned: Mono draws right-aligned text of a NumericUpDown under its spin buttons.
+            m_Day.TextAlign = HorizontalAlignment.Left
 
             m_Month = New ComboBox()
             m_Month.DropDownStyle = ComboBoxStyle.DropDownList
@@ -48,7 +49,7 @@ Namespace NORLANIA.General.Client.GUILayer.Windows
             m_Year = New NumericUpDown()
             m_Year.Width = 56
             m_Year.Margin = New Padding(0, 0, 2, 0)
-            m_Year.TextAlign = HorizontalAlignment.Right
+            m_Year.TextAlign = HorizontalAlignment.Left
 
             Me.Controls.Add(m_Layout)
             Me.Size = New Size(200, 22)
