@@ -1372,8 +1372,10 @@ Public Class GuiCmdFirmwareUpdate
     Private Delegate Sub CloseDialogInvokedMehtod()
 
     ''' <summary>
-    ''' This only hides dialogs, never closes them. Disposed or already hidden dialogs are skipped,
-    ''' and exceptions while hiding are traced and swallowed.
+    ''' This ends the page's modal loop through its DialogResult, which hides the page without
+    ''' disposing it and lets Mono enable the windows that ShowDialog disabled (a plain Hide does
+    ''' not). Disposed or already hidden dialogs are skipped, and exceptions while hiding are
+    ''' traced and swallowed.
     ''' </summary>
     Private Sub CloseDialog(ByRef aDialog As dlgFirmwareUpdateBase)
         If Not IsNothing(aDialog) Then
@@ -1387,11 +1389,12 @@ Public Class GuiCmdFirmwareUpdate
                         Try
                             ' The namespace prefix is removed to keep trace lines short.
                             Tracer.Trace("CloseDialog: " & aDialog.GetType.ToString.Replace("NORLANIA.dMAP110.Client.Forms.", ""), TracingDataSet.VerboseLevels.ControlFlow)
+                            Dim lPage As Form = aDialog
                             If aDialog.InvokeRequired Then
-                                Dim d As New CloseDialogInvokedMehtod(AddressOf aDialog.Hide)
+                                Dim d As New CloseDialogInvokedMehtod(Sub() lPage.DialogResult = System.Windows.Forms.DialogResult.OK)
                                 aDialog.Invoke(d, New Object() {})
                             Else
-                                aDialog.Hide()
+                                aDialog.DialogResult = System.Windows.Forms.DialogResult.OK
                             End If
                         Catch ex As Exception
                             Tracer.Trace("CloseDialog: " & ex.Message, TracingDataSet.VerboseLevels.ControlFlow)

@@ -309,6 +309,9 @@ Public Class GuiCmdSMSTest
         Try
             MyBase.ExecuteCommand()
         Catch ex As Exception
+            ' Closing the dialog cancels the command; a cancel with no error behind it stays a
+            ' cancel, which GetCommandOutputText reports as no error.
+            If TypeOf ex Is GuiCmdCancelledException AndAlso IsNothing(ex.InnerException) Then Throw
 
             ' The inner exception takes precedence: its MAPMessage, then its sErrorMsg, then
             ' its Message. The outer message is used only when there is no inner exception.

@@ -131,8 +131,10 @@ Public Class CommunicationUnitTests
             Try
                 ' No pause between sending and the first status read (an option of the user).
                 main.Options.SmsTest_DelayBeforeStatusRead = 0
-                RunCommand(main, "SMSTest", GuiCmdBase.CommandTypes.ExecuteCmd)
+                Dim logged As String = RunCommand(main, "SMSTest", GuiCmdBase.CommandTypes.ExecuteCmd)
                 Assert.Equal(2, phase)
+                ' Closing the dialog after a good test logs no error.
+                Assert.DoesNotContain(main.CommandAndTreeTextManager.GetCommandText("SMSTest", GuiCmdBase.CommandTypes.ExecuteCmd, dMAP110CommandAndTreeTextManager.TextTypes.ERROR_TEXT), logged)
                 ' Sent: processing while it is polled, then transmitted.
                 Assert.Equal(Global.NORLANIA.dMAP110.Client.Forms.My.Resources.Processing_SMS, statuses.First())
                 Assert.Equal(Global.NORLANIA.dMAP110.Client.Forms.My.Resources.SMS_Transmission_ok, statuses.Last())

@@ -282,6 +282,29 @@ Public Class FirmwareTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AfterTheWizardIsFinishedTheMainWindowTakesTheNextCommand()
+        Dim lFile As String = WriteImage("V08.00.00001", 100)
+        Dim lRun As New WizardRun
+        Try
+            Dim answers As New Answers With {.Current = Answering(lFile, Answer.Update, lRun)}
+            Using watcher As New ModalFormWatcher(AddressOf answers.Answer)
+                Dim main As dMAP110 = Professional(watcher)
+                Try
+                    RunWizard(main)
+                    Assert.Equal("dlgFirmwareUpdateFinishSuccessful", lRun.Pages.Last())
+                    ' Each page the wizard took away gave the windows it had disabled back.
+                    Assert.True(main.CmdTreeViewControl.CommandTreeView.Enabled)
+                    Assert.Contains("MTR-4711", RunCommand(main, "Identification", GuiCmdBase.CommandTypes.ReadCmd))
+                Finally
+                    CloseMainWindow(main)
+                End Try
+            End Using
+        Finally
+            File.Delete(lFile)
+        End Try
+    End Sub
+
 #Region "Segment download"
 
     ''' <summary>What the segment download's dialog showed while a test answered it.</summary>
@@ -546,6 +569,28 @@ Public Class FirmwareTests
                     Assert.EndsWith(" : 2", lRun.Messages("UpdateMeterSpecificParmeterList"))
                     Assert.Equal("Ready", lRun.States("ActivateDownload"))
                     Assert.Equal(lBefore, lMeter.Firmware)
+                Finally
+                    CloseMainWindow(main)
+                End Try
+            End Using
+        Finally
+            File.Delete(lCode)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FirmwareInformationShowsTheFirmwareTheMeterActivatedLast()
+        Dim lImage As String = Nothing
+        Dim lCode As String = WriteCodeFile("FW-2.05", 8, lImage)
+        Dim lRun As New DownloadRun
+        Try
+            Using watcher As New ModalFormWatcher(AnsweringDownload(lCode, Nothing, lRun))
+                Dim main As dMAP110 = Professional(watcher)
+                Try
+                    Assert.Contains("FW Version" & vbTab & "D12.03", RunCommand(main, "FirmwareInformation", GuiCmdBase.CommandTypes.ReadCmd))
+                    RunCommand(main, "FirmwareDownload", GuiCmdBase.CommandTypes.ExecuteCmd)
+                    Assert.Equal("Successful", lRun.States("ActivateDownload"))
+                    Assert.Contains("FW Version" & vbTab & "FW-2.05", RunCommand(main, "FirmwareInformation", GuiCmdBase.CommandTypes.ReadCmd))
                 Finally
                     CloseMainWindow(main)
                 End Try

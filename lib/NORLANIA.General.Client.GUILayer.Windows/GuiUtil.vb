@@ -14,9 +14,9 @@ Namespace NORLANIA.General.Client.GUILayer.Windows
         End Sub
 
         ''' <summary>
-        ''' Calls <paramref name="aAction"/> for every direct child control of
-        ''' <paramref name="aParent"/> (in z-order). The action decides itself whether to descend
-        ''' into a child's own controls. Nothing does nothing.
+        ''' Calls <paramref name="aAction"/> for every control below <paramref name="aParent"/>,
+        ''' depth first (a control before its own controls, each level in z-order), so that it
+        ''' also reaches the controls inside user controls. Nothing does nothing.
         ''' </summary>
         Public Shared Sub IterateControls(ByVal aParent As Control, ByVal aAction As ControlAction)
             If aParent Is Nothing OrElse aAction Is Nothing Then Return
@@ -24,6 +24,7 @@ Namespace NORLANIA.General.Client.GUILayer.Windows
             Dim lChildren As New List(Of Control)(aParent.Controls.Cast(Of Control)())
             For Each lChild As Control In lChildren
                 aAction(lChild)
+                IterateControls(lChild, aAction)
             Next
         End Sub
 

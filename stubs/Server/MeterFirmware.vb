@@ -15,7 +15,8 @@ Namespace NORLANIA.dMAP110.Server
     ''' field fits its size (version 0: 48 bytes more than the length in bytes 0 to 3; version 1:
     ''' 52 bytes more than the length in bytes 1 to 4) and the last 32 bytes are the SHA-256 of
     ''' the bytes before them. Activation makes the image's identification (bytes 4 to 15,
-    ''' version 1: 5 to 19) the meter's firmware, which the device block then reports.
+    ''' version 1: 5 to 19) the meter's firmware, which the device block and the firmware
+    ''' information then report.
     ''' </summary>
     Public NotInheritable Class MeterFirmware
         Implements IMeterCommandHandler

@@ -26,7 +26,30 @@ Namespace NORLANIA.dMAP110.Server
         Public Property Protocol As String = "DLMS"
         Public Property DeviceId As String = ""
         Public Property ModelId As String = ""
-        Public Property Firmware As String = ""
+        ''' <summary>Command whose FW_VERSION (the ASCII bytes in hex) tells the active firmware.</summary>
+        Public Const CMD_FIRMWARE_INFORMATION As String = "FirmwareInformation"
+        Private m_Firmware As String = ""
+
+        ''' <summary>
+        ''' The active firmware's identification, which the device block reports. Setting it (an
+        ''' activation) also sets the FW_VERSION that the firmware information answers, where the
+        ''' meter implements that command.
+        ''' </summary>
+        Public Property Firmware As String
+            Get
+                SyncLock m_Lock
+                    Return m_Firmware
+                End SyncLock
+            End Get
+            Set(value As String)
+                SyncLock m_Lock
+                    m_Firmware = If(value, "")
+                    If m_Values.ContainsKey(CMD_FIRMWARE_INFORMATION) Then
+                        SetInList(m_Values(CMD_FIRMWARE_INFORMATION), "FW_VERSION", BitConverter.ToString(System.Text.Encoding.ASCII.GetBytes(m_Firmware)).Replace("-", ""))
+                    End If
+                End SyncLock
+            End Set
+        End Property
         Public Property ConfigId As String = ""
         Public Property SoftwareConfigId As String = ""
         Public Property TransmittingContacts As String = ""
