@@ -14,7 +14,7 @@ rm -rf "$out/results"; mkdir -p "$out/results"
 # ends a runner in a native crash or hang. Each test class runs in its own runner; a class whose runner
 # crashed or hung, leaving no results, is run once more.
 runclass() {
-  local run=(timeout -k 30 600 mono "$runner" "$out/NORLANIAdMAP110ClientForms.Tests.dll" -noappdomain -parallel none -class "NORLANIA.dMAP110.Client.Forms.Tests.$1" -xml "$out/results/$1.xml")
+  local run=(timeout -k 30 300 mono "$runner" "$out/NORLANIAdMAP110ClientForms.Tests.dll" -noappdomain -parallel none -class "NORLANIA.dMAP110.Client.Forms.Tests.$1" -xml "$out/results/$1.xml")
   status=0
   if [ -z "${DISPLAY:-}" ]; then xvfb-run -a "${run[@]}" || status=$?; else "${run[@]}" || status=$?; fi
 }
