@@ -45,7 +45,7 @@ Namespace NORLANIA.dMAP110.Server
                 SyncLock m_Lock
                     m_Firmware = If(value, "")
                     If m_Values.ContainsKey(CMD_FIRMWARE_INFORMATION) Then
-                        SetInList(m_Values(CMD_FIRMWARE_INFORMATION), "FW_VERSION", BitConverter.ToString(System.Text.Encoding.ASCII.GetBytes(m_Firmware)).Replace("-", ""))
+                        SetInList(m_Values(CMD_FIRMWARE_INFORMATION), "FW_VERSION", NORLANIA.MAP.Common.DlmsDateTimeBase.BytesToHex(System.Text.Encoding.ASCII.GetBytes(m_Firmware)))
                     End If
                 End SyncLock
             End Set
