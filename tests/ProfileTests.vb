@@ -336,6 +336,31 @@ Public Class ProfileTests
     End Sub
 
     <Fact>
+    Public Sub TheSpecialEventBufferOpenedWithTheSpreadsheetHoldsItsHeaderAndAllItsEvents()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "profiletests_excel_" & Guid.NewGuid().ToString("N"))
+        ExcelStandIn.Application.OutputFolder = folder
+        Using watcher As New ModalFormWatcher(Function(f) False)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "SpecialEventBuffer", GuiCmdBase.CommandTypes.ReadCmd)
+                Dim shown As dlgSpecialEventBuffer = Assert.IsType(Of dlgSpecialEventBuffer)(ResultWindow(main))
+                CType(shown, ICommandResultTool).OpenWithExcel()
+                Dim ss As XNamespace = "urn:schemas-microsoft-com:office:spreadsheet"
+                Dim sheetRows As List(Of XElement) = XDocument.Load(Directory.GetFiles(folder).Single()).Descendants(ss + "Row").ToList()
+                ' The header (captions, values), the events' captions and units, then all 120 events, the newest last.
+                Assert.Contains("120", sheetRows(1).Descendants(ss + "Data").Select(Function(d) CStr(d)))
+                Assert.Equal(2 + 2 + 120, sheetRows.Count)
+                Dim events As DataGridView = ResultGrid(shown.ctrlBufferData)
+                Assert.Equal(CDate(events.Rows(119).Cells(1).Value), CDate(CStr(sheetRows.Last().Descendants(ss + "Data").First())))
+            Finally
+                CloseMainWindow(main)
+                ExcelStandIn.Application.OutputFolder = Nothing
+                If Directory.Exists(folder) Then Directory.Delete(folder, True)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheSignalStrengthLogIsShownAndItsPrintingEndsInAnErrorWithoutWpf()
         Using watcher As New ModalFormWatcher(PickAllEntries())
             Dim main As dMAP110 = Professional(watcher)

@@ -1,4 +1,4 @@
-' Stand-in for the spreadsheet application "Excel.Application" (no COM here; see README): ExcelProxyClass finds it by its ProgId and drives it by late binding. It keeps workbooks in memory and writes each workbook to a SpreadsheetML 2003 file when the application is shown or the workbook saved, so that an export can be read back.
+' Stand-in for the spreadsheet application "Excel.Application" (no COM here; see README): ExcelProxyClass finds it by its ProgId and drives it by late binding. It keeps workbooks in memory and writes each workbook to a SpreadsheetML 2003 file when the application is shown (and again on each later change while it is shown) or the workbook saved, so that an export can be read back.
 
 Imports System.Globalization
 Imports System.IO
@@ -52,7 +52,7 @@ Namespace ExcelStandIn
 
         Friend Shared Sub AddSavedFile(ByVal aFileName As String)
             SyncLock s_SavedFiles
-                s_SavedFiles.Add(aFileName)
+                If Not s_SavedFiles.Contains(aFileName) Then s_SavedFiles.Add(aFileName)
             End SyncLock
         End Sub
 
@@ -95,14 +95,17 @@ Namespace ExcelStandIn
         End Property
 
         ''' <summary>
-        ''' Runs a macro of the active workbook. No macro language is available here, so the call is
-        ''' recorded in the workbook and an error is raised, as the application does for a macro it
-        ''' cannot run.
+        ''' Runs a macro of the active workbook. No macro language is available here: the call is
+        ''' recorded in the workbook; a macro its template names returns without changing anything,
+        ''' any other raises an error, as the application does for a macro the workbook lacks.
         ''' </summary>
         Public Function Run(ByVal aMacro As Object) As Object
             Dim lName As String = CStr(aMacro)
             If Not IsNothing(ActiveWorkbook) Then
                 ActiveWorkbook.RequestedMacros.Add(lName)
+                If ActiveWorkbook.TemplateMacros.Contains(lName) Then
+                    Return Nothing
+                End If
             End If
             Throw New InvalidOperationException(String.Format("The macro '{0}' cannot be run: no macro support.", lName))
         End Function
@@ -175,6 +178,9 @@ Namespace ExcelStandIn
         ''' <summary>Macros asked for through Application.Run.</summary>
         Public ReadOnly Property RequestedMacros As New List(Of String)
 
+        ''' <summary>Macros of the template (its custom document property Macros, names separated by commas).</summary>
+        Public ReadOnly Property TemplateMacros As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+
         Public ReadOnly Property Worksheets As Worksheets
             Get
                 Return m_Worksheets
@@ -201,6 +207,13 @@ Namespace ExcelStandIn
 
         Friend Sub SetActive(ByVal aSheet As Worksheet)
             m_ActiveSheet = aSheet
+        End Sub
+
+        ''' <summary>A workbook the user has in front of them shows every change: its file is written again.</summary>
+        Friend Sub Changed()
+            If m_Application.Visible Then
+                Save()
+            End If
         End Sub
 
         ''' <summary>Writes the workbook to its file, named after the title or name, in the output folder.</summary>
@@ -335,6 +348,10 @@ Namespace ExcelStandIn
             m_Workbook.SetActive(Me)
         End Sub
 
+        Friend Sub Changed()
+            m_Workbook.Changed()
+        End Sub
+
         Public Function Cells(ByVal aRow As Integer, ByVal aColumn As Integer) As Range
             Return New Range(Me, aRow, aColumn, aRow, aColumn)
         End Function
@@ -391,6 +408,7 @@ Namespace ExcelStandIn
                     m_Sheet.ColumnWidths(lCell.Column) = lWidth
                 End If
             Next
+            m_Sheet.Changed()
         End Sub
 
     End Class
@@ -497,6 +515,7 @@ Namespace ExcelStandIn
                         lCell.Value = NormalizeValue(value)
                     Next
                 End If
+                m_Sheet.Changed()
             End Set
         End Property
 
@@ -972,6 +991,12 @@ Namespace ExcelStandIn
         Friend Shared Sub Read(ByVal aWorkbook As Workbook, ByVal aDocument As XmlDocument)
             Dim lNs As New XmlNamespaceManager(aDocument.NameTable)
             lNs.AddNamespace("ss", NS_SS)
+            lNs.AddNamespace("o", NS_O)
+            For Each lMacros As XmlNode In aDocument.SelectNodes("/ss:Workbook/o:CustomDocumentProperties/o:Macros", lNs)
+                For Each lMacro As String In lMacros.InnerText.Split(","c)
+                    aWorkbook.TemplateMacros.Add(lMacro.Trim())
+                Next
+            Next
             Dim lSheets As XmlNodeList = aDocument.SelectNodes("/ss:Workbook/ss:Worksheet", lNs)
             If lSheets.Count = 0 Then
                 Return
