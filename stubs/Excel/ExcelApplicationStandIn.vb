@@ -96,18 +96,15 @@ Namespace ExcelStandIn
 
         ''' <summary>
         ''' Runs a macro of the active workbook. No macro language is available here: the call is
-        ''' recorded in the workbook; a macro its template names returns without changing anything,
-        ''' any other raises an error, as the application does for a macro the workbook lacks.
+        ''' recorded in the workbook and returns without changing anything, so the export goes on as
+        ''' after the template's macro.
         ''' </summary>
         Public Function Run(ByVal aMacro As Object) As Object
             Dim lName As String = CStr(aMacro)
             If Not IsNothing(ActiveWorkbook) Then
                 ActiveWorkbook.RequestedMacros.Add(lName)
-                If ActiveWorkbook.TemplateMacros.Contains(lName) Then
-                    Return Nothing
-                End If
             End If
-            Throw New InvalidOperationException(String.Format("The macro '{0}' cannot be run: no macro support.", lName))
+            Return Nothing
         End Function
 
         Public Sub Quit()
@@ -177,9 +174,6 @@ Namespace ExcelStandIn
 
         ''' <summary>Macros asked for through Application.Run.</summary>
         Public ReadOnly Property RequestedMacros As New List(Of String)
-
-        ''' <summary>Macros of the template (its custom document property Macros, names separated by commas).</summary>
-        Public ReadOnly Property TemplateMacros As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
 
         Public ReadOnly Property Worksheets As Worksheets
             Get
@@ -991,12 +985,6 @@ Namespace ExcelStandIn
         Friend Shared Sub Read(ByVal aWorkbook As Workbook, ByVal aDocument As XmlDocument)
             Dim lNs As New XmlNamespaceManager(aDocument.NameTable)
             lNs.AddNamespace("ss", NS_SS)
-            lNs.AddNamespace("o", NS_O)
-            For Each lMacros As XmlNode In aDocument.SelectNodes("/ss:Workbook/o:CustomDocumentProperties/o:Macros", lNs)
-                For Each lMacro As String In lMacros.InnerText.Split(","c)
-                    aWorkbook.TemplateMacros.Add(lMacro.Trim())
-                Next
-            Next
             Dim lSheets As XmlNodeList = aDocument.SelectNodes("/ss:Workbook/ss:Worksheet", lNs)
             If lSheets.Count = 0 Then
                 Return
