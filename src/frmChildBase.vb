@@ -355,10 +355,13 @@ Public Class frmChildBase
 
     Private Sub PrintDocument_PrintPage(ByVal sender As Object, ByVal e As Drawing.Printing.PrintPageEventArgs)
         Using lFont As New Font(FontFamily.GenericMonospace, 8.0F)
+            ' Mono's print graphics draws in points whatever its page unit; the margins are in
+            ' hundredths of an inch, so lines and margins are both counted in points (0.72 per unit).
+            e.Graphics.PageUnit = GraphicsUnit.Point
             Dim lLineHeight As Single = lFont.GetHeight(e.Graphics)
-            Dim lY As Single = e.MarginBounds.Top
-            While m_PrintLineIndex < m_PrintLines.Count AndAlso lY + lLineHeight <= e.MarginBounds.Bottom
-                e.Graphics.DrawString(m_PrintLines(m_PrintLineIndex).Replace(vbTab, "  "), lFont, Brushes.Black, e.MarginBounds.Left, lY)
+            Dim lY As Single = e.MarginBounds.Top * 0.72F
+            While m_PrintLineIndex < m_PrintLines.Count AndAlso lY + lLineHeight <= e.MarginBounds.Bottom * 0.72F
+                e.Graphics.DrawString(m_PrintLines(m_PrintLineIndex).Replace(vbTab, "  "), lFont, Brushes.Black, e.MarginBounds.Left * 0.72F, lY)
                 lY += lLineHeight
                 m_PrintLineIndex += 1
             End While

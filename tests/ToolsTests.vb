@@ -371,17 +371,24 @@ Public Class ToolsTests
                 Application.DoEvents()
                 Assert.True(main.cmdContinuousExecuteSelection.Enabled)
                 Dim reads As Integer = 0
+                Dim placement As ToolStripItemPlacement = ToolStripItemPlacement.None
                 Using cancel As New Timer With {.Interval = 50}
                     AddHandler cancel.Tick, Sub()
                                                 reads = System.Text.RegularExpressions.Regex.Matches(main.rtbCommandLog.Text, "Identification:").Count
-                                                If reads >= 3 Then main.tlsCancelContinuousExecute.PerformClick()
+                                                ' The user clicks the button where the strip shows it (Mono's overflow opens nothing).
+                                                If reads >= 3 AndAlso placement = ToolStripItemPlacement.None Then
+                                                    placement = main.tlsCancelContinuousExecute.Placement
+                                                    main.tlsCancelContinuousExecute.PerformClick()
+                                                End If
                                             End Sub
                     cancel.Start()
                     Click(main.cmdContinuousExecuteSelection)
                 End Using
                 Assert.True(reads >= 3)
+                Assert.Equal(ToolStripItemPlacement.Main, placement)
                 Assert.False(main.Session.IsContinuousExecution)
                 Assert.False(main.tlsTreeViewBottom.Visible)
+                Assert.True(main.CmdTreeViewControl.CommandTreeView.Enabled AndAlso main.MDIParentMenuStrip.Enabled AndAlso main.tlsTreeView.Enabled)
             Finally
                 CloseMainWindow(main)
             End Try
