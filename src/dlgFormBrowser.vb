@@ -92,6 +92,8 @@ Public Class dlgFormBrowser
         MAP.Client.GUILayer.Windows.MAPDialogTitle.UpdateTitle(Me, "")
         'Fill path
         txtExportPath.Text = initPath
+        ' Mono sizes a tool strip box to its text; the box keeps the width of txtExportPath.Size in the resources.
+        txtExportPath.TextBox.MinimumSize = New Size(300, 0)
 
         'Inititialize Status Bar
         Dim value As Integer = 0

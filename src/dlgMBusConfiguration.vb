@@ -37,13 +37,16 @@ Friend Module MBusDialogLayout
         aForm.MaximizeBox = False
         aForm.MinimizeBox = False
         aForm.ShowInTaskbar = False
-        Dim lButtons As New Panel With {.Dock = DockStyle.Bottom, .Height = 40}
+        ' The buttons keep their distance to the right edge when a dialog sets another width.
+        Dim lButtons As New Panel With {.Dock = DockStyle.Bottom, .Height = 40, .Width = aForm.ClientSize.Width}
         aOk.Text = "OK"
         aOk.DialogResult = DialogResult.OK
         aOk.Location = New Point(380, 8)
+        aOk.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         aCancel.Text = "Cancel"
         aCancel.DialogResult = DialogResult.Cancel
         aCancel.Location = New Point(465, 8)
+        aCancel.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         lButtons.Controls.Add(aOk)
         lButtons.Controls.Add(aCancel)
         aContent.Dock = DockStyle.Fill

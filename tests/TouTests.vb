@@ -646,4 +646,31 @@ Public Class TouTests
         Assert.Equal("FFFFFFFFFFFFFFFFFF8000FF", written(1))
     End Sub
 
+    ''' <summary>A calendar written with another active name: the activation time read names that calendar, active since the write.</summary>
+    <Fact>
+    Public Sub TheActivationTimeReadNamesTheActiveCalendarWritten()
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim confirmation As CommandConfirmationDialog = TryCast(f, CommandConfirmationDialog)
+                If confirmation IsNot Nothing Then confirmation.OK_Button.PerformClick() : Return True
+                Dim dlg As TouDlg = TryCast(f, TouDlg)
+                If dlg Is Nothing Then Return False
+                dlg.IDactive.Text = "NRL2027"
+                dlg.IDactive.DataBindings("Text").WriteValue()
+                f.DialogResult = DialogResult.OK
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                Assert.Contains("written", RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd))
+                Dim read As String = RunCommand(main, "ReadActivationTimeActiveTOU", GuiCmdBase.CommandTypes.ReadCmd)
+                Assert.Contains("NRL2027", read)
+                Assert.DoesNotContain("2024-01-01", read)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
 End Class

@@ -13,7 +13,9 @@ Namespace NORLANIA.dMAP110.Server
     ''' CalendarNameActive, CalendarNamePassive, ActivationTime; "&lt;ACTIVE|PASSIVE&gt;.DayTable.&lt;n&gt;" =
     ''' "HH:MM=script;..."; "&lt;AP&gt;.Season.&lt;i&gt;" = "name;start;week"; "&lt;AP&gt;.Week.&lt;i&gt;" =
     ''' "name;mon,...,sun"; "SpecialDay.&lt;i&gt;" = "date;day table"; an empty value is a removed
-    ''' entry. "Param.&lt;label&gt;" values are the calendar's size limits, answered as header
+    ''' entry. ActivationTimeActive is when the active calendar became active (a written calendar
+    ''' with another active name is active from the meter's clock of the write on).
+    ''' "Param.&lt;label&gt;" values are the calendar's size limits, answered as header
     ''' parameters. A write is checked against the limits and the switching-time order first; a
     ''' refused calendar changes nothing.
     ''' </summary>
@@ -22,6 +24,7 @@ Namespace NORLANIA.dMAP110.Server
 
         Public Const COMMAND_NAME As String = "TimeOfUseDS"
         Public Const PARAMETER_PREFIX As String = "Param."
+        Public Const ACTIVE_SINCE_KEY As String = "ActivationTimeActive"
         Private Shared ReadOnly s_ActivePassive As String() = {"ACTIVE", "PASSIVE"}
         Private Shared ReadOnly s_Limits As String() = {
             CmdHeaderTimeOfUseDataSet.PARAMETER_NUMBER_OF_DAY_TABLES, CmdHeaderTimeOfUseDataSet.PARAMETER_NUMBER_OF_CONTROL_SIGNALS,
@@ -173,6 +176,7 @@ Namespace NORLANIA.dMAP110.Server
                 lNew("CalendarNameActive") = lProperties.CalendarNameActive
                 lNew("CalendarNamePassive") = lProperties.CalendarNamePassive
                 lNew("ActivationTime") = lProperties.ActivationTime
+                If lProperties.CalendarNameActive <> aMeter.GetValue(COMMAND_NAME, "CalendarNameActive") Then lNew(ACTIVE_SINCE_KEY) = aMeter.FormatClock()
             End If
             For Each lTable In Rows(aData.DayTable).GroupBy(Function(r) Text(r, "ActivePassive").ToUpperInvariant() & ".DayTable." & Text(r, "Number"))
                 lNew(lTable.Key) = String.Join(";", lTable.Select(Function(r) Text(r, "StartTime") & "=" & Text(r, "Script")))
@@ -194,15 +198,42 @@ Namespace NORLANIA.dMAP110.Server
             Next
             For Each lPair As KeyValuePair(Of String, String) In aMeter.GetValues(COMMAND_NAME)
                 ' The emergency script is not part of the data set (only the XML calendar of
-                ' "TimeOfUse" carries it), so a data set write keeps it.
+                ' "TimeOfUse" carries it), so a data set write keeps it; so does the activation time
+                ' of the active calendar while its name stays.
                 If Not lPair.Key.StartsWith(PARAMETER_PREFIX, StringComparison.Ordinal) AndAlso Not lNew.ContainsKey(lPair.Key) AndAlso
-                    lPair.Key <> MeterTimeOfUseXmlHandler.EMERGENCY_SCRIPT_KEY Then
+                    lPair.Key <> MeterTimeOfUseXmlHandler.EMERGENCY_SCRIPT_KEY AndAlso lPair.Key <> ACTIVE_SINCE_KEY Then
                     aMeter.SetValue(COMMAND_NAME, lPair.Key, String.Empty)
                 End If
             Next
             For Each lPair As KeyValuePair(Of String, String) In lNew
                 aMeter.SetValue(COMMAND_NAME, lPair.Key, lPair.Value)
             Next
+        End Sub
+
+    End Class
+
+    ''' <summary>
+    ''' The activation time of the active calendar (ReadActivationTimeActiveTOU, XML transport): the
+    ''' name of the calendar the meter holds as active and the time it became active.
+    ''' </summary>
+    Public Class MeterActiveCalendarActivationHandler
+        Implements IMeterXmlCommandHandler
+
+        Public Const COMMAND_NAME As String = "ReadActivationTimeActiveTOU"
+
+        Public Function CanHandle(ByVal aCommandName As String) As Boolean Implements IMeterXmlCommandHandler.CanHandle
+            Return String.Equals(aCommandName, COMMAND_NAME, StringComparison.Ordinal)
+        End Function
+
+        Public Sub Execute(ByVal aMeter As SimulatedMeter, ByVal aCommandName As String, ByVal aCommandType As String, ByVal aRequest As List(Of KeyValuePair(Of String, String)), ByVal aErrors As List(Of KeyValuePair(Of String, String)), ByVal aContent As System.Xml.XmlWriter) Implements IMeterXmlCommandHandler.Execute
+            Dim lName As String = aMeter.GetValue(MeterTimeOfUseHandler.COMMAND_NAME, "CalendarNameActive")
+            Dim lSince As String = aMeter.GetValue(MeterTimeOfUseHandler.COMMAND_NAME, MeterTimeOfUseHandler.ACTIVE_SINCE_KEY)
+            If String.IsNullOrEmpty(lName) OrElse String.IsNullOrEmpty(lSince) Then
+                aErrors.Add(New KeyValuePair(Of String, String)("READERROR", BlController.READ_ERROR_UNKNOWN))
+                Return
+            End If
+            aContent.WriteElementString("CalendarName", lName)
+            aContent.WriteElementString("ActivationTime", lSince)
         End Sub
 
     End Class
