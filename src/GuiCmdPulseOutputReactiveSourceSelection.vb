@@ -93,10 +93,10 @@ Public Class GuiCmdPulseOutputReactiveSourceSelection
 
     'show Wait Cursor
     MAP110Client.Cursor = Cursors.WaitCursor
-    ' Only ReadFromDevice and ReadFromFile open a read session. Any other type only sets a
-    ' message.
+    ' A read and a write command (as the tree starts them) open a read session. Any other type
+    ' only sets a message.
     Select Case Me.CommandType
-      Case CommandTypes.ReadFromDevice, CommandTypes.ReadFromFile
+      Case CommandTypes.ReadCmd, CommandTypes.WriteCmd
         '********** MessageType READ **********
         DoExecute(ExecutionManager.SessionActions.Open, CmdDataSet.CmdTypes.Read)
 
@@ -128,7 +128,7 @@ Public Class GuiCmdPulseOutputReactiveSourceSelection
     'show Wait Cursor
     MAP110Client.Cursor = Cursors.WaitCursor
     Select Case Me.CommandType
-      Case CommandTypes.ReadFromDevice, CommandTypes.ReadFromFile
+      Case CommandTypes.ReadCmd, CommandTypes.WriteCmd
         '********** MessageType READ **********
         DoExecute(ExecutionManager.SessionActions.Open, CmdDataSet.CmdTypes.Read)
 

@@ -129,20 +129,26 @@ Public Class WpfFeaturesPZTests
             {"DLMS_WriteCmd_VoltageMonitorThresholds", "QoSVoltageMonitoringFeature"},
             {"DLMS_ReadCmd_VoltageUnbalanceMonitorThresholds", "VoltageUnbalanceMonitoringFeature"},
             {"DLMS_WriteCmd_VoltageUnbalanceMonitorThresholds", "VoltageUnbalanceMonitoringFeature"},
-            {"DLMS_ReadCmd_IoTTechnologySelection", "IoTTechnologySelectionSchedulerFeature"}}
+            {"DLMS_WriteCmd_ReactivePulseConstant", "ReactivePulseConstantFeature"},
+            {"DLMS_ReadCmd_IoTTechnologySelection", "IoTTechnologySelectionSchedulerFeature"},
+            {"DLMS_ReadCmd_VoltageQualityIndicationFeature", "VoltageQualityIndicationFeature"}}
         Using watcher As New ModalFormWatcher(Function(f) False)
             Dim main As dMAP110 = StartMainWindow(watcher)
             Try
                 SetUserGroup(main, LicenseClass.UserGroups.Professional)
                 Dim nodes = TreeNodes(main)
                 For Each feature In features
-                    ' The IoT technology selection names a feature for E360 models only.
+                    ' The IoT technology selection names a feature for E360 models only; the
+                    ' voltage quality indication's feature is in the E360 device library.
                     If feature.Value = "IoTTechnologySelectionSchedulerFeature" Then Meter(main).ModelId = "E360M01"
                     Dim node = nodes.First(Function(n) n.Name = feature.Key)
                     Dim log As String = RunCommand(main, node.CommandName, node.CommandType, node.CommandProtocol)
                     Assert.Contains(NO_WPF & ": the control of feature '" & node.Text & "' (" & feature.Value & ")", log)
                     Assert.DoesNotContain("Object reference", log)
                 Next
+                ' Time of use (IEC) and display list (IEC) reach their features with the meter's fields.
+                Assert.Contains("(IECTOUModelFeature)", RunCommand(main, "IECTimeOfUse", GuiCmdBase.CommandTypes.ReadCmd))
+                Assert.Contains("(IECDisplayListDataGridFeature)", RunCommand(main, "DisplayList", GuiCmdBase.CommandTypes.WriteCmd, DeviceCommunicationDataSet.SessionProtocolNames.IEC))
 
                 ' The program goes on: the next command reads the meter.
                 Assert.Contains("MTR-4711", RunCommand(main, "Identification", GuiCmdBase.CommandTypes.ReadCmd))

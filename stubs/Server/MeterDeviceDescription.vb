@@ -15,7 +15,8 @@ Namespace NORLANIA.dMAP110.Server
     ''' The meter keeps the values under the command name (MeterSimulation.xml):
     '''   key &lt;logical ID&gt;         the value of that object (the attribute's first field);
     '''   key "Model.&lt;logical ID&gt;" its model ID: "&lt;class&gt;_&lt;logical name&gt;.&lt;attribute&gt;", e.g.
-    '''                              "3_0100010800FF.2"; without it the attribute is named
+    '''                              "3_0100010800FF.2", or that attribute's first field
+    '''                              "3_0100010800FF.2.0"; without it the attribute is named
     '''                              "&lt;command&gt;.&lt;logical ID&gt;";
     '''   key "Access.&lt;logical ID&gt;" "R" for a value the meter does not let write;
     '''   key "Param.&lt;label&gt;"      a command parameter (header Parameters row).
@@ -106,10 +107,11 @@ Namespace NORLANIA.dMAP110.Server
             aData.Fields.AddFieldsRow(lAttribute, Nothing, 0, lAttributeName & ".0", GetFieldType(aValue), aValue)
         End Sub
 
-        ''' <summary>"3_0100010800FF.2" → class 3, logical name 0100010800FF, attribute 2.</summary>
+        ''' <summary>"3_0100010800FF.2" (or its first field "3_0100010800FF.2.0") → class 3, logical name 0100010800FF, attribute 2.</summary>
         Public Shared Function TryParseModelId(ByVal aModelId As String, ByRef aClassId As Integer, ByRef aLogicalName As String, ByRef aAttributeIndex As Integer) As Boolean
             If String.IsNullOrEmpty(aModelId) Then Return False
             Dim lParts As String() = aModelId.Split("."c)
+            If lParts.Length = 3 AndAlso lParts(2) = "0" Then ReDim Preserve lParts(1)
             If lParts.Length <> 2 Then Return False
             Dim lSeparator As Integer = lParts(0).IndexOf("_"c)
             If lSeparator <= 0 Then Return False

@@ -21,6 +21,8 @@ Namespace NORLANIA.dMAP110.Server
 
         Private ReadOnly m_Lock As New Object
         Private ReadOnly m_Values As New Dictionary(Of String, List(Of KeyValuePair(Of String, String)))(StringComparer.Ordinal)
+        ''' <summary>Commands that only meters of some models implement: their model ID prefixes.</summary>
+        Private ReadOnly m_Models As New Dictionary(Of String, String())(StringComparer.Ordinal)
         Private m_ClockOffset As TimeSpan = TimeSpan.Zero
 
         Public Property Protocol As String = "DLMS"
@@ -151,9 +153,11 @@ Namespace NORLANIA.dMAP110.Server
 
             SyncLock m_Lock
                 m_Values.Clear()
+                m_Models.Clear()
                 For Each lCommand As XmlElement In lRoot.SelectNodes("Values/Command")
                     Dim lName As String = lCommand.GetAttribute("Name")
                     If String.IsNullOrEmpty(lName) Then Continue For
+                    If lCommand.HasAttribute("Models") Then m_Models(lName) = lCommand.GetAttribute("Models").Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
                     Dim lList As List(Of KeyValuePair(Of String, String)) = GetOrAddList(lName)
                     For Each lValue As XmlElement In lCommand.SelectNodes("Value")
                         SetInList(lList, lValue.GetAttribute("Key"), lValue.InnerText)
@@ -164,10 +168,13 @@ Namespace NORLANIA.dMAP110.Server
 
         ''' <summary>
         ''' True when the meter implements the command (it is listed in the settings or has been
-        ''' written since).
+        ''' written since), and, where the settings name models for it, the meter's model ID
+        ''' starts with one of them.
         ''' </summary>
         Public Function KnowsCommand(ByVal aCommandName As String) As Boolean
             SyncLock m_Lock
+                Dim lModels As String() = Nothing
+                If m_Models.TryGetValue(aCommandName, lModels) AndAlso Not lModels.Any(Function(m) ModelId.StartsWith(m, StringComparison.Ordinal)) Then Return False
                 Return m_Values.ContainsKey(aCommandName)
             End SyncLock
         End Function
@@ -224,7 +231,7 @@ Namespace NORLANIA.dMAP110.Server
         ''' </summary>
         Public Function GetCommandNames() As List(Of String)
             SyncLock m_Lock
-                Return New List(Of String)(m_Values.Keys)
+                Return m_Values.Keys.Where(AddressOf KnowsCommand).ToList()
             End SyncLock
         End Function
 

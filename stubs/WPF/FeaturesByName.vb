@@ -1,4 +1,4 @@
-' Stand-in for the WPF features of NORLANIA.dMAP110.WPF and NORLANIA.dMAP.Client.WPF that the feature commands find only by their class name (InitFeatureBase / LookUpFeatureType: no device library NORLANIA.<model>.Client.WPF lies beside the program, so the lookup reaches these two); WPF is not available under Mono, see README.
+' Stand-in for the WPF features of NORLANIA.dMAP110.WPF and NORLANIA.dMAP.Client.WPF that the feature commands find only by their class name (InitFeatureBase / LookUpFeatureType: where no device library NORLANIA.<model prefix>.Client.WPF beside the program holds the class, the lookup reaches these two); WPF is not available under Mono, see README.
 
 Namespace NORLANIA.dMAP110.WPF
 

@@ -616,11 +616,12 @@ End Namespace
 
 Namespace NORLANIA.E660.Client.WPF
 
-  ''' <summary>Summation registers of E660 meters.</summary>
+  ''' <summary>Summation registers of E660 meters; the command uses its view model before the control is loaded.</summary>
   Public Class SummationRegisterFeature
     Inherits NORLANIA.dMAP110.WPF.dMAP110ModelValuesFeature
     Public Sub New(ByVal aTitle As String, ByVal aDeviceInfo As Object, ByVal aOwnerForm As Object, ByVal aModelReferences As Dictionary(Of String, DataRow), ByVal aParameters As Dictionary(Of String, String))
       MyBase.New(aTitle, aDeviceInfo, aOwnerForm, aModelReferences, aParameters)
+      FeatureControlViewModel = New SummationRegisterFeatureViewModel(Me)
     End Sub
   End Class
 
@@ -647,6 +648,14 @@ Namespace NORLANIA.E360.Client.WPF
 End Namespace
 
 Namespace NORLANIA.E660A03.Client.WPF
+
+  ''' <summary>Device info of E660A03 meters (the one their device library names by model ID).</summary>
+  Public Class E660A03DeviceInfo
+    Inherits NORLANIA.E.Client.WPF.DeviceInfoPicasso
+    Public Sub New(ByVal aDeviceDescription As NORLANIA.MAP.Common.DeviceDescriptionDataSet, ByVal aOwner As Object)
+      MyBase.New(aDeviceDescription, aOwner)
+    End Sub
+  End Class
 
   ''' <summary>Pulse output of the primary data adaptation of E660A03 meters.</summary>
   Public Class PdaPulseOutputFeature
