@@ -216,7 +216,7 @@ Public Class GuiCmdImageTransferPicasso
                 lFilePath = My.MySettings.Default.Tool_FirmwareFileSelectionMBUSSlaveDevice
         End Select
 
-        Dim lDirectoryOnly As String = Path.GetDirectoryName(lFilePath)
+        Dim lDirectoryOnly As String = If(String.IsNullOrEmpty(lFilePath), String.Empty, Path.GetDirectoryName(lFilePath))
 
         ' default ist "<UserDocuments>\*.img"
         Dim lInitialFile As String = "*.img"

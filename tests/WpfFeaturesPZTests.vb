@@ -101,7 +101,8 @@ Public Class WpfFeaturesPZTests
 
     <Fact>
     Public Sub TheFeaturesLookedUpByNameAreFoundAndEachTreeCommandEndsAtTheWpfBoundary()
-        ' Tree item of each command (A-Z) and the feature class its code looks up by name.
+        ' Tree item of each command (A-Z) and the feature class its code looks up by name (or, for
+        ' the image transfers, creates).
         Dim features As New Dictionary(Of String, String) From {
             {"DLMS_ReadCmd_BillingDataProfile", "StoredBillingValuesProfileFeature"},
             {"DLMS_ReadCmd_ClientSecuritySettings", "DefinitionAccessRoleFeatureV1"},
@@ -131,12 +132,22 @@ Public Class WpfFeaturesPZTests
             {"DLMS_WriteCmd_VoltageUnbalanceMonitorThresholds", "VoltageUnbalanceMonitoringFeature"},
             {"DLMS_WriteCmd_ReactivePulseConstant", "ReactivePulseConstantFeature"},
             {"DLMS_ReadCmd_IoTTechnologySelection", "IoTTechnologySelectionSchedulerFeature"},
-            {"DLMS_ReadCmd_VoltageQualityIndicationFeature", "VoltageQualityIndicationFeature"}}
+            {"DLMS_ReadCmd_VoltageQualityIndicationFeature", "VoltageQualityIndicationFeature"},
+            {"DLMS_ExecuteCmd_ImageTransferBulkPicasso", "ImageTransferBulkPicassoFeature"},
+            {"DLMS_ExecuteCmd_ImageTransferBulkPicassoV1", "ImageTransferBulkPicassoFeatureV1"},
+            {"DLMS_ExecuteCmd_ImageTransferPicasso", "ImageTransferPicassoFeature"},
+            {"DLMS_ExecuteCmd_ImageTransferPicassoE355", "ImageTransferPicassoE355Feature"},
+            {"DLMS_ExecuteCmd_ImageTransferVader", "ImageTransferVaderFeature"}}
         Using watcher As New ModalFormWatcher(Function(f) False)
             Dim main As dMAP110 = StartMainWindow(watcher)
             Try
                 SetUserGroup(main, LicenseClass.UserGroups.Professional)
                 Dim nodes = TreeNodes(main)
+                ' The bulk image transfer (V1) is for E360 models only: the D12 refuses it. The
+                ' image transfers start from the tree without an image file chosen yet.
+                Dim bulkV1 = nodes.First(Function(n) n.Name = "DLMS_ExecuteCmd_ImageTransferBulkPicassoV1")
+                Assert.Contains("(ER23)", RunCommand(main, bulkV1.CommandName, bulkV1.CommandType, bulkV1.CommandProtocol))
+                Global.NORLANIA.dMAP110.Client.Forms.My.MySettings.Default.Tool_FirmwareFileSelection = String.Empty
                 For Each feature In features
                     ' The IoT technology selection names a feature for E360 models only; the
                     ' voltage quality indication's feature is in the E360 device library.
