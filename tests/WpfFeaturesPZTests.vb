@@ -133,11 +133,11 @@ Public Class WpfFeaturesPZTests
             {"DLMS_WriteCmd_ReactivePulseConstant", "ReactivePulseConstantFeature"},
             {"DLMS_ReadCmd_IoTTechnologySelection", "IoTTechnologySelectionSchedulerFeature"},
             {"DLMS_ReadCmd_VoltageQualityIndicationFeature", "VoltageQualityIndicationFeature"},
-            {"DLMS_ExecuteCmd_ImageTransferBulkPicasso", "ImageTransferBulkPicassoFeature"},
-            {"DLMS_ExecuteCmd_ImageTransferBulkPicassoV1", "ImageTransferBulkPicassoFeatureV1"},
-            {"DLMS_ExecuteCmd_ImageTransferPicasso", "ImageTransferPicassoFeature"},
-            {"DLMS_ExecuteCmd_ImageTransferPicassoE355", "ImageTransferPicassoE355Feature"},
-            {"DLMS_ExecuteCmd_ImageTransferVader", "ImageTransferVaderFeature"}}
+            {"DLMS_WriteCmd_ImageTransferBulkPicasso", "ImageTransferBulkPicassoFeature"},
+            {"DLMS_WriteCmd_ImageTransferBulkPicassoV1", "ImageTransferBulkPicassoFeatureV1"},
+            {"DLMS_WriteCmd_ImageTransferPicasso", "ImageTransferPicassoFeature"},
+            {"DLMS_WriteCmd_ImageTransferPicassoE355", "ImageTransferPicassoE355Feature"},
+            {"DLMS_WriteCmd_ImageTransferVader", "ImageTransferVaderFeature"}}
         Using watcher As New ModalFormWatcher(Function(f) False)
             Dim main As dMAP110 = StartMainWindow(watcher)
             Try
@@ -145,7 +145,7 @@ Public Class WpfFeaturesPZTests
                 Dim nodes = TreeNodes(main)
                 ' The bulk image transfer (V1) is for E360 models only: the D12 refuses it. The
                 ' image transfers start from the tree without an image file chosen yet.
-                Dim bulkV1 = nodes.First(Function(n) n.Name = "DLMS_ExecuteCmd_ImageTransferBulkPicassoV1")
+                Dim bulkV1 = nodes.First(Function(n) n.Name = "DLMS_WriteCmd_ImageTransferBulkPicassoV1")
                 Assert.Contains("(ER23)", RunCommand(main, bulkV1.CommandName, bulkV1.CommandType, bulkV1.CommandProtocol))
                 Global.NORLANIA.dMAP110.Client.Forms.My.MySettings.Default.Tool_FirmwareFileSelection = String.Empty
                 For Each feature In features
