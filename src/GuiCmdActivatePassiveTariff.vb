@@ -67,9 +67,9 @@ Public Class GuiCmdActivatePassiveTariff
 
 		' Execute read session command
 		Select Case CommandType
-			Case GuiCmdBase.CommandTypes.ReadCmd, GuiCmdBase.CommandTypes.StateCmd
+			Case GuiCmdBase.CommandTypes.ReadCmd, GuiCmdBase.CommandTypes.StateCmd, GuiCmdBase.CommandTypes.WriteCmd
 				' Opens the session without closing it, so it stays open while the dialog is
-				' shown.
+				' shown (a write, as the tree starts it, closes it).
 				Me.DoExecute(ExecutionManager.SessionActions.Open, CmdDataSet.CmdTypes.GrpRead)
 				Tracer.Trace("Execute: read")
 

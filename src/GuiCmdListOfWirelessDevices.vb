@@ -99,9 +99,9 @@ Public Class GuiCmdListOfWirelessDevices
             Me.CloseChildren()
         End If
 
-        DoExecuteWrite()
+        DoExecuteRead()
 
-        ' Any error message from the write skips the feature setup. CommandErrorMessage must not
+        ' Any error message from the read skips the feature setup. CommandErrorMessage must not
         ' be Nothing here.
         If CommandErrorMessage.Length = 0 Then
 

@@ -225,9 +225,9 @@ Protected Overrides Sub DoExecuteRead()
 
     Select Case Me.CommandType
 
-        ' Only ReadAttrCmd and ReadFieldCmd are handled. A plain ReadCmd falls to the
-        ' no-implementation message. Every read opens a new session.
-        Case GuiCmdBase.CommandTypes.ReadAttrCmd, GuiCmdBase.CommandTypes.ReadFieldCmd
+        ' ReadAttrCmd, ReadFieldCmd and the read and write command (as the tree starts them)
+        ' are handled. Every read opens a new session.
+        Case GuiCmdBase.CommandTypes.ReadAttrCmd, GuiCmdBase.CommandTypes.ReadFieldCmd, GuiCmdBase.CommandTypes.ReadCmd, GuiCmdBase.CommandTypes.WriteCmd
 
             Me.DoExecute(ExecutionManager.SessionActions.Open, CmdTypes.CMD_READ)
             Tracer.Trace("Execute: read")

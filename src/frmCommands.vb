@@ -279,8 +279,8 @@ Public Class GuiCmdActivateNormalMode
 
         Select Case Me.CommandType
             ' PrivateReadCmd reads like ReadCmd, but DoPostExecute in this class does not
-            ' post-process it.
-            Case CommandTypes.ReadCmd, CommandTypes.PrivateReadCmd
+            ' post-process it. ExecuteCmd (as the tree starts it) reads before its write.
+            Case CommandTypes.ExecuteCmd, CommandTypes.ReadCmd, CommandTypes.PrivateReadCmd
                 DoExecute(ExecutionManager.SessionActions.Open, CmdDataSet.CmdTypes.READ_CMD)
                 Tracer.Trace("Execute: read")
 

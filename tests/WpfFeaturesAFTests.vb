@@ -41,6 +41,13 @@ Public Class WpfFeaturesAFTests
                 ' ends in an error too.
                 Assert.Contains("Fuse supervision could not be written.", Run(main, "FuseSupervision", GuiCmdBase.CommandTypes.WriteCmd))
 
+                ' Commands that execute or write (or read and write) read the meter before their
+                ' feature as the tree starts them.
+                Assert.Contains(NO_WPF, Run(main, "ActivateNormalMode", GuiCmdBase.CommandTypes.ExecuteCmd))
+                Assert.Contains(NO_WPF, Run(main, "ActivatePassiveTariff", GuiCmdBase.CommandTypes.WriteCmd))
+                Assert.Contains(NO_WPF, Run(main, "EnableWirelessInstallation", GuiCmdBase.CommandTypes.ReadCmd))
+                Assert.Contains(NO_WPF, Run(main, "EnableWirelessInstallation", GuiCmdBase.CommandTypes.WriteCmd))
+
                 ' The program goes on: the next command reads the meter.
                 Assert.Contains("MTR-4711", Run(main, "Identification", GuiCmdBase.CommandTypes.ReadCmd))
                 Assert.True(main.Visible)

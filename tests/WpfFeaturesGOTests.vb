@@ -36,6 +36,8 @@ Public Class WpfFeaturesGOTests
                 ' wizard.
                 Assert.Contains("Identification number (IEC) could not be read.", RunCommand(main, "IECIdentificationNumber", GuiCmdBase.CommandTypes.ReadCmd, DeviceCommunicationDataSet.SessionProtocolNames.IEC))
                 Assert.Contains("Image transfer could not be run.", RunCommand(main, "ImageTransferPicasso", GuiCmdBase.CommandTypes.ExecuteCmd))
+                ' A continuous read reads the meter before its feature.
+                Assert.Contains(NO_WPF, RunCommand(main, "ListOfWirelessDevices", GuiCmdBase.CommandTypes.ReadCmd))
 
                 ' The program goes on: the next command reads the meter.
                 Assert.Contains("MTR-4711", RunCommand(main, "Identification", GuiCmdBase.CommandTypes.ReadCmd))
@@ -65,6 +67,9 @@ Public Class WpfFeaturesGOTests
                 Assert.Contains("(LoadControlCmdFeatureV2)", RunCommand(main, "LoadControlCmd", GuiCmdBase.CommandTypes.ReadCmd))
                 Meter(main).ModelId = "E355B01"
                 Assert.Contains("(LoadControlCmdFeatureV2)", RunCommand(main, "LoadControlCmd", GuiCmdBase.CommandTypes.ReadCmd))
+                ' E360 reads its integration period with the feature of its device library.
+                Meter(main).ModelId = "E360M01"
+                Assert.Contains("(IntegrationPeriodFeature)", RunCommand(main, "IntegrationPeriodPicasso", GuiCmdBase.CommandTypes.ReadCmd))
             Finally
                 CloseMainWindow(main)
             End Try

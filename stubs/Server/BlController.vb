@@ -42,11 +42,13 @@ Namespace NORLANIA.dMAP110.Server
         Private m_AssociationObjectList As Object = Nothing
         Private m_Disposed As Boolean = False
 
-        ''' <summary>The command handlers of this assembly (IMeterCommandHandler), one instance each.</summary>
+        ''' <summary>The command handlers of this assembly (IMeterCommandHandler), one instance each; the
+        ''' handler of all feature commands last, after those of particular commands.</summary>
         Private Shared ReadOnly s_Handlers As List(Of IMeterCommandHandler) =
             GetType(BlController).Assembly.GetTypes().
                 Where(Function(t) GetType(IMeterCommandHandler).IsAssignableFrom(t) AndAlso t.IsClass AndAlso Not t.IsAbstract).
-                Select(Function(t) CType(Activator.CreateInstance(t), IMeterCommandHandler)).ToList()
+                Select(Function(t) CType(Activator.CreateInstance(t), IMeterCommandHandler)).
+                OrderBy(Function(h) TypeOf h Is MeterDeviceDescriptionHandler).ToList()
 
         ''' <summary>The XML command handlers of this assembly (IMeterXmlCommandHandler), one instance each.</summary>
         Private Shared ReadOnly s_XmlHandlers As List(Of IMeterXmlCommandHandler) =

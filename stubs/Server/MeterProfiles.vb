@@ -61,7 +61,7 @@ Namespace NORLANIA.dMAP110.Server
         Public Shared Function ForCommand(ByVal aMeter As SimulatedMeter, ByVal aCommandName As String) As MeterBuffer
             Dim lBuffer As MeterBuffer = Nothing
             Select Case aCommandName
-                Case "LoadProfile", "IECLoadProfile", "ProfileBuffer", "IECProfileBuffer", "LoadProfileAnalysis", "EmergencyReadout"
+                Case "LoadProfile", "IECLoadProfile", "ProfileBuffer", "IECProfileBuffer", "LoadProfileAnalysis", "EmergencyReadout", "ReadProfileBuffer2"
                     lBuffer = New MeterBuffer With {.Name = "LoadProfile", .CapturePeriod = TimeSpan.FromMinutes(15), .Depth = 96 * 10}
                     lBuffer.Channels.Add(New MeterBufferChannel("1.8.0", "kWh", 0.75))
                     lBuffer.Channels.Add(New MeterBufferChannel("2.8.0", "kWh", 0.125))
@@ -317,17 +317,18 @@ End Namespace
 Namespace NORLANIA.dMAP110.Server
 
     ''' <summary>
-    ''' Answers the profile-buffer reads of the DataSet transport (GuiCmdReadProfileBuffer and the
-    ''' logs built on it), step by step as the header's ActiveBlCommandAction names it:
-    ''' OpenSession describes the profile object (device description with the buffer attribute,
-    ''' its selector parameter and response fields) and maps it as "Buffer"; SetSelector keeps the
-    ''' session; GuiLayer1 / CloseSession / ReadBuffer fill the buffer field, in place, with the
-    ''' entries of the range the header's BufferSelector1 values name (all entries for ShowAllData).
+    ''' Answers the profile-buffer reads of the DataSet transport (GuiCmdReadProfileBuffer, the
+    ''' logs built on it and the profile buffer feature), step by step as the header's
+    ''' ActiveBlCommandAction names it: OpenSession / ReadBufferAttributes describe the profile
+    ''' object (device description with the buffer attribute, its selector parameter and response
+    ''' fields) and map it as "Buffer"; SetSelector keeps the session; GuiLayer1 / CloseSession /
+    ''' ReadBuffer / SetBufferSelector fill the buffer field, in place, with the entries of the
+    ''' range the header's BufferSelector1 values name (all entries for ShowAllData).
     ''' </summary>
     Public Class MeterProfileBufferHandler
         Implements IMeterCommandHandler
 
-        Private Shared ReadOnly s_Commands As String() = {"ProfileBuffer", "BreakerLog", "CUFirmwareTransferLog", "CUSignalStrengthLog", "FirmwareUpdateLog"}
+        Private Shared ReadOnly s_Commands As String() = {"ProfileBuffer", "ReadProfileBuffer2", "BreakerLog", "CUFirmwareTransferLog", "CUSignalStrengthLog", "FirmwareUpdateLog"}
 
         Public Const TIME_STAMP_LOGICAL_NAME As String = "0-0:1.0.0"
         Public Const STATUS_LOGICAL_NAME As String = "0-0:96.10.1"
@@ -356,7 +357,7 @@ Namespace NORLANIA.dMAP110.Server
                     lHeader.BufferSelector1Supported = True
                     lHeader.TimeBaseEnabled = False
                 Case CmdHeaderReadProfileBufferDataSet.BlCommandActions.GuiLayer1, CmdHeaderReadProfileBufferDataSet.BlCommandActions.CloseSession,
-                     CmdHeaderReadProfileBufferDataSet.BlCommandActions.ReadBuffer
+                     CmdHeaderReadProfileBufferDataSet.BlCommandActions.ReadBuffer, CmdHeaderReadProfileBufferDataSet.BlCommandActions.SetBufferSelector
                     Dim lRefusal As String = Fill(aMeter, lBuffer, lHeader, TryCast(aCmdData, DeviceDescriptionDataSet))
                     If lRefusal IsNot Nothing Then aCmdHeader.Errors.AddErrorsRow("MAP", "", lRefusal)
                 Case Else

@@ -771,6 +771,14 @@ End Namespace
 
 Namespace NORLANIA.E360.Client.WPF
 
+  ''' <summary>Integration period of E360 meters (the integration period command finds it by name).</summary>
+  Public Class IntegrationPeriodFeature
+    Inherits NORLANIA.dMAP110.WPF.dMAP110ModelValuesFeature
+    Public Sub New(ByVal aTitle As String, ByVal aDeviceInfo As Object, ByVal aOwnerForm As Object, ByVal aModelReferences As Dictionary(Of String, DataRow), ByVal aParameters As Dictionary(Of String, String))
+      MyBase.New(aTitle, aDeviceInfo, aOwnerForm, aModelReferences, aParameters)
+    End Sub
+  End Class
+
   Public Class MediumVoltageFeederBreakageMonitoringFeature
     Inherits NORLANIA.dMAP110.WPF.dMAP110ModelValuesFeature
     Public Sub New(ByVal aTitle As String, ByVal aDeviceInfo As Object, ByVal aOwnerForm As Object, ByVal aModelReferences As Dictionary(Of String, DataRow), ByVal aParameters As Dictionary(Of String, String))
