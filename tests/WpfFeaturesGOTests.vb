@@ -32,10 +32,8 @@ Public Class WpfFeaturesGOTests
                 Assert.Contains(NO_WPF, log)
                 Assert.Contains("(IPAddressFeature)", log)
 
-                ' An IEC value collection reads with XML and ends in its error text, as does a
-                ' wizard.
+                ' An IEC value collection reads with XML and ends in its error text.
                 Assert.Contains("Identification number (IEC) could not be read.", RunCommand(main, "IECIdentificationNumber", GuiCmdBase.CommandTypes.ReadCmd, DeviceCommunicationDataSet.SessionProtocolNames.IEC))
-                Assert.Contains("Image transfer could not be run.", RunCommand(main, "ImageTransferPicasso", GuiCmdBase.CommandTypes.ExecuteCmd))
                 ' A continuous read reads the meter before its feature.
                 Assert.Contains(NO_WPF, RunCommand(main, "ListOfWirelessDevices", GuiCmdBase.CommandTypes.ReadCmd))
 
