@@ -69,7 +69,7 @@ Public Class GuiCmdActivatePassiveTariff
 		Select Case CommandType
 			Case GuiCmdBase.CommandTypes.ReadCmd, GuiCmdBase.CommandTypes.StateCmd, GuiCmdBase.CommandTypes.WriteCmd
 				' Opens the session without closing it, so it stays open while the dialog is
-				' shown (a write, as the tree starts it, closes it).
+				' shown.
 				Me.DoExecute(ExecutionManager.SessionActions.Open, CmdDataSet.CmdTypes.GrpRead)
 				Tracer.Trace("Execute: read")
 
