@@ -98,6 +98,41 @@ Public Class TouTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The calendar name and a day table's script, typed into the first rows while Write is pressed
+    ''' (the rows are not left), are written and read back.
+    ''' </summary>
+    <Fact>
+    Public Sub FirstRowEditsPendingAtWriteAreWrittenAndReadBack()
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim editor As TOUForm = TryCast(f, TOUForm)
+                If editor Is Nothing Then Return False
+                For Each edit As String() In {({"TOUProperties", "CalendarNameActive", "ELLA31"}), ({"DayTable", "Script", "3"})}
+                    Dim page As TabPage = Control(Of TabPage)(f, "tab" & edit(0))
+                    CType(page.Parent, TabControl).SelectedTab = page
+                    Dim grid As DataGridView = Control(Of DataGridView)(f, "grd" & edit(0))
+                    grid.CurrentCell = grid.Rows(0).Cells(edit(1))
+                    grid.BeginEdit(True)
+                    grid.EditingControl.Text = edit(2)
+                Next
+                Control(Of Button)(f, "cmdWrite").PerformClick()
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                Assert.Contains("written", RunCommand(main, "TimeOfUseDS", GuiCmdBase.CommandTypes.WriteCmd))
+                RunCommand(main, "TimeOfUseDS", GuiCmdBase.CommandTypes.ReadCmd)
+                Dim read As NORLANIA.MAP.Common.TOUDataSet = Application.OpenForms.OfType(Of TOUForm)().Last().TimeOfUseControl.Data
+                Assert.Equal("ELLA31", read.TOUProperties(0).CalendarNameActive)
+                Assert.Equal(3, read.DayTable(0).Script)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>The calendar as TouDlg writes it (the TOU text of the command).</summary>
     Private Shared Function CalendarText(ByVal aDialog As TouDlg) As String
         Using sw As New IO.StringWriter()

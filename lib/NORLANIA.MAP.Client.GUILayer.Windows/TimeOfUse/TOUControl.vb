@@ -201,9 +201,10 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows.TimeOfUse
         Private Sub CloseParentForm(ByVal aResult As DialogResult)
             Dim lForm As Form = FindForm()
             If lForm IsNot Nothing AndAlso lForm.Modal Then
-                ' Pending cell edits go into the data set before the dialog closes.
+                ' Pending cell and row edits go into the data set before the dialog closes.
                 For Each lGrid As TOUDataGridView In m_Grids.Values
                     lGrid.EndEdit()
+                    If lGrid.DataSource IsNot Nothing Then lGrid.BindingContext(lGrid.DataSource).EndCurrentEdit()
                 Next
                 lForm.DialogResult = aResult
             End If
