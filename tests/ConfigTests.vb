@@ -428,6 +428,23 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
+    Public Sub CommunicationSettingsShowTheMetersInterCharacterTimeoutAndAChangedOneIsReadBack()
+        Dim shown As String = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgMeterCommunicationSettings)(
+            Sub(d)
+                shown = d.cboInterCharTimeout.Text
+                d.cboInterCharTimeout.SelectedValue = "30"
+                d.OK_Button.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        RunCommand(main, "CommSettingsOptical", GuiCmdBase.CommandTypes.WriteCmd)
+                                        Assert.Matches("IECInterCharacterTimeOut\s*" & vbTab & "3 s", RunCommand(main, "CommSettingsOptical", GuiCmdBase.CommandTypes.ReadCmd))
+                                    End Sub)
+        End Using
+        Assert.Equal("1.5 s", shown)
+    End Sub
+
+    <Fact>
     Public Sub CommunicationSettingsRefuseATransmitBufferOutside62To248AndWriteNothing()
         Dim okEnabled As New List(Of Boolean)
         Dim message As String = Nothing
