@@ -319,10 +319,10 @@ Public Class ProfileTests
                 Dim events As DataGridView = ResultGrid(shown.ctrlBufferData)
                 Assert.Equal(120, events.Rows.Count)
                 Assert.True(CDate(events.Rows(0).Cells(1).Value) < CDate(events.Rows(119).Cells(1).Value))
-                ' The duration is shown as a time span under its substituted caption, the voltage with its unit.
+                ' The duration is shown as a time span under its substituted caption, the voltage with its unit once.
                 Assert.Equal("Duration", events.Columns(3).HeaderText)
                 Assert.Matches("^\d\d:\d\d:\d\d$", CStr(events.Rows(0).Cells(3).Value))
-                Assert.Contains("[V]", events.Columns(4).HeaderText)
+                Assert.Equal("1-0:32.7.0 [V]", events.Columns(4).HeaderText)
                 ' The header's total duration is the sum of the events' durations.
                 Dim total As TimeSpan = TimeSpan.Zero
                 For Each row As DataGridViewRow In events.Rows

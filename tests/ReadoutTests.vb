@@ -75,6 +75,32 @@ Public Class ReadoutTests
     End Sub
 
     <Fact>
+    Public Sub ReadoutGridsOpenWithTheSpreadsheetHoldingTheRowsShown()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "readouttests_excel_" & Guid.NewGuid().ToString("N"))
+        Dim ss As XNamespace = "urn:schemas-microsoft-com:office:spreadsheet"
+        ExcelStandIn.Application.OutputFolder = folder
+        Try
+            Using watcher As New ModalFormWatcher()
+                WithMainWindow(watcher, Sub(main)
+                                            For Each command As String In {"CurrentValue", "CurrentPrepaymentValue", "IECReadout", "IECShortReadout"}
+                                                RunCommand(main, command, GuiCmdBase.CommandTypes.ReadCmd)
+                                                Dim shown As List(Of String) = GridRows(main)
+                                                main.cmdOpenResultWithExcel.PerformClick()
+                                                ' Rows 1 and 2 are for the captions; from row 3 one row per grid row.
+                                                Dim written As String = IO.Directory.GetFiles(folder).Single()
+                                                Dim entries As IEnumerable(Of XElement) = XDocument.Load(written).Descendants(ss + "Row").Where(Function(r) CInt(r.Attribute(ss + "Index")) > 2)
+                                                Assert.Equal(shown.Select(Function(r) r.Split("|"c)(0)), entries.Select(Function(r) CStr(r.Descendants(ss + "Data").First())))
+                                                IO.File.Delete(written)
+                                            Next
+                                        End Sub)
+            End Using
+        Finally
+            ExcelStandIn.Application.OutputFolder = Nothing
+            If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RegisterStatusDecodesEachSetBitIntoItsText()
         Using watcher As New ModalFormWatcher()
             WithMainWindow(watcher, Sub(main)

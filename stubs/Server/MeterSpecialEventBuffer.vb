@@ -84,7 +84,6 @@ Namespace NORLANIA.dMAP110.Server
             lHeader.SetParameterValue("LN" & EVENT_CODE_LOGICAL_NAME & "_1.Color", "LightSalmon")
             lHeader.SetParameterValue("LN" & DURATION_LOGICAL_NAME & "_1.Format", "Duration")
             lHeader.SetParameterValue("LN" & DURATION_LOGICAL_NAME & "_1.Substitution", "SEB_DURATION")
-            lHeader.SetParameterValue("LN" & VOLTAGE_LOGICAL_NAME & "_1.ShowUnit", "True")
 
             Dim lMapping As CmdDataSet.ModelMappingRow = lHeader.ModelMapping.FindByLogicalID("Buffer")
             If lMapping Is Nothing Then
