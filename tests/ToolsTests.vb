@@ -560,14 +560,16 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
-    Public Sub SpreadsheetExportOfAResultWithoutTemplateShowsTemplateNotFoundAndWritesNoWorkbook()
+    Public Sub SpreadsheetExportWhoseTemplateFileIsMissingShowsTemplateNotFoundAndWritesNoWorkbook()
         Dim folder As String = Path.Combine(Path.GetTempPath(), "toolstests_excel_" & Guid.NewGuid().ToString("N"))
         ExcelStandIn.Application.OutputFolder = folder
+        Dim template As String = Path.Combine(NORLANIA.General.Common.AppDataPath.LocalToProgramFiles, "Profile.xlt")
         Using watcher As New ModalFormWatcher()
             Dim main As dMAP110 = StartMainWindow(watcher)
             Try
                 SetUserGroup(main, LicenseClass.UserGroups.Professional)
-                ' The generic readout names no ExcelTemplate in Commands.xml.
+                ' The readout's template file is taken away.
+                File.Move(template, template & ".missing")
                 main.ExecuteCommand("IECReadout", Iec(), GuiCmdBase.CommandTypes.ReadCmd)
                 ResultWindow(Of frmChild)(main)
                 watcher.Messages.Clear()
@@ -577,6 +579,7 @@ Public Class ToolsTests
                 Assert.False(Directory.Exists(folder) AndAlso Directory.GetFiles(folder).Length > 0)
             Finally
                 CloseMainWindow(main)
+                If File.Exists(template & ".missing") Then File.Move(template & ".missing", template)
                 ExcelStandIn.Application.OutputFolder = Nothing
                 If Directory.Exists(folder) Then Directory.Delete(folder, True)
             End Try
