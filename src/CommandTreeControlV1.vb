@@ -614,12 +614,13 @@ Partial Public Class CommandTreeControlV1
         End If
     End Sub
 
-    Private Sub CommandTreeView_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles CommandTreeView.NodeMouseClick
+    Private Sub CommandTreeView_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CommandTreeView.MouseDown
         If e.Button = MouseButtons.Right Then
-            Dim cmdNode As CommandTreeNodeV1 = TryCast(e.Node, CommandTreeNodeV1)
+            Dim cmdNode As CommandTreeNodeV1 = TryCast(Me.CommandTreeView.GetNodeAt(e.Location), CommandTreeNodeV1)
             If cmdNode IsNot Nothing Then
-                ' A right click would not change the selection by itself. Selecting here makes the
-                ' context menu's Opening handler and actions use the clicked node.
+                ' A right click would not change the selection by itself, and the context menu opens
+                ' before the click is reported. Selecting on the press makes the menu's Opening
+                ' handler and actions use the clicked node.
                 Me.CommandTreeView.SelectedNode = cmdNode
             End If
         End If

@@ -395,6 +395,40 @@ Public Class ToolsTests
         End Using
     End Sub
 
+    ''' <summary>Right-clicks a node as Mono's X11 driver delivers it: button press, then release.</summary>
+    Private Shared Sub RightClick(ByVal aTree As TreeView, ByVal aNode As TreeNode)
+        Dim wndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim at As New IntPtr(aNode.Bounds.X + 2 + ((aNode.Bounds.Y + 2) << 16))
+        wndProc.Invoke(aTree, {System.Windows.Forms.Message.Create(aTree.Handle, &H204, New IntPtr(2), at)})
+        wndProc.Invoke(aTree, {System.Windows.Forms.Message.Create(aTree.Handle, &H205, IntPtr.Zero, at)})
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub RightClickOffersTheMenuForTheClickedNodeAndRunsIt()
+        Using watcher As New ModalFormWatcher()
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                Dim tree As TreeView = main.CmdTreeViewControl.CommandTreeView
+                Dim clicked As CommandTreeNodeV1 = NodeOf(main, "TimeDate")
+                clicked.EnsureVisible()
+                tree.SelectedNode = NodeOf(main, "Identification")
+                RightClick(tree, clicked.Parent)
+                Assert.False(main.CmdTreeViewControl.ExecuteToolStripMenuItem.Enabled)
+                Assert.False(main.CmdTreeViewControl.ContinuousExecuteToolStripMenuItem.Enabled)
+                main.CmdTreeViewControl.TreeContextMenuStrip.Close()
+                RightClick(tree, clicked)
+                Assert.True(main.CmdTreeViewControl.ExecuteToolStripMenuItem.Enabled)
+                Click(main.CmdTreeViewControl.ExecuteToolStripMenuItem)
+                Assert.Contains("Meter time and date:", main.rtbCommandLog.Text)
+                Assert.DoesNotContain("Identification:", main.rtbCommandLog.Text)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub DeviceSeriesLicenceAndUserGroupSwitchChangeTheTree()
         Dim texts As New List(Of String)
