@@ -6113,6 +6113,7 @@ Partial Public Class CommandTreeDataSetV1
       If lDataSet.CommandTypes.Count = 0 Then
         For Each lName As String In [Enum].GetNames(GetType(GuiCmdBase.CommandTypes))
           lDataSet.CommandTypes.AddCommandTypesRow(lName, lName)
+          If lName = GuiCmdBase.CommandTypes.Text.ToString() Then Exit For
         Next
       End If
       If lDataSet.CommandProtocols.Count = 0 Then

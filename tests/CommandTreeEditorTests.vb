@@ -439,4 +439,37 @@ Public Class CommandTreeEditorTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub TheTypeListOffersTheEightRunTypesAndAChangedTypeStartsAgain()
+        Dim copy As String = Path.GetTempFileName()
+        File.Copy(TreeFile, copy, True)
+        Try
+            Using watcher As New ModalFormWatcher(AddressOf Answer)
+                Dim main As dMAP110 = StartAsDeveloper(watcher)
+                Try
+                    WithEditor(main, Sub(editor)
+                                         Dim offered As DataTable = CType(CType(editor.gvCommands.Columns("Commands_Type"), DataGridViewComboBoxColumn).DataSource, DataTable)
+                                         Assert.Equal({"InternalCmd", "Folder", "ExecutableFolder", "ReadCmd", "WriteCmd", "TraceableWriteCmd", "ExecuteCmd", "Text"},
+                                                      offered.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Name"))))
+                                         GridRow(editor, "DLMS_ReadCmd_DemandThreshold").Cells("Commands_Type").Value = "ExecuteCmd"
+                                         editor.cmdSave.PerformClick()
+                                     End Sub)
+                Finally
+                    CloseMainWindow(main)
+                End Try
+            End Using
+
+            Using watcher As New ModalFormWatcher(AddressOf Answer)
+                Dim main As dMAP110 = StartAsDeveloper(watcher)
+                Try
+                    Assert.Equal(GuiCmdBase.CommandTypes.ExecuteCmd, TreeNodes(main).First(Function(n) n.TreeItemID = "DLMS_ReadCmd_DemandThreshold").CommandType)
+                Finally
+                    CloseMainWindow(main)
+                End Try
+            End Using
+        Finally
+            RestoreTreeFile(copy)
+        End Try
+    End Sub
+
 End Class
