@@ -388,11 +388,18 @@ Public Class dlgFormBrowser
     ''' </summary>
     ''' <param name="aForm">Form to export</param>
     Private Sub ExportForm(aForm As Form)
+        ' Mono does not throw an exception of the form's Load out of Show(); it hands it to
+        ' Application.ThreadException, which ends the program when nobody handles it. Kept here,
+        ' it is thrown into the Try below instead.
+        Dim loadError As Exception = Nothing
+        Dim keepLoadError As System.Threading.ThreadExceptionEventHandler = Sub(sender, e) loadError = e.Exception
+        AddHandler Application.ThreadException, keepLoadError
         Try
             ' CopyFromScreen reads screen pixels, so the form must be visible and painted first.
             ' Any window lying over it ends up in the image.
             aForm.Show()
             Application.DoEvents()
+            If loadError IsNot Nothing Then Throw loadError
             ' This gives the window time to finish painting before capture.
             System.Threading.Thread.Sleep(350)
             GetFormImage(aForm)
@@ -406,6 +413,7 @@ Public Class dlgFormBrowser
             ' The form is disposed after every export attempt, even one opened from the grid.
             ' GetForm then creates a new instance on the next use.
             CloseForm(aForm)
+            RemoveHandler Application.ThreadException, keepLoadError
         End Try
     End Sub
 

@@ -594,6 +594,49 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub FormGeneratorExportAllSkipsAFormWhoseLoadFailsAndTheProgramGoesOn()
+        Dim startFolder As String = Environment.CurrentDirectory
+        Dim target As String = Path.Combine(Path.GetTempPath(), "toolstests", Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(target)
+        Dim printed As New StringWriter()
+        Dim output As TextWriter = Console.Out
+        Dim lastForm As String = Nothing
+        Dim exitAsked As Boolean = False
+        Using watcher As New ModalFormWatcher(Function(f)
+                                                  Dim browser As dlgFormBrowser = TryCast(f, dlgFormBrowser)
+                                                  If browser Is Nothing OrElse browser.dgvValidForms.Rows.Count = 0 OrElse browser.stsCockpit.Items(0).Text <> "Ready" Then Return False
+                                                  browser.txtExportPath.Text = target
+                                                  lastForm = CStr(browser.dgvValidForms.Rows(browser.dgvValidForms.Rows.Count - 1).Cells(browser.colValidFormsName.Index).Value)
+                                                  Console.SetOut(printed)
+                                                  browser.cmdExportAllForms.PerformClick()
+                                                  f.Close()
+                                                  Return True
+                                              End Function)
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            ' Mono ends the program on an unhandled Load exception with Application.Exit, which
+            ' leaves the dialog's loop waiting for ever; here it is noted and refused.
+            AddHandler main.FormClosing, Sub(s, e)
+                                             exitAsked = exitAsked OrElse e.CloseReason = CloseReason.ApplicationExitCall
+                                             e.Cancel = e.CloseReason = CloseReason.ApplicationExitCall
+                                         End Sub
+            Try
+                Environment.CurrentDirectory = FormGeneratorStartFolder()
+                SetUserGroup(main, LicenseClass.UserGroups.NORLANIADevelopment)
+                Click(main.FormGeneratorToolStripMenuItem)
+                ' The firmware download step fails in its Load (no command behind it): a console line, no image.
+                Assert.False(exitAsked)
+                Assert.Contains("Sth is strange", printed.ToString())
+                Assert.False(File.Exists(Path.Combine(target, "dlgFirmwareUpdateStep3Download.jpg")))
+                Assert.True(File.Exists(Path.Combine(target, lastForm & ".jpg")))
+            Finally
+                Console.SetOut(output)
+                Environment.CurrentDirectory = startFolder
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SpreadsheetExportWhoseTemplateFileIsMissingShowsTemplateNotFoundAndWritesNoWorkbook()
         Dim folder As String = Path.Combine(Path.GetTempPath(), "toolstests_excel_" & Guid.NewGuid().ToString("N"))
         ExcelStandIn.Application.OutputFolder = folder
