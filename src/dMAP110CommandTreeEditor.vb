@@ -2517,6 +2517,14 @@ Public Class dMAP110CommandTreeEditor
 
     End Sub
 
+    Private Sub gvCommands_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles gvCommands.EditingControlShowing
+
+        ' Mono opens the combo box of a bound column on its list's current row, which is written
+        ' back when the cell is left; the box opens on the cell's own value instead.
+        If TypeOf e.Control Is ComboBox Then CType(e.Control, ComboBox).SelectedValue = gvCommands.CurrentCell.Value
+
+    End Sub
+
     Private Sub m_GridTable_ColumnChanged(sender As Object, e As DataColumnChangeEventArgs) Handles m_GridTable.ColumnChanged
 
         ' Ends the row edit after every column change, so no value, such as a checkbox, stays

@@ -451,6 +451,12 @@ Public Class CommandTreeEditorTests
                                          Dim offered As DataTable = CType(CType(editor.gvCommands.Columns("Commands_Type"), DataGridViewComboBoxColumn).DataSource, DataTable)
                                          Assert.Equal({"InternalCmd", "Folder", "ExecutableFolder", "ReadCmd", "WriteCmd", "TraceableWriteCmd", "ExecuteCmd", "Text"},
                                                       offered.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Name"))))
+                                         ' Cells entered and left without a pick keep their values.
+                                         For Each column As String In {"Commands_Type", "Commands_Protocol"}
+                                             editor.gvCommands.CurrentCell = GridRow(editor, "IEC_ReadCmd_Identification").Cells(column)
+                                             editor.gvCommands.BeginEdit(True)
+                                             editor.gvCommands.CurrentCell = GridRow(editor, "DLMS_ReadCmd_Identification").Cells(column)
+                                         Next
                                          GridRow(editor, "DLMS_ReadCmd_DemandThreshold").Cells("Commands_Type").Value = "ExecuteCmd"
                                          editor.cmdSave.PerformClick()
                                      End Sub)
@@ -463,6 +469,8 @@ Public Class CommandTreeEditorTests
                 Dim main As dMAP110 = StartAsDeveloper(watcher)
                 Try
                     Assert.Equal(GuiCmdBase.CommandTypes.ExecuteCmd, TreeNodes(main).First(Function(n) n.TreeItemID = "DLMS_ReadCmd_DemandThreshold").CommandType)
+                    Dim iec As CommandTreeDataSetV1.CommandsRow = CType(main.CmdTreeViewControl.DataSource, CommandTreeDataSetV1).Commands.FindByID("IEC_ReadCmd_Identification")
+                    Assert.Equal({"ReadCmd", "IEC"}, {iec.Type, iec.Protocol})
                 Finally
                     CloseMainWindow(main)
                 End Try
