@@ -13,6 +13,7 @@ Public Class dlgMBusConfigurationVADER
     Friend WithEvents Cancel_Button As New Button
 
     Public Sub New()
+        Name = "dlgMBusConfigurationVADER"
         Text = My.Resources.IDS_MBUS_CONFIGURATION
         ' Image 0 marks a page with an error (MBusConfigurationControlVADER sets ImageIndex 0).
         Dim lImages As New ImageList

@@ -39,6 +39,7 @@ Public Class frmChildBase
 
     Public Sub New()
         MyBase.New()
+        Me.Name = "frmChildBase"
     End Sub
 
     Public Sub New(ByVal aSession As dMAPClientSession, ByVal aTranslator As Translation)

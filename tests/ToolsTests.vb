@@ -628,6 +628,8 @@ Public Class ToolsTests
                 Assert.Contains("Sth is strange", printed.ToString())
                 Assert.False(File.Exists(Path.Combine(target, "dlgFirmwareUpdateStep3Download.jpg")))
                 Assert.True(File.Exists(Path.Combine(target, lastForm & ".jpg")))
+                ' A form the project added is exported under its own name, not as ".jpg".
+                Assert.True(File.Exists(Path.Combine(target, "dlgMBusConfigurationVADER.jpg")))
             Finally
                 Console.SetOut(output)
                 Environment.CurrentDirectory = startFolder
