@@ -628,8 +628,8 @@ Public Class ToolsTests
                 Assert.Contains("Sth is strange", printed.ToString())
                 Assert.False(File.Exists(Path.Combine(target, "dlgFirmwareUpdateStep3Download.jpg")))
                 Assert.True(File.Exists(Path.Combine(target, lastForm & ".jpg")))
-                ' A form the project added is exported under its own name, not as ".jpg".
-                Assert.True(File.Exists(Path.Combine(target, "dlgMBusConfigurationVADER.jpg")))
+                ' Every form is exported under its own name: none is written to a file named only ".jpg".
+                Assert.False(File.Exists(Path.Combine(target, ".jpg")))
             Finally
                 Console.SetOut(output)
                 Environment.CurrentDirectory = startFolder

@@ -23,6 +23,7 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             MyBase.New()
             Me.ShowInTaskbar = False
             Me.StartPosition = FormStartPosition.CenterParent
+            Me.Name = "CommandExecutionDialogBase"
         End Sub
 
         ''' <summary>

@@ -33,6 +33,7 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows.DeviceModel
         Public Sub New()
             MyBase.New()
             Text = "Device description"
+            Name = "DeviceDescriptionExplorerForm"
             tvwTables = New TreeView() With {.Dock = DockStyle.Left, .Width = 220, .HideSelection = False}
             grdRows = New DataGridView() With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False, .ReadOnly = True}
             lblInfo = New Label() With {.Dock = DockStyle.Top, .Height = 20, .TextAlign = ContentAlignment.MiddleLeft}

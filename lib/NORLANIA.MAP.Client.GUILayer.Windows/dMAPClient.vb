@@ -155,6 +155,7 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows
             MyBase.New()
             m_Tracer = New TracingClass(Me.GetType().Name, TracingDataSet.Owners.dMAPClientGui, True, True)
             InitializeBaseComponent()
+            Name = "dMAPClient"
 
             m_Options = GetNewOptionsManager()
             If m_Options Is Nothing Then m_Options = New dMAPOptionsManagement(Nothing)

@@ -240,6 +240,7 @@ Namespace NORLANIA.MAP.Client.GUILayer.Windows.TimeOfUse
             ClientSize = New Size(660, 440)
             StartPosition = FormStartPosition.CenterParent
             Text = "Time of use"
+            Name = "TOUForm"
             ResumeLayout(False)
         End Sub
 
