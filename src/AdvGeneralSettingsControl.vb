@@ -82,7 +82,7 @@ Partial Public Class AdvGeneralSettingsControl
         CheckIntError(Me.tboModemReset, 0, 24)
     End Sub
 
-    Private Sub tboInitStringDelay_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tboInitStringDelay_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tboInitStringDelay.TextChanged
         CheckIntError(Me.tboInitStringDelay, 0, 255)
     End Sub
 
