@@ -174,6 +174,10 @@ Public Class AdvModemConfigurationControl : Inherits ComSettingsTypeControl
     Private Sub tboModemReset_TextChanged(sender As Object, e As System.EventArgs) Handles tboModemReset.TextChanged
         CheckIntError(tboModemReset, 0, 24)
     End Sub
+
+    Private Sub tboTransmitBufferSize_TextChanged(sender As Object, e As System.EventArgs) Handles tboTransmitBufferSize.TextChanged
+        CheckIntError(tboTransmitBufferSize, 62, 248)
+    End Sub
 #End Region
 
 End Class
