@@ -110,7 +110,7 @@ Public Class AdvPINHandlerControl
             aValues.SetValue("PIN_NotProtectedAnswer", tboAnswerNotProtectedPIN.Text, False)
         End If
 
-        Return True
+        Return GetTabData
     End Function
 
 #Region "Check Rules"
