@@ -224,7 +224,7 @@ Public Class ChannelBaseControl
         Dim aChannelIndex As Integer
 
         Dim aPrefix As String = "" ' prefix in case of channel 2
-        If TypeOf Me Is Channel2RS232Control Then aPrefix = "CH2"
+        If TypeOf Me Is Channel2RS232Control OrElse TypeOf Me Is Channel2RS485Control Then aPrefix = "CH2"
         aValues.SetValue(aPrefix & "IEC_DefaultBaud", CStr(Me.cboStartBaudRate.SelectedValue), False)
         aValues.SetValue(aPrefix & "IEC_ICT", CStr(Me.cboIntecharTimeout.SelectedValue), False)
         aValues.SetValue(aPrefix & "DLMSResponseTime", Me.tboDlmsResponse.Text, False)
