@@ -308,9 +308,9 @@ Partial Public Class ChannelRS232Control
                     'wenn RS232 geachlossen ist oder M-BUS man prüfen ob Ch1 zu DLMS umgeschaltet werden kann
                     'Reset für ext Modem auf Ch1
                     If aValues.Contains("M_ModemReset") Then
-                        aValues.AddValue("M_ModemReset", "0")
-                    Else
                         aValues.SetValue("M_ModemReset", "0")
+                    Else
+                        aValues.AddValue("M_ModemReset", "0")
                     End If
                 End If
             End If
