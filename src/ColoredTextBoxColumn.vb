@@ -22,8 +22,8 @@ Public Class ColoredTextBoxColumn
     ''' </summary>
     Protected Overloads Overrides Sub Paint(ByVal graph As Graphics, _
         ByVal rectbounds As Rectangle, ByVal curmngrSrc As CurrencyManager, _
-        ByVal RowNumber As Integer, ByVal ForeColorBrush As Brush, _
-        ByVal BackColorBrush As Brush, ByVal AlignmentRight As Boolean)
+        ByVal RowNumber As Integer, ByVal BackColorBrush As Brush, _
+        ByVal ForeColorBrush As Brush, ByVal AlignmentRight As Boolean)
 
         ' Null and DBNull values skip the colour lookup and paint with the brushes passed in.
         Dim oVal As Object = GetColumnValueAtRow(curmngrSrc, RowNumber)
