@@ -243,9 +243,10 @@ Public Class ComSettingsTypeControl
         Dim tmp As Integer = 0
         Dim sMsg As New Text.StringBuilder
         Dim strTemp As String = " [{0}...{1}]"
-        ' IsNumeric alone would accept decimal text such as "12.5", so the "." test rejects it and
-        ' only whole numbers reach CInt. Empty text fails IsNumeric and gets the integer error.
-        If (IsNumeric(rDynTextBox.Text) And Not rDynTextBox.Text.Contains(".")) Then  'notation must be an integer, not a float
+        Dim dTmp As Decimal = 0
+        ' IsNumeric alone would accept decimal text such as "12.5" or "12,5", so the integer parse
+        ' rejects it and only whole numbers reach CInt. Empty text gets the integer error.
+        If (IsNumeric(rDynTextBox.Text) And Not rDynTextBox.Text.Contains(".") And Decimal.TryParse(rDynTextBox.Text, Globalization.NumberStyles.Integer Or Globalization.NumberStyles.AllowThousands, Globalization.CultureInfo.CurrentCulture, dTmp)) Then  'notation must be an integer, not a float
             Try
                 tmp = CInt(rDynTextBox.Text)
                 ' Both bounds are inclusive. With vMin 0 and vMax 255, the text "256" gets the
@@ -341,14 +342,14 @@ Public Class ComSettingsTypeControl
 #End Region
 
 #Region "chkCommSettings"
+    Private m_HasEnbleDisableCheckBox As Boolean = False
     Public Property HasEnbleDisableCheckBox() As Boolean
         Get
-            ' In Windows Forms, Visible also reads False while any parent is hidden. Before the
-            ' control is shown this returns False even after being set True, and SetGroupBoxText
-            ' then puts the caption on the group box.
-            Return Me.chkCommSettings.Visible
+            ' Returns the last value set, independent of whether the control is shown yet.
+            Return m_HasEnbleDisableCheckBox
         End Get
         Set(ByVal value As Boolean)
+            m_HasEnbleDisableCheckBox = value
             chkCommSettings.Visible = value
             ' The caption moves from one control to the other. Setting the same value twice moves
             ' the already cleared text and leaves both blank.
