@@ -60,7 +60,7 @@ Public Class CommandFromFileFactory
 											Exit Try
 										End If
 									End If
-									If lModelId.StartsWith("E") Then
+									If Not String.IsNullOrEmpty(lModelId) AndAlso lModelId.StartsWith("E") Then
 										aCommandName = "TimeOfUse_Picasso"
 										lCommand = New NORLANIA.dMAP110.Client.Forms.GuiCmdTimeOfUseModel(Me.m_MainFrame, aCommandName, GuiCmdBase.CommandTypes.ReadCmd)
 									Else
