@@ -223,7 +223,7 @@ Public Class CommandTreeNode
       If m_ShowDetails Then
         ' Detail text shows user group, type, name and translated label, and leaves the raw
         ' label untouched.
-        Me.Text = "[" + UserGroup + "] " & CommandType & " : " + CommandName + " - """ + m_TreeItemTranslatedLabel + """"
+        Me.Text = "[" + UserGroup + "] " & CommandType.ToString() & " : " + CommandName + " - """ + m_TreeItemTranslatedLabel + """"
         ' An unchanged label means no translation was found, so the node is marked yellow.
         If m_TreeItemTranslatedLabel = m_TreeItemLabel Then
           Me.BackColor = System.Drawing.Color.Yellow
@@ -286,6 +286,7 @@ Public Class CommandTreeNode
     CloneNode.m_TreeItemName = m_TreeItemName
     CloneNode.m_TreeItemType = m_TreeItemType
     CloneNode.m_TreeItemLabel = m_TreeItemLabel
+    CloneNode.m_TreeItemTranslatedLabel = m_TreeItemTranslatedLabel
     CloneNode.m_TreeItemIcon = m_TreeItemIcon
     CloneNode.m_TreeItemComment = m_TreeItemComment
     Return CloneNode
