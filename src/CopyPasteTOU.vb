@@ -106,9 +106,10 @@ Public Class CopyPasteTOU
             Clipboard.SetDataObject(DirectCast(sw, IO.StringWriter).GetStringBuilder.ToString())
 
         Catch ex As Exception
-            ' Errors are only traced, so the caller cannot tell that the copy failed.
+            ' Errors are traced and shown, so the user knows that the copy failed.
             Trace.WriteLine("Exception in CopyPasteTOU.copyTableToClipboard()")
             Trace.WriteLine(ex.Message)
+            NORLANIA.MAP.Client.GUILayer.Windows.MAPInteraction.MsgBox(ex.Message, MsgBoxStyle.Critical, Nothing)
         End Try
 
     End Sub
@@ -164,7 +165,7 @@ Public Class CopyPasteTOU
                             For ccCount As Integer = 0 To copiedTable.Columns.Count - 1
                                 If destRow IsNot DBNull.Value Then
 
-                                    newrow(ccCount) = destRow(ccCount)
+                                    newrow(copiedTable.Columns(ccCount).ColumnName) = destRow(ccCount)
 
                                 End If
                             Next
@@ -203,7 +204,7 @@ Public Class CopyPasteTOU
                             For ccCount As Integer = 0 To copiedTable.Columns.Count - 1
                                 If destRow IsNot DBNull.Value Then
 
-                                    newrow(ccCount) = destRow(ccCount)
+                                    newrow(copiedTable.Columns(ccCount).ColumnName) = destRow(ccCount)
 
 
                                 End If
@@ -239,7 +240,8 @@ Public Class CopyPasteTOU
                                 'add to newrow
                                 newrow.DayMonth = destRow.Item(PasteToDS.SPECIAL_DAY.DayMonthColumn.ColumnName)
                                 newrow.DayTable = destRow.Item(PasteToDS.SPECIAL_DAY.DayTableColumn.ColumnName)
-                                If (destRow.Item(PasteToDS.SPECIAL_DAY.YearColumn.ColumnName)) IsNot DBNull.Value Then
+                                If copiedTable.Columns.Contains(PasteToDS.SPECIAL_DAY.YearColumn.ColumnName) AndAlso _
+                                   (destRow.Item(PasteToDS.SPECIAL_DAY.YearColumn.ColumnName)) IsNot DBNull.Value Then
                                     newrow.Year = destRow.Item(PasteToDS.SPECIAL_DAY.YearColumn.ColumnName)
                                 End If
                                 PasteToDS.SPECIAL_DAY.Rows.Add(newrow)
