@@ -267,9 +267,9 @@ Public Class ctrlPDAPulseOutput
         End If
 
         Dim outVal As Double = 0
-        If IsEnergyDirection Then
-            ' With IsEnergyDirection set, the stored constant replaces the text, so the stored
-            ' value is validated rather than the typed one.
+        If IsEnergyDirection AndAlso Not IsPulseValueMode Then
+            ' With IsEnergyDirection set in constant mode, the stored constant replaces the text,
+            ' so the stored value is validated rather than the typed one.
             Me.TextBoxPulse.Text = CStr(CmdHeader.GetPulseOutputXPulsesPerPrimaryUnit(Me.PulseOutputID))
         End If
         'check if value is double
@@ -281,7 +281,7 @@ Public Class ctrlPDAPulseOutput
 
                     AddError(Me.TextBoxPulse, MessageCenter.GetMessage("IDS_PVA_RANGE_ERR"))
 
-                ElseIf Not CheckPulseConstant() Then
+                ElseIf m_fPulseConstant < cMinPulseConstant OrElse Not CheckPulseConstant() Then
 
                     AddError(Me.TextBoxPulse, MessageCenter.GetMessage("IDS_PVA_RANGE_ERR"))
 
@@ -306,7 +306,7 @@ Public Class ctrlPDAPulseOutput
         If CmdHeader.IsSecondaryMeter Then
             If 0.0 < m_fPulseWeight Then
                 ' PPS check for MD872/873
-                Dim pulseOfSecondaryPrimary As Double = 1 / CmdHeader.GetPulseOutputXPulsesPerPrimaryUnit(PulseOutputID)
+                Dim pulseOfSecondaryPrimary As Double = 1 / m_fPulseConstant
 
                 If cMaxPulseConstant < pulseOfSecondaryPrimary OrElse
                    cMinPulseConstant > pulseOfSecondaryPrimary Then
