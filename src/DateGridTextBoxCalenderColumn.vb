@@ -22,7 +22,8 @@ Public Class DateGridTextBoxCalenderColumn
     Private m_IsEditing As Boolean = False
     ''' <summary>
     ''' Edit can be called again after Commit or Abort. These flags make the first such call return
-    ''' without reopening the text box, and each flag is cleared by that call.
+    ''' without reopening the text box, and each flag is cleared by that call. The committing flag
+    ''' is also cleared once the grid has finished handling the current message.
     ''' </summary>
     Private m_IsCommitting As Boolean = False
     Private m_IsAborting As Boolean = False
@@ -109,6 +110,7 @@ Public Class DateGridTextBoxCalenderColumn
         ' No editor is open, so report success and let the grid move on.
         If Not m_IsEditing Then Return True
         m_IsCommitting = True
+        Me.DataGridTableStyle.DataGrid.BeginInvoke(New MethodInvoker(AddressOf Me.ClearCommitting))
 
         m_Tracer.Trace("Commit Source " & dataSource.Position.ToString & " of " & dataSource.Count.ToString & " at row " & rowNum.ToString)
 
@@ -149,6 +151,11 @@ Public Class DateGridTextBoxCalenderColumn
         m_IsEditing = False
 
 
+    End Sub
+
+    'clears the committing flag when the grid did not call Edit again after Commit
+    Private Sub ClearCommitting()
+        m_IsCommitting = False
     End Sub
 
     'called if the text is changed in the textbox
