@@ -12,6 +12,7 @@ Public Class EmergencySettingsCtrl
     Private m_EmergancySettingsData As DataTable
     Private m_EmergancySettingsDV As DataView
     Private HandlerInvokationAllowed As Boolean
+    Private m_InCurrentCellChanged As Boolean
 
     ''' <summary>
     ''' This matches the 16 bits that readXML decodes.
@@ -242,7 +243,7 @@ Public Class EmergencySettingsCtrl
                 If ihtCol > -1 And ihtRow > -1 And ihtRow < m_EmergancySettingsData.Rows.Count Then
                     Select Case myhthi.Type
                         Case DataGrid.HitTestType.Cell
-                            Dim inp As String = m_EmergancySettingsDV(ihtRow).Item(ihtCol)
+                            Dim inp As Object = m_EmergancySettingsDV(ihtRow).Item(ihtCol)
 
                             If inp Is DBNull.Value Then
                                 m_EmergancySettingsDV(ihtRow).Item(ihtCol) = "x"
@@ -335,6 +336,12 @@ Public Class EmergencySettingsCtrl
 #End Region
 
     Private Sub EmergencySettingsDG_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles EmergencySettingsDG.CurrentCellChanged
-        EmergencySettingsDG.CurrentCell = New DataGridCell(EmergencySettingsDG.CurrentCell.RowNumber, EmergencySettingsDG.CurrentCell.ColumnNumber + 1)
+        If m_InCurrentCellChanged Then Return
+        m_InCurrentCellChanged = True
+        Try
+            EmergencySettingsDG.CurrentCell = New DataGridCell(EmergencySettingsDG.CurrentCell.RowNumber, EmergencySettingsDG.CurrentCell.ColumnNumber + 1)
+        Finally
+            m_InCurrentCellChanged = False
+        End Try
     End Sub
 End Class
