@@ -183,12 +183,12 @@ Public Class EnergyDirectionOutput
 
             ' 65535 marks no frequency limit. Zero also falls back to the fixed bounds. For
             ' example, Pmax 10800, one phase, rTrans 1 and fmax 50 give a minimum pulse value of
-            ' 10800/(10800*50) = 0.02.
+            ' 10800*3/(3600*50) = 0.18.
             If Not 65535 = nOutputMaxFreq And nOutputMaxFreq <> 0 Then
                 ' Validate output frequency referring to pulse value
                 ' fmax = (Pmax*3)/(p*3600*3600*nTrans)
-                ' min Pulse value = (Pmax*n)/(10800*rTrans*fmax)
-                m_fMinPulseValue = Math.Round((rPmax * nPhase) / (10800 * rTrans * nOutputMaxFreq), 6)
+                ' min Pulse value = (Pmax*3)/(3600*nPhase*rTrans*fmax)
+                m_fMinPulseValue = Math.Round((rPmax * 3) / (3600 * nPhase * rTrans * nOutputMaxFreq), 6)
                 ' If the rounded minimum is 0, the double division gives Infinity, so the constant
                 ' has no upper bound.
                 m_fMaxPulseConstant = Math.Round(1 / m_fMinPulseValue, 6)
