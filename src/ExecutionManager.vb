@@ -257,6 +257,9 @@ Public Class ExecutionManager
                            Case SessionActions.OpenDespiteUnsupportedDevice
 
                                OpenError = Not String.Equals(Global.NORLANIA.dMAP110.Client.Forms.My.Resources.MAPMessages.IDS_NoDevice, GuiEx.sErrorMsg)
+                               If Not OpenError Then
+                                   m_SessionState = SessionStates.Opened
+                               End If
 
 
                            Case Else
