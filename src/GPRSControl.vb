@@ -222,7 +222,7 @@ Public Class GPRSControl
     ' The APN panel appears only when all three APN keys were supplied.
     pnlAPN.Visible = IsApn
 
-    If (m_DeviceInfo.checkFirmware("D81..D89")) Then
+    If (m_DeviceInfo.checkFirmware("D72") OrElse m_DeviceInfo.checkFirmware("D81..D89")) Then
       tboUserName.MaxLength = 62
       tboPassword.MaxLength = 129
     Else
