@@ -385,8 +385,7 @@ Public Class GuiCmdCommSettings : Inherits GuiCmdBaseReadWrite
                 Case "RS232_EI"
                     sName = MessageCenter.GetMessage("IDS_RS232_EL")
                     Select Case m_ProtocolProperty
-                        Case 128
-                        Case 129
+                        Case 128, 129
                             sName &= ", " & MessageCenter.GetMessage("IDS_COMM_SETTINGS_SLAVE")
                     End Select
 
@@ -513,19 +512,19 @@ Public Class GuiCmdCommSettings : Inherits GuiCmdBaseReadWrite
 
             ' Handshake-lines
             If HasDTRLine() Then
-                SetValue(values, "DTR", (m_Dlg.cbDTRLine.Checked).ToString)
+                SetValue(values, "DTR", If(m_Dlg.cbDTRLine.Checked, "1", "0"))
             Else
                 values.Remove("DTR")
             End If
 
             If HasCTSLine() Then
-                SetValue(values, "CTS", (m_Dlg.cbCTSLine.Checked).ToString)
+                SetValue(values, "CTS", If(m_Dlg.cbCTSLine.Checked, "1", "0"))
             Else
                 values.Remove("CTS")
             End If
 
             If HasDSRLine(m_sOperatingMode) Then
-                SetValue(values, "DSR", (m_Dlg.cbDSRLine.Checked).ToString)
+                SetValue(values, "DSR", If(m_Dlg.cbDSRLine.Checked, "1", "0"))
             Else
                 values.Remove("DSR")
             End If
@@ -1219,7 +1218,7 @@ Public Class GuiCmdCommSettings : Inherits GuiCmdBaseReadWrite
             If values.Item("CTS") IsNot Nothing AndAlso OnOffCol.Contains(values.Item("CTS")) Then
                 result &= CTSLineDesc & vbTab & CType(OnOffCol.Item(values.Item("CTS")), KeyValueItem).Value & vbCrLf
             End If
-            If HasDSRLine(m_sOperatingMode) AndAlso OnOffCol.Contains(values.Item("DSR")) Then
+            If HasDSRLine(m_sOperatingMode) AndAlso values.Item("DSR") IsNot Nothing AndAlso OnOffCol.Contains(values.Item("DSR")) Then
                 result &= DSRLineDesc & vbTab & CType(OnOffCol.Item(values.Item("DSR")), KeyValueItem).Value & vbCrLf
             End If
         End If
