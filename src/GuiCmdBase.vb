@@ -832,10 +832,10 @@ Public MustInherit Class GuiCmdBase
         End If
 
         ' Precondition: the reader sits on the start of the Device element. The loop stops on
-        ' the matching Device end element and leaves the reader there, so ReadHeader resumes
-        ' after the device block. Child elements other than the five named below are passed
-        ' over.
-        Do Until (aXmlReader.NodeType = Xml.XmlNodeType.EndElement) And (aXmlReader.Name = "Device")
+        ' the matching Device end element, or at once on an empty Device element, and leaves the
+        ' reader there, so ReadHeader resumes after the device block. Child elements other than
+        ' the five named below are passed over.
+        Do Until ((aXmlReader.NodeType = Xml.XmlNodeType.EndElement) And (aXmlReader.Name = "Device")) OrElse ((aXmlReader.NodeType = Xml.XmlNodeType.Element) AndAlso (aXmlReader.Name = "Device") AndAlso aXmlReader.IsEmptyElement)
             aXmlReader.Read()
 
             'Read the device identification values
