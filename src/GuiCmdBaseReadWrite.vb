@@ -135,6 +135,7 @@ Public MustInherit Class GuiCmdBaseReadWrite : Inherits GuiCmdBase
 
           If String.Empty <> CommandErrorMessage Then
             CommandMessage = CommandAndTreeTextManager.GetCommandText(Me.CommandName, CommandTypes.ReadCmd, dMAP110CommandAndTreeTextManager.TextTypes.ERROR_TEXT)
+            CloseSession()
             result = False
           End If
 
