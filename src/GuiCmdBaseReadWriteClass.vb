@@ -84,6 +84,7 @@ Public MustInherit Class GuiCmdBaseReadWriteClass : Inherits GuiCmdBaseClass
     Dim dlgDataSet As DataSet = Nothing
     Dim bHasDlg As Boolean = True
     Dim bResult As Boolean = True
+    Dim bDlgKept As Boolean = False
 
 
     Tracer.Trace("Execute")
@@ -113,7 +114,7 @@ Public MustInherit Class GuiCmdBaseReadWriteClass : Inherits GuiCmdBaseClass
       Case GuiCmdBase.CommandTypes.WriteCmd, GuiCmdBase.CommandTypes.TraceableWriteCmd
 
         ' The session stays open after the read. The SetCmd with Close, or CloseSession on
-        ' Cancel, ends it.
+        ' any other outcome, ends it.
         DoExecute(ExecutionManager.SessionActions.Open, CmdDataSet.CmdTypes.GetCmd)
         Tracer.Trace("Execute: read")
 
@@ -155,6 +156,11 @@ Public MustInherit Class GuiCmdBaseReadWriteClass : Inherits GuiCmdBaseClass
           Dlg = CreateDlg(dlgDataSet)
           bResult = SetDlgData(Dlg, dlgDataSet)
         End Using
+        If Not bResult Then
+          CommandMessage = CommandAndTreeTextManager.GetCommandText(Me.CommandName, CommandType, dMAP110CommandAndTreeTextManager.TextTypes.ERROR_TEXT)
+          HasGuiLayerError = True
+          DlgResult = DialogResult.Abort
+        End If
 
         Select Case Me.CommandType
 
@@ -189,7 +195,8 @@ Public MustInherit Class GuiCmdBaseReadWriteClass : Inherits GuiCmdBaseClass
                   If Not [bResult] Then
                     CommandMessage = CommandAndTreeTextManager.GetCommandText(Me.CommandName, CommandType, dMAP110CommandAndTreeTextManager.TextTypes.ERROR_TEXT)
                     HasGuiLayerError = True
-                  End If
+                    CloseSession()
+                  Else
 
                   ' Sends the set command and closes the session opened by the read.
                   DoExecute(ExecutionManager.SessionActions.Close, CmdDataSet.CmdTypes.SetCmd)
@@ -209,12 +216,14 @@ Public MustInherit Class GuiCmdBaseReadWriteClass : Inherits GuiCmdBaseClass
                         [bResult] = SetDlgData(Dlg, dlgDataSet)
                         If [bResult] Then
                           NewChildDialog = Dlg
+                          bDlgKept = True
                         Else
                           CommandMessage = CommandAndTreeTextManager.GetCommandText(Me.CommandName, CommandType, dMAP110CommandAndTreeTextManager.TextTypes.ERROR_TEXT)
                           HasGuiLayerError = True
                         End If
                       End If
                     End If
+                  End If
                   End If
                 ElseIf DlgResult = DialogResult.Cancel Then
                   ' Closes the session left open by the read. The output is then cut at the
@@ -229,9 +238,16 @@ Public MustInherit Class GuiCmdBaseReadWriteClass : Inherits GuiCmdBaseClass
                     CommandMessage = CommandMessage.Substring(0, pos) & vbCrLf & MessageCenter.GetMessage("IDS_CANCELLED")
                   End If
                   HasGuiLayerError = True
+                Else
+                  CloseSession()
                 End If
 
               End Using
+              If Not bDlgKept Then
+                Dlg.Dispose()
+              End If
+            Else
+              CloseSession()
             End If
 
           Case GuiCmdBase.CommandTypes.ExecuteCmd
