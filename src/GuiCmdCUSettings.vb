@@ -211,7 +211,7 @@ Public Class GuiCmdCUSettings
                         ' Any other option, including an empty one, adds a tab for every
                         ' position of Devcfg.
                         Case Else
-                            AddTabPage(Devcfg.Length - k, CInt(Devcfg.Substring(k, 1)))
+                            AddTabPage(Devcfg.Length - k, CInt(Devcfg.Substring(k, 1)), m_CmdValueKeyValue)
                     End Select
                 Next
             End If
@@ -316,7 +316,7 @@ Public Class GuiCmdCUSettings
                         Case 6
                             ctl = New CallIdentificationStringsControl
                             dyn = New DynTabPage
-                            dyn.Init(aNum * 10 * 2, ctl)
+                            dyn.Init(aNum * 10 + 2, ctl)
                             dyn.Text = My.Resources.CUStringResource.CallIdentificationStringsTitle
                             sBoxText = My.Resources.CUStringResource.CallIdentificationStrings
                     End Select
