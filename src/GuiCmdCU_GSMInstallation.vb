@@ -40,7 +40,8 @@ Public Class GuiCmdCU_GSMInstallation
                 End Try
             Loop
         Catch ex As Exception
-
+            System.Diagnostics.Trace.TraceError("GSM cell scan reply could not be read: " & ex.ToString())
+            Throw
         End Try
     End Sub
 
