@@ -52,7 +52,7 @@ Public Class GuiCmdConsumerMessages
     End Function
 
     ''' <summary>
-    ''' Always returns True. A failure in InitData is only traced.
+    ''' Returns False when InitData fails; the error is traced.
     ''' </summary>
     Protected Overrides Function SetDlgData(ByRef dlg As System.Windows.Forms.Form, ByRef CmdDataSet As System.Data.DataSet) As Boolean
         Tracer.Trace("SetDlgData")
@@ -62,6 +62,7 @@ Public Class GuiCmdConsumerMessages
 
         Catch ex As Exception
             Tracer.Trace("ERROR: SetDlgData:  " + ex.ToString)
+            Return False
         End Try
         Return True
 
