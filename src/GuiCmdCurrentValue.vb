@@ -81,7 +81,7 @@ Public Class GuiCmdCurrentValue : Inherits GuiCmdBase
     End Function
 
     Private Sub UpdateAngelValues(ByVal aDataTable As DataTable)
-        If Not IsNothing(aDataTable) Then
+        If Not IsNothing(aDataTable) AndAlso aDataTable.Columns.Contains("Unit") Then
             ' Only class 3 rows with the degree unit are treated as angles.
             Dim aDataRows As DataRow() = aDataTable.Select("Class = '3' AND Unit = '°'")
             For Each aDataRow As DataRow In aDataRows
