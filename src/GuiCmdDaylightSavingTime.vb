@@ -83,8 +83,8 @@ Public Class GuiCmdDaylightSavingTime
         Tracer.Trace("SetDlgData")
 
         ' The order matters. The converters must exist before InitData reads their subfields,
-        ' and the members must be filled before the dialog takes them. Errors are only traced,
-        ' and the method still returns True, so the dialog opens with whatever was read.
+        ' and the members must be filled before the dialog takes them. Errors are traced,
+        ' and the method then returns False, so the dialog does not open with partial data.
         ' Finally drops the converters on both paths.
         Try
             InitCosemDateTimeConverter()
@@ -92,6 +92,7 @@ Public Class GuiCmdDaylightSavingTime
             m_Dlg.SetDlgData()
         Catch ex As Exception
             Tracer.Trace("ERROR: SetDlgData:  " & ex.ToString)
+            Return False
         Finally
             DisposeCosemDateTimeConverter()
         End Try
