@@ -47,8 +47,9 @@ Public Class GuiCmdDisableCIIUI
     Protected Overrides Function InitFeature(ByVal aFeatureTitle As String) As Boolean
         'init Feature Object
         m_CommandParameters = GetParameters(CmdHeader.Parameters)
+        m_CommandParameters.Add("CommandType", m_CommandType.ToString)
         ' m_CommandParameters is rebuilt from the header just above, so the "CommandType"
-        ' entry added in the constructor is not passed here.
+        ' entry is added again before it is passed here.
         Feature = New DisableCIIUIFeature(aFeatureTitle,
                                                 WpfDeviceInformation, MAP110Client, GetModelReferences(CmdHeader.ModelMapping), m_CommandParameters)
 
