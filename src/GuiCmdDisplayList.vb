@@ -295,6 +295,10 @@ Public Class GuiCmdDisplayList
 
     End Select
 
+    If Not ok Then
+      newDialog.Dispose()
+    End If
+
     Return ok
   End Function
 
@@ -336,6 +340,7 @@ Public Class GuiCmdDeviceDescription
         CommandMessage =
           "There is no implementation for the command " & CommandName _
           & " of type " & CommandType.ToString() & "!"
+        view.Dispose()
         Return
     End Select
 
@@ -371,5 +376,6 @@ Public Class GuiCmdDeviceDescription
         'der Ende-Button geklickt wurde
       Loop While result <> DialogResult.Cancel
     End If
+    view.Dispose()
   End Sub
 End Class
