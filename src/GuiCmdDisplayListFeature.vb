@@ -21,10 +21,10 @@ Public Class GuiCmdDisplayListFeature
     GetParameters(CmdHeader.Parameters)
 
     Dim lDisplayListFeature As DeviceDocFeature = InitFeatureBase(AFeatureTitle, GetType(DisplayListAmrDataGridFeature).Name)
-    ' The Write visibility state is set only for read commands, and only when the feature was
+    ' The Read visibility state is set only for read commands, and only when the feature was
     ' created.
     If Not IsNothing(lDisplayListFeature) AndAlso CommandType = CommandTypes.ReadCmd Then
-      lDisplayListFeature.Visibility = DeviceDocTreeDataSet.VisibilityStates.Write
+      lDisplayListFeature.Visibility = DeviceDocTreeDataSet.VisibilityStates.Read
     End If
 
     Feature = lDisplayListFeature
