@@ -84,10 +84,16 @@ Public Class GuiCmdEmergencyReadoutWpf
           If ShowDialog() Then
             ' Must run before ReadValuesFromDevice, which uses m_Selector1ParameterField.
             InitializeProfileBufferSelector1Model()
-            ReadValuesFromDevice(Nothing)
-            ' A failed read writes no file.
-            If String.IsNullOrEmpty(CommandErrorMessage) Then
-              DoExport()
+            If m_Selector1ParameterField Is Nothing Then
+              CloseSession()
+              HasGuiLayerError = True
+              CommandMessage &= vbCrLf & "Selector 1 model item missing!"
+            Else
+              ReadValuesFromDevice(Nothing)
+              ' A failed read writes no file.
+              If String.IsNullOrEmpty(CommandErrorMessage) Then
+                DoExport()
+              End If
             End If
           Else
             ' The session opened by DoExecuteRead is still open here, so a cancel has to close
@@ -285,14 +291,14 @@ Public Class GuiCmdEmergencyReadoutWpf
     If CosemTypes.CosemDataTypes.OctetString <> aSelector1Profile1From.FieldTypeValue Then
       Debug.Assert(False) 'preinit value is octet string
       aSelector1Profile1From.FieldTypeValue = CosemTypes.CosemDataTypes.OctetString
-      aSelector1Profile1From.FieldValue = aEmergencyFeature.FromDateUTC
     End If
+    aSelector1Profile1From.FieldValue = aEmergencyFeature.FromDateUTC
 
     If CosemTypes.CosemDataTypes.OctetString <> aSelector1Profile1To.FieldTypeValue Then
       Debug.Assert(False) 'preinit value is octet string
       aSelector1Profile1To.FieldTypeValue = CosemTypes.CosemDataTypes.OctetString
-      aSelector1Profile1To.FieldValue = aEmergencyFeature.ToDateUTC
     End If
+    aSelector1Profile1To.FieldValue = aEmergencyFeature.ToDateUTC
 
   End Sub
 
