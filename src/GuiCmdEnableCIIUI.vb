@@ -50,8 +50,9 @@ Public Class GuiCmdEnableCIIUI
   Protected Overrides Function InitFeature(ByVal aFeatureTitle As String) As Boolean
 
     m_CommandParameters = GetParameters(CmdHeader.Parameters)
+    m_CommandParameters.Add("CommandType", m_CommandType.ToString)
 
-    ' The feature receives the parameters just re-read from the command header.
+    ' The feature receives the parameters just re-read from the command header, plus the command type.
     Me.Feature = New NORLANIA.dMAP110.WPF.EnableCIIUIFeature(aFeatureTitle, Me.WpfDeviceInformation, Me.MAP110Client, MyBase.GetModelReferences(CmdHeader.ModelMapping), m_CommandParameters)
     Return True
   End Function
