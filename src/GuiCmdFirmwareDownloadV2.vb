@@ -712,9 +712,9 @@ Public Class GuiCmdFirmwareDownloadV2
                 RetVal = IFirmwareDownloadDlgProgressInfo.Operations.CmdSendMissingCodeAndDataSegments
             ElseIf (IsShortNameListOk = False) Then
                 RetVal = IFirmwareDownloadDlgProgressInfo.Operations.CmdUpdateMeterSpecificParmeterList
-            ElseIf Not (IsDataVerificationOk) And (StateAccurateCodeLength <> 0) And (StateTotalNumberOfCodeSegments <> 0) Then
+            ElseIf Not (IsDataVerificationOk) And (StateAccurateDataLength <> 0) And (StateTotalNumberOfDataSegments <> 0) Then
                 RetVal = IFirmwareDownloadDlgProgressInfo.Operations.CmdVerifyData
-            ElseIf Not (IsCodeVerificationOk) And (StateAccurateDataLength <> 0) And (StateTotalNumberOfDataSegments <> 0) Then
+            ElseIf Not (IsCodeVerificationOk) And (StateAccurateCodeLength <> 0) And (StateTotalNumberOfCodeSegments <> 0) Then
                 RetVal = IFirmwareDownloadDlgProgressInfo.Operations.CmdVerifyCode
             ElseIf (IsCodeVerificationOk = True) Then
                 RetVal = IFirmwareDownloadDlgProgressInfo.Operations.CmdActivateDownload
@@ -850,7 +850,8 @@ Public Class GuiCmdFirmwareDownloadV2
 
     ''' <summary>
     ''' Resends from the first missing position to the end, in the same way as a full download,
-    ''' until the meter reports no missing code or data. The start position assumes the missing
+    ''' until the meter reports no missing code, and no missing data when a data file is
+    ''' selected. The start position assumes the missing
     ''' segments form the tail. Example: 1024 code segments with 24 missing resends indices 1000
     ''' to 1023.
     ''' </summary>
@@ -861,15 +862,15 @@ Public Class GuiCmdFirmwareDownloadV2
                 ExecuteCodeDownloading((CalculatedTotalNumberOfCodeSegments - MissingCodeSegments))
             End If
 
-            ' Data is resent only when a data file is selected. The loop condition still waits
-            ' for the meter to report zero missing data segments.
+            ' Data is resent only when a data file is selected. Only then does the loop
+            ' condition wait for the meter to report zero missing data segments.
             If ((Not (MissingDataSegments = 0)) And GuiCmdData.ConfigurationInfos(0).DeviceDataLoadingFileChecked) Then
                 ExecuteDataDownloading((CalculatedTotalNumberOfDataSegments - MissingDataSegments))
             End If
 
             Call ExecuteTotalMissingSegmentsState()
 
-        Loop Until (MissingCodeSegments = 0 And MissingDataSegments = 0)
+        Loop Until (MissingCodeSegments = 0 And (MissingDataSegments = 0 Or Not GuiCmdData.ConfigurationInfos(0).DeviceDataLoadingFileChecked))
 
         SpecificOperationStateMessage = MessageCenter.GetMessage("IDS_FUP_SEND_MISSING_SEGMENTS_COMPLETED")
     End Sub
@@ -877,7 +878,7 @@ Public Class GuiCmdFirmwareDownloadV2
     ''' <summary>
     ''' Resends only the indices the meter lists as missing. For data, a tail resend from the
     ''' first missing position follows as well. The loop repeats until the meter reports zero
-    ''' missing of both kinds.
+    ''' missing code, and zero missing data when a data file is selected.
     ''' </summary>
     Public Sub ExecuteSendMissingCodeAndDataSegments()
         Do
@@ -893,7 +894,7 @@ Public Class GuiCmdFirmwareDownloadV2
 
             Call ExecuteTotalMissingSegmentsState()
 
-        Loop Until (MissingCodeSegments = 0 And MissingDataSegments = 0)
+        Loop Until (MissingCodeSegments = 0 And (MissingDataSegments = 0 Or Not GuiCmdData.ConfigurationInfos(0).DeviceDataLoadingFileChecked))
 
         SpecificOperationStateMessage = MessageCenter.GetMessage("IDS_FUP_SEND_MISSING_SEGMENTS_COMPLETED")
     End Sub
@@ -1229,8 +1230,9 @@ Public Class GuiCmdFirmwareDownloadV2
             ' throwing. Later steps use that count until ExecuteModelLoading runs again.
             If (GuiCmdData.CodeSegments.Count <> CalculatedTotalNumberOfCodeSegments) Then
 
+                Dim sWrongCodeCountMsg As String = MessageCenter.GetMessage("IDS_FUP_WRONG_NUMBER_OF_SEGMENTS") & " " & GuiCmdData.CodeSegments.Count.ToString() & " " & MessageCenter.GetMessage("IDS_FUP_WRONG_NUMBER_OF_SEGMENTS_INSTEAD") & " " & CalculatedTotalNumberOfCodeSegments.ToString()
                 CalculatedTotalNumberOfCodeSegments = GuiCmdData.CodeSegments.Count
-                Throw New Exception(MessageCenter.GetMessage("IDS_FUP_WRONG_NUMBER_OF_SEGMENTS") & " " & GuiCmdData.CodeSegments.Count.ToString() & " " & MessageCenter.GetMessage("IDS_FUP_WRONG_NUMBER_OF_SEGMENTS_INSTEAD") & " " & CalculatedTotalNumberOfCodeSegments.ToString())
+                Throw New Exception(sWrongCodeCountMsg)
             End If
         End If
 
@@ -1260,8 +1262,10 @@ Public Class GuiCmdFirmwareDownloadV2
                         'both factory and customer data
                         GuiCmdData.DeviceData.LoadDeviceData(GuiCmdData.ConfigurationInfos(0).CustomerDataLoadingFile)
                         GuiCmdData.DeviceData.ConvertDeviceDataToArray(data, DATASEGEMENTSTARTADRESS)
-                        GuiCmdData.DataSegments.ConvertArrayToSegments(data)
                     End If
+                End If
+                If (bLoadCalibrationData) Then
+                    GuiCmdData.DataSegments.ConvertArrayToSegments(data)
                 End If
             ElseIf (bLoadCalibrationData) Then
                 'only factory data loaded
@@ -1272,8 +1276,9 @@ Public Class GuiCmdFirmwareDownloadV2
             ' Checked for every data source, so a segment file with the wrong number of
             ' entries is rejected just like converted addressed data.
             If (Not GuiCmdData.DataSegments.Count = CalculatedTotalNumberOfDataSegments) Then
+                Dim sWrongDataCountMsg As String = MessageCenter.GetMessage("IDS_FUP_WRONG_NUMBER_OF_SEGMENTS") & " " & GuiCmdData.DataSegments.Count.ToString & " " & MessageCenter.GetMessage("IDS_FUP_WRONG_NUMBER_OF_SEGMENTS_INSTEAD") & " " & Me.CalculatedTotalNumberOfDataSegments.ToString()
                 CalculatedTotalNumberOfDataSegments = GuiCmdData.DataSegments.Count
-                Throw New Exception(MessageCenter.GetMessage("IDS_FUP_WRONG_NUMBER_OF_SEGMENTS") & " " & GuiCmdData.DataSegments.Count.ToString & " " & MessageCenter.GetMessage("IDS_FUP_WRONG_NUMBER_OF_SEGMENTS_INSTEAD") & " " & Me.CalculatedTotalNumberOfDataSegments.ToString())
+                Throw New Exception(sWrongDataCountMsg)
             End If
         End If
 
