@@ -201,6 +201,8 @@ Partial Class DeviceDataDataTable
                     arr = line.Split(";"c)
 
                     ' Handle CSV with single value
+                    uidxAddress = 1
+                    uidxValue = 2
                     If arr.GetUpperBound(0) <> 2 Then
                         ' With two fields, the address is field 0 and the value is field 1;
                         ' otherwise fields 1 and 2 are used.
