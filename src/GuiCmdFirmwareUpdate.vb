@@ -1018,8 +1018,8 @@ Public Class GuiCmdFirmwareUpdate
         aValue &= StringNumberConversionUtility.Int2Hex(aDate.Month, 1)
         aValue &= StringNumberConversionUtility.Int2Hex(aDate.Day, 1)
 
-        ' dotw is 1 based in MAP but 0 based in .net
-        aValue &= StringNumberConversionUtility.Int2Hex(CInt(aDate.DayOfWeek), 1)
+        ' dotw is 1 (Monday) to 7 (Sunday) in MAP, but Sunday is 0 in .net
+        aValue &= StringNumberConversionUtility.Int2Hex(If(aDate.DayOfWeek = DayOfWeek.Sunday, 7, CInt(aDate.DayOfWeek)), 1)
 
         Dim anActivationTime As String = Nothing
         ' The time is hour and minute as one byte each, then two zero bytes. For example, 14:30
@@ -1177,7 +1177,7 @@ Public Class GuiCmdFirmwareUpdate
 #Region "PrepareImage"
     Public Overrides Sub FetchExistingImageFiles(ByVal aImageFileName As String)
         'is called after setting the FileVersion, to show search result
-        Dim aDirName As String = IO.Path.GetDirectoryName(aImageFileName)
+        Dim aDirName As String = If(String.IsNullOrEmpty(aImageFileName), String.Empty, IO.Path.GetDirectoryName(aImageFileName))
 
         ' An empty name or a missing directory falls back to the versioned user documents folder.
         If String.IsNullOrEmpty(aImageFileName) OrElse Not IO.Directory.Exists(aDirName) Then
