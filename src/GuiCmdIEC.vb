@@ -436,6 +436,17 @@ Public MustInherit Class GuiCmdIECWpfValueCollectionBaseClass
                 UpdateCommandOutput()
             End If
         End If
+
+        ' Without KeepDialog the host form and the command window of this run are not used
+        ' again.
+        If Not KeepDialog AndAlso m_WpfHostDlg IsNot Nothing Then
+            m_WpfHostDlg.Dispose()
+            m_WpfHostDlg = Nothing
+        End If
+        If Not KeepDialog AndAlso m_CmdWindow IsNot Nothing Then
+            m_CmdWindow.Close()
+            m_CmdWindow = Nothing
+        End If
     End Sub
 
     Protected Overrides Function InitDialog() As Boolean
@@ -606,8 +617,8 @@ Public MustInherit Class GuiCmdIECWpfValueCollectionBaseClass
         If Not values Is Nothing Then
 
             For Each aName As String In values.Keys
-                ' Dictionary.Add throws if the key is already in m_KeyValueCollection.
-                m_KeyValueCollection.Add(aName, values(aName))
+                ' An existing key in m_KeyValueCollection is overwritten.
+                m_KeyValueCollection(aName) = values(aName)
             Next
 
         End If

@@ -112,6 +112,9 @@ Namespace NORLANIA.dMAP.Client.WPF
       End Get
     End Property
 
+    Public Sub Close()
+    End Sub
+
     ''' <summary>
     ''' Measures the window: a set size, kept within its minimum and maximum; no size gives the
     ''' minimum.
