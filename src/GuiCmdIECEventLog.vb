@@ -164,8 +164,8 @@ Public Class GuiCmdIECEventLog
                     If endPos < 0 Then
                         oErrorCodes.Add(ParseData(dataPart, 0), Nothing, Nothing, Nothing)
                     Else
-                        oErrorCodes.Add(ParseData(dataPart.Substring(startPos, endPos), 0), Nothing, Nothing, Nothing)
-                        dataPart = dataPart.Remove(startPos, endPos)
+                        oErrorCodes.Add(ParseData(dataPart.Substring(startPos, endPos - startPos), 0), Nothing, Nothing, Nothing)
+                        dataPart = dataPart.Remove(startPos, endPos - startPos)
                     End If
 
                     startPos = dataPart.IndexOf("P.98")
