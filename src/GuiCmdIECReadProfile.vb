@@ -142,6 +142,13 @@ Public Class GuiCmdIECReadProfile
                 If xNavigator.Name = "MaskDlmsId" Then
                     DeviceInfos = New NORLANIA.MAP.Common.DeviceInformation(xNavigator.Value, DeviceInfos.ModelId, DeviceInfos.Firmware, DeviceInfos.ConfigId, DeviceInfos.SoftwareConfigId, DeviceInfos.TransmittingContacts)
                 ElseIf xNavigator.Name = "MyValue" Then
+                    Lines = New Collection
+                    xDataSet = New DataSet("Header")
+                    xData = New DataSet("Data")
+                    xDataSet.Tables.Add("t")
+                    xTable = xDataSet.Tables(0)
+                    xData.Tables.Add("t")
+                    xHeaderTable = xData.Tables(0)
                     aResult = xNavigator.Value
                     ' CR and LF are removed so that blocks are split only on the "P.01"
                     ' marker.
@@ -161,8 +168,8 @@ Public Class GuiCmdIECReadProfile
                             ' The last block takes the rest of the string.
                             Lines.Add(ParseData(aResult, 0))
                         Else
-                            Lines.Add(ParseData(aResult.Substring(bufferIndex, indexLast), 0))
-                            aResult = aResult.Remove(bufferIndex, indexLast)
+                            Lines.Add(ParseData(aResult.Substring(bufferIndex, indexLast - bufferIndex), 0))
+                            aResult = aResult.Remove(bufferIndex, indexLast - bufferIndex)
                         End If
                         bufferIndex = aResult.IndexOf("P.01")
                     Loop
