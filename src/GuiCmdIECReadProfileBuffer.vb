@@ -133,7 +133,7 @@ Public Class GuiCmdIECReadProfileBuffer
                         ' The text after the first "(", with the closing characters trimmed,
                         ' is the profile body. If there is no "(", the whole string is used.
                         ' For example "P.01()" leaves nothing and logs IDS_NoData.
-                        If String.IsNullOrEmpty(profileStr.Substring(profileStr.IndexOf("("c) + 1).TrimEnd(vbNewLine).TrimEnd(")")) Then
+                        If String.IsNullOrEmpty(profileStr.Substring(profileStr.IndexOf("("c) + 1).TrimEnd(vbNewLine.ToCharArray()).TrimEnd(")"c)) Then
                             'reading => empty profile
                             Me.CommandMessage += vbTab & vbNewLine & MessageCenter.GetMessage("IDS_NoData")
                         End If
