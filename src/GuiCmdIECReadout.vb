@@ -128,8 +128,9 @@ Public Class GuiCmdIECReadout
                     NewChild = frmChild
                     xHeaderTable.TableName = "t"
                     frmChild.DataGrid1.DataSource = xData.Tables(0)
+                    If xTableStyle.DataGrid IsNot Nothing Then xTableStyle.DataGrid.TableStyles.Remove(xTableStyle)
                     frmChild.DataGrid1.TableStyles.Add(xTableStyle)
-                    xDataSet.Tables.Add(xHeaderTable)
+                    If xHeaderTable.DataSet Is Nothing Then xDataSet.Tables.Add(xHeaderTable)
                     frmChild.DataGrid1.m_HeaderDataSet = xDataSet
                     frmChild.DataGrid1.AutoFitColumns(30, 400)
                 End If
