@@ -54,6 +54,9 @@ Public Class GuiCmdImageTransferBulkPicassoV1
         ' those read in the constructor.
         m_CommandParameters = GetParameters(CmdHeader.Parameters)
         Dim configFeature As NORLANIA.E.Client.WPF.IConfigurationPicassoFeature = GetDeviceConfiguration()
+        If configFeature Is Nothing Then
+            Return False
+        End If
 
         Feature = New NORLANIA.dMAP110.WPF.ImageTransferBulkPicassoFeatureV1(aFeatureTitle, _
                                                                     WpfDeviceInformation, _
