@@ -225,7 +225,7 @@ Public Class GuiCmdImageTransferPicasso
         ' to the "*.img" pattern in the versioned user documents folder.
         If String.IsNullOrEmpty(lFilePath) OrElse ("*.img" = lFilePath) OrElse Not Directory.Exists(lDirectoryOnly) Then
             lInitialFile = Path.Combine(AppDataPath.VersionedUserDocuments, "*.img")
-        ElseIf File.Exists(lFilePath) OrElse Directory.Exists(lDirectoryOnly) Then
+        ElseIf File.Exists(lFilePath) Then
             lInitialFile = lFilePath
         Else
             lInitialFile = Path.Combine(lDirectoryOnly, "*.img")
