@@ -17,7 +17,7 @@ Public Class GuiCmdLoadControlCmdV2
     Public Sub New(ByRef aMainFrame As dMAP110, ByVal aCommandName As String, ByVal aCommandType As CommandTypes)
         MyBase.New(aMainFrame, aCommandName, aCommandType)
         ' Add throws if the header parameters already contain "CommandType". InitFeature
-        ' reassigns m_CommandParameters from the header without adding it.
+        ' reassigns m_CommandParameters from the header and adds it again.
         m_CommandParameters = GetParameters(CmdHeader.Parameters)
         m_CommandParameters.Add("CommandType", aCommandType.ToString())
         m_CommandType = aCommandType
@@ -27,6 +27,7 @@ Public Class GuiCmdLoadControlCmdV2
 
     Protected Overrides Function InitFeature(ByVal AFeatureTitle As String) As Boolean
         m_CommandParameters = GetParameters(CmdHeader.Parameters)
+        m_CommandParameters.Add("CommandType", m_CommandType.ToString())
         Me.Feature = New NORLANIA.dMAP110.WPF.LoadControlCmdFeature(AFeatureTitle, Me.WpfDeviceInformation, Me.MAP110Client, GetModelReferences(CmdHeader.ModelMapping), m_CommandParameters)
         Return True
     End Function
