@@ -68,7 +68,7 @@ ByVal aCommandType As GuiCmdBase.CommandTypes)
     MyBase.New(aMainFrame, aCommandName, aCommandType)
     Me.m_CommandParameters = Me.GetParameters(Me.CmdHeader.Parameters)
     ' Adds the command type to the parameters read from the command header. InitFeature
-    ' reassigns m_CommandParameters from the header again.
+    ' reassigns m_CommandParameters from the header again and adds the command type.
     Me.m_CommandParameters.Add("CommandType", aCommandType.ToString)
     Me.m_CommandType = aCommandType
     MyBase.ThrowGUIException = False
@@ -77,6 +77,7 @@ End Sub
 
 Protected Overrides Function InitFeature(ByVal AFeatureTitle As String) As Boolean
     Me.m_CommandParameters = Me.GetParameters(Me.CmdHeader.Parameters)
+    Me.m_CommandParameters.Add("CommandType", Me.m_CommandType.ToString)
 
     Dim lModelVersion As Integer = 1
     Dim lModelNumber As Integer = 1
@@ -209,7 +210,7 @@ Protected Overrides ReadOnly Property CommandLogText() As String
             End If
         Else
 
-            lBuilder.Append(lFeature.CommandLogText)
+            lBuilder.Append(lOutputText)
         End If
 
         Return lBuilder.ToString
