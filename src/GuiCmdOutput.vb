@@ -48,7 +48,7 @@ Public Class GuiCmdOutput
     End If
 
     Me.Feature = mFeature
-    Return True
+    Return Not IsNothing(mFeature)
   End Function
 
   Protected Overrides Sub InitFeatureDialog()
