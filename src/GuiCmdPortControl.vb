@@ -47,9 +47,9 @@ Public Class GuiCmdPortControl
             ' post-processing.
             featureControl.Visibility = DeviceDocTreeDataSet.VisibilityStates.Visible
         End If
-        ' May be Nothing when no feature matched; True is returned regardless.
+        ' Nothing when no feature matched; False is then returned.
         Feature = featureControl
-        Return True
+        Return Not IsNothing(featureControl)
     End Function
 
     ''' <summary>
