@@ -463,11 +463,11 @@ Public Class GuiCmdPrepareMeterWPF : Inherits GuiCmdWpfFeatureDialogBaseClass
       Case Parameters.SetClock
         result = LookupParameterGroupResult("TIME_DATE")
       Case Parameters.ResetAllRegisters
-        result = LookupParameterGroupResult("TIME_DATE")
+        result = String.Empty
       Case Parameters.ResetAllEventLogs
-        result = LookupParameterGroupResult("TIME_DATE")
+        result = String.Empty
       Case Parameters.ResetAllProfiles
-        result = LookupParameterGroupResult("TIME_DATE")
+        result = String.Empty
       Case Parameters.ResetComplete
         result = LookupParameterGroupResult("RESET_COMPLETE")
       Case Parameters.ResetEnergyTotalRegisters
