@@ -72,6 +72,7 @@ Public Class GuiCmdReadProfile
         If "" <> CommandErrorMessage Then
             CommandMessage = CommandAndTreeTextManager.GetCommandText _
             (CommandName, CommandTypes.ReadCmd, dMAP110CommandAndTreeTextManager.TextTypes.ERROR_TEXT)
+            m_frmActiveChild.Dispose()
             Exit Sub
         End If
 
@@ -100,6 +101,7 @@ Public Class GuiCmdReadProfile
         Else
             ' Cancel closes the session left open by the first step.
             CloseSession()
+            m_frmActiveChild.Dispose()
         End If
 
     End Sub
@@ -127,6 +129,7 @@ Public Class GuiCmdReadProfile
             NewChild = m_frmActiveChild
         Else
             sRange &= vbCrLf & MessageCenter.GetMessage("IDS_NoData")
+            m_frmActiveChild.Dispose()
         End If
 
         CommandMessage &= vbTab & sRange
