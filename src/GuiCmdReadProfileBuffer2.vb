@@ -376,7 +376,6 @@ Public Class GuiCmdReadProfileBuffer2
           ' The converter must be in the header before InitializeModelObjectMappings can resolve
           ' the buffer reference.
           If (Me.MAP110Client.BlCommandManager.LoadConverterToCmdHeader(Me.CmdHeader, Me.DeviceInfos, False)) Then
-            Dim WPFContainer As New WPFHost(False)
 
             Me.CmdHeader.InitializeModelObjectMappings(Me.CmdData)
 
@@ -447,6 +446,7 @@ Public Class GuiCmdReadProfileBuffer2
                 Throw New MAPException("IDS_NoDevice", MAPException.ExceptionInfoTypes.IsReadStateMsg)
               End If
 
+              Dim WPFContainer As New WPFHost(False)
               If (Me.m_DeviceInfo.IsE355Family(Me.m_DeviceInfo.ModelId, 1, 1)) Then
                 WPFContainer.WPFElementHost.Child = CType(Me.Feature, E355ProfileBufferFeature).BufferView
               Else
