@@ -252,6 +252,7 @@ Public Class GuiCmdReadProfileBufferE355
         ' The parameter dictionary is reassigned from the current header parameters just
         ' before the feature is built.
         m_CommandParameters = Me.GetParameters(Me.CmdHeader.Parameters)
+        m_CommandParameters("CommandType") = CommandType.ToString
 
         Feature = New E355ProfileBufferFeature(aFeatureTitle,
                                                 WpfDeviceInformation,
