@@ -71,8 +71,8 @@ Public Class GuiCmdReadSimple
 
                     ' the value %MyValue has to be replaced in the gui layer because in the bl layer there is no formatting applied
                     Try
-                        ' Built from BlValues; myValues is used only by the fallback below.
-                        CommandMessage = CommandAndTreeTextManager.GetCommandText(CommandName, CommandType, dMAP110CommandAndTreeTextManager.TextTypes.OUTPUT_TEXT, BlValues)
+                        ' Built from myValues, which holds any canonical address.
+                        CommandMessage = CommandAndTreeTextManager.GetCommandText(CommandName, CommandType, dMAP110CommandAndTreeTextManager.TextTypes.OUTPUT_TEXT, myValues)
                     Catch ex As Exception
                         CommandMessage = CommandAndTreeTextManager.GetCommandText(CommandName, CommandType, dMAP110CommandAndTreeTextManager.TextTypes.OUTPUT_TEXT)
                         ' the value %MyValue has to be replaced in the gui layer because in the bl layer there is no formatting applied
