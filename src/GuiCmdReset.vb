@@ -64,6 +64,7 @@ Public Class GuiCmdReset
             End If
             Return True
         Catch ex As System.Exception
+            Tracer.Trace("SetDlgData: " & ex.ToString(), TracingDataSet.VerboseLevels.Verbose)
         End Try
         Return False
     End Function
@@ -99,6 +100,7 @@ Public Class GuiCmdReset
             End If
 
         Catch ex As System.Exception
+            Tracer.Trace("GetDlgData: " & ex.ToString(), TracingDataSet.VerboseLevels.Verbose)
         End Try
         Return False
     End Function
