@@ -24,8 +24,14 @@ Public Class GuiCmdSCSLoadSensing
 
 #Region " Overrides GuiCmdWpfFeatureDialogBase "
 
+  ' InitFeatureBase hands these to the feature, with the command type InitFeature adds.
+  Protected Overrides Function GetCommandParameters() As Dictionary(Of String, String)
+    Return Me.m_CommandParameters
+  End Function
+
   Protected Overrides Function InitFeature(ByVal AFeatureTitle As String) As Boolean
     Me.m_CommandParameters = Me.GetParameters(Me.CmdHeader.Parameters)
+    Me.m_CommandParameters.Add("CommandType", Me.CommandType.ToString())
     Dim newFeature As DeviceDocFeature = InitFeatureBase(AFeatureTitle, GetType(LoadSensingFeature).Name)
     ' A read command keeps the feature hidden.
     If Not IsNothing(newFeature) AndAlso (GuiCmdBase.CommandTypes.ReadCmd = Me.CommandType) Then
