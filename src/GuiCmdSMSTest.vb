@@ -229,7 +229,8 @@ Public Class GuiCmdSMSTest
         Me.GUItoBL(Me.XmlBlCommand, "replace me with the current GUI command name")
         Dim smsControlValues As NameValueCollection = Util.CastCollection(Me.BlValues)
         Dim SmsControl As String = smsControlValues.Item("SmsControl")
-        If Not String.IsNullOrEmpty(SmsControl) AndAlso IsNumeric(SmsControl) Then
+        Dim hexValue As UInteger
+        If Not String.IsNullOrEmpty(SmsControl) AndAlso (IsNumeric(SmsControl) OrElse UInteger.TryParse(SmsControl, System.Globalization.NumberStyles.HexNumber, Nothing, hexValue)) Then
             ' SmsControl is parsed as hex and bit 0 is the enable flag: "3" is active, "2" is
             ' not.
             Dim Active As Boolean = Convert.ToInt32(NORLANIA.MAP.Common.StringNumberConversionUtility.Hex2UInt(SmsControl)) And &H1
