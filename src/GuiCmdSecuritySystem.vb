@@ -105,14 +105,13 @@ Public Class GuiCmdSecuritySystem
                                 ' with three children fills columns 2 to 4.
                                 gipXLS.ActiveWorksheetCell(_Row, _Col) = XItems.Current.Name
                                 _Col += 1
-                                If XItems.Current.HasChildren Then
-                                    XItems.Current.MoveToFirstChild()
-                                End If
-                                gipXLS.ActiveWorksheetCell(_Row, _Col) = XItems.Current.Value
+                                Dim oItem As System.Xml.XPath.XPathNavigator = XItems.Current.Clone()
+                                Dim bHasChildren As Boolean = oItem.MoveToFirstChild()
+                                gipXLS.ActiveWorksheetCell(_Row, _Col) = oItem.Value
                                 _Col += 1
 
-                                While XItems.Current.MoveToNext()
-                                    gipXLS.ActiveWorksheetCell(_Row, _Col) = XItems.Current.Value
+                                While bHasChildren AndAlso oItem.MoveToNext()
+                                    gipXLS.ActiveWorksheetCell(_Row, _Col) = oItem.Value
                                     _Col += 1
                                 End While
                                 progress.Increment(1, $"Table item {_Row}")
