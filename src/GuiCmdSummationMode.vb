@@ -63,7 +63,8 @@ Public Class GuiCmdSummationMode
   End Enum
   Public ReadOnly Property IsCommandWrite As Boolean
     Get
-      If CInt(GetFunctionMapValue(Me.WpfDeviceInformation.ConfigurationString)) = HardwareFunctionID.FunctionIdValue Then
+      Dim _FunctionValue As Integer
+      If Integer.TryParse(GetFunctionMapValue(Me.WpfDeviceInformation.ConfigurationString), _FunctionValue) AndAlso _FunctionValue = HardwareFunctionID.FunctionIdValue Then
         Return True
       Else
         Return False
