@@ -39,7 +39,7 @@ Public Class GuiCmdSummationRegister
       newFeature.Visibility = DeviceDocTreeDataSet.VisibilityStates.Invisible
     End If
     Feature = newFeature
-    Return True
+    Return newFeature IsNot Nothing
   End Function
 
   ''' <summary>
@@ -106,6 +106,7 @@ Public Class GuiCmdSummationRegister
   ''' or a repeated id ends parsing, and the entries added before it stay.
   ''' </summary>
   Private Sub SetHardwareConfigurationId(ByVal aConfigId As String)
+    Me.m_HardwareConfiguration.Clear()
     If aConfigId IsNot Nothing Then
       Dim FunctionId As Integer = -1
       Dim HardwareConfigId As Integer = 0
@@ -135,7 +136,7 @@ Public Class GuiCmdSummationRegister
     If (aFunctionalConfig IsNot Nothing) Then
       FunctionFields = aFunctionalConfig.ChildFields
     End If
-    For indexFct As Integer = 0 To Linq.Enumerable.Count(Of FieldsRowReference)(FunctionFields) - 1
+    For indexFct As Integer = 0 To Linq.Enumerable.Count(Of FieldsRowReference)(If(FunctionFields, New FieldsRowReference() {})) - 1
       Dim ElementFields() As FieldsRowReference = FunctionFields(indexFct).ChildFields
       If 2 = Linq.Enumerable.Count(Of FieldsRowReference)(ElementFields) Then
         Dim FctId As Integer = CInt(ElementFields(0).FieldValue) 'Function Id
