@@ -201,13 +201,13 @@ Public Class GuiCmdTariffTable
             m_Dlg.SetDlgData()
         Catch ex As Exception
             Tracer.Trace("ERROR: SetDlgData:  " & ex.ToString)
+            Return False
         Finally
             ' The converters are disposed in every case. By then the dates have been copied into
             ' DateTime fields.
             DisposeCosemDateTimeConverter()
         End Try
-        ' Errors are only traced. The method returns True in every case, even when the dialog was
-        ' only partly filled.
+        ' Errors are traced and return False, so True means the dialog was filled completely.
         Return True
     End Function
 
@@ -268,9 +268,9 @@ Public Class GuiCmdTariffTable
                         m_CosemFutureActivationDateConverter.SetTimeSubfieldLongValue(m_FutureActivationTime, False)
                     ElseIf logicalID.StartsWith("CurrentStandingCharge") Then
                         ' Inverse of the read scaling: 1.5 is stored as 1500.
-                        m.ChildFields(0).FieldValue = (CurrentStandingCharge * 1000.0).ToString()
+                        m.ChildFields(0).FieldValue = CLng(CurrentStandingCharge * 1000.0).ToString(CultureInfo.InvariantCulture)
                     ElseIf logicalID.StartsWith("FutureStandingCharge") Then
-                        m.ChildFields(0).FieldValue = (FutureStandingCharge * 1000.0).ToString()
+                        m.ChildFields(0).FieldValue = CLng(FutureStandingCharge * 1000.0).ToString(CultureInfo.InvariantCulture)
                     ElseIf logicalID.StartsWith("BlockPeriodStartDate") Then
                         m_CosemBlockPeriodStartDateConverter.SetDateSubfieldShortValue(m_BlockPeriodStartDate, True)
                     ElseIf logicalID.StartsWith("BlockPeriodDuration") Then
@@ -498,8 +498,9 @@ Public Class GuiCmdTariffTable
         End If
 
 
-        ' Columns are added without checking for existing ones, so each binding source can be
-        ' filled only once. A second fill of the same table throws DuplicateNameException.
+        ' Columns and rows from any earlier fill are cleared first, so the table can be filled
+        ' again on a later run.
+        myTable.Reset()
         myTable.Columns.Add(ID_COLUMN, GetType(UInt32))
 
         For i As Integer = 1 To numOfColumns
@@ -542,7 +543,8 @@ Public Class GuiCmdTariffTable
         End If
 
 
-        ' Same rule as the price table: one fill per binding source.
+        ' Same rule as the price table: earlier columns and rows are cleared before each fill.
+        myTable.Reset()
         myTable.Columns.Add(ID_COLUMN, GetType(UInt32))
 
         For i As Integer = 1 To numOfColumns
