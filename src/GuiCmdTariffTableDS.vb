@@ -614,7 +614,7 @@ Public Class GuiCmdTariffTableDS
             checkReader.DtdProcessing = DtdProcessing.Prohibit
             Dim document As New XmlDocument
             document.Load(checkReader)
-            If Not document.OuterXml.StartsWith("<CmdTariffTableDataSet") Then
+            If Not document.DocumentElement.OuterXml.StartsWith("<CmdTariffTableDataSet") Then
                 Throw New NotSupportedException(String.Format(My.Resources.IDS_TARIFF_XML_ISNOT_TARIFF, fileName))
             End If
         End Using
