@@ -156,9 +156,10 @@ Public Class GuiCmdTestOutputLED
             m_Dlg.SetDlgData()
 
         Catch ex As Exception
-            ' Failures are only traced. True is still returned, and the dialog shows whatever
-            ' the properties held before the failing step.
+            ' Failures are traced and False is returned, so the dialog is not shown with
+            ' values that were not loaded.
             Tracer.Trace("ERROR: SetDlgData:  " & ex.ToString)
+            Return False
         End Try
 
         Return True
