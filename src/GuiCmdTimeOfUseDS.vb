@@ -38,6 +38,7 @@ Public Class GuiCmdTimeOfUseDS
 
             Case Else
                 Me.CommandMessage = "There is no implementation for the command " & Me.CommandName & " of type " & Me.CommandType.ToString & "!"
+                aTouForm.Dispose()
                 Return
         End Select
 
@@ -116,5 +117,6 @@ Public Class GuiCmdTimeOfUseDS
                     End Using
             End Select
         End If
+        aTouForm.Dispose()
     End Sub
 End Class
