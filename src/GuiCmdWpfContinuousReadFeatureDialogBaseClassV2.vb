@@ -224,7 +224,9 @@ Public MustInherit Class GuiCmdWpfContinuousReadFeatureDialogBaseClassV2
         ' window.
         WinHelper.Owner = MAP110Client.Handle
 
+        m_LocalConnectionWatcher = CType(MAP110Client.Session(), NORLANIA.MAP.Client.GUILayer.Windows.dMAPClientSession).LocalConnectionWatcher
         Dim DlgResult As Boolean? = m_ContinuousReadFeatureDialog.ShowDialog
+        m_LocalConnectionWatcher = Nothing
 
         If DlgResult = True Then
 
@@ -275,7 +277,9 @@ Public MustInherit Class GuiCmdWpfContinuousReadFeatureDialogBaseClassV2
         Dim WinHelper As New System.Windows.Interop.WindowInteropHelper(CType(m_ContinuousReadFeatureDialog, System.Windows.Window))
         WinHelper.Owner = MAP110Client.Handle
 
+        m_LocalConnectionWatcher = CType(MAP110Client.Session(), NORLANIA.MAP.Client.GUILayer.Windows.dMAPClientSession).LocalConnectionWatcher
         Dim DlgResult As Boolean = ShowDialog()
+        m_LocalConnectionWatcher = Nothing
         If DlgResult Then
 
             Me.HasGuiLayerError = False
