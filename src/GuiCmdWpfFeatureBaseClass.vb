@@ -92,7 +92,7 @@ Partial Public MustInherit Class GuiCmdWpfFeatureBaseClass
 
             Catch ex As Exception
                 Trace.WriteLine(String.Format("Error on initiating Feature:  {0}  ({1})", mType.ToString, DeviceInfos.ModelId))
-                Trace.WriteLine("ExceptionInfo: " & ex.Message)
+                Trace.WriteLine("ExceptionInfo: " & ex.ToString)
             End Try
 
         End If
