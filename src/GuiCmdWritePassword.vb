@@ -109,6 +109,7 @@ Public Class GuiCmdWritePassword
             ' ends in False.
             Return Not IsNothing(m_PasswordDlgViewModel)
         Catch ex As Exception
+            Trace.WriteLine("GuiCmdWritePassword.SetDlgData: " & ex.Message)
             Return False
         End Try
 
@@ -173,9 +174,13 @@ Public Class GuiCmdWritePassword
 
         msCmdValues = Util.CastCollection(BlValues)
 
-        ' If this fails, no dialog appears and the command ends with the output text set and
-        ' no error flag.
+        ' If this fails, no dialog appears and the command ends with the error text and the
+        ' error flag set.
         lContinue = SetDlgData(Nothing, msCmdValues)
+        If Not lContinue Then
+            CommandMessage = CommandAndTreeTextManager.GetCommandText(CommandName, MyBase.CommandType, dMAP110CommandAndTreeTextManager.TextTypes.ERROR_TEXT)
+            HasGuiLayerError = True
+        End If
 
         If lContinue Then
             ' Makes the main window the owner, so the password dialog stays in front of it.
