@@ -219,6 +219,7 @@ Public Class GuiCmdWriteSimple
         ' below throws on a repeated name.
         m_TextBoxMaxLength.Clear()
         m_TextBoxMinLength.Clear()
+        m_ErrorProviders.Clear()
 
         Try
             KeyValues = CommandManager.GetDialogInfo(CommandName)
@@ -681,9 +682,9 @@ Public Class GuiCmdWriteSimple
                             oCheck.TabIndex = ix
                             Try
                                 oCheck.Name = values.GetKey(ix - 1)
-                                ' This is a plain substring search in the saved space-separated
-                                ' list, so a name contained in a longer saved name also matches.
-                                If sControlNamesList.IndexOf(oCheck.Name) > -1 Then
+                                ' This searches the saved space-separated list for the whole
+                                ' name, bounded by spaces on both sides.
+                                If (" " & sControlNamesList).IndexOf(" " & oCheck.Name & " ") > -1 Then
                                     oCheck.Checked = True
                                 End If
                             Catch ex As Exception
@@ -730,7 +731,7 @@ Public Class GuiCmdWriteSimple
                 Try
                     err = DirectCast(m_ErrorProviders(txt.Name), ErrorProvider)
                     If 0 < txt.TextLength AndAlso _
-                    (Not ExtString.Validate(General.Common.CharValidationTypes.HexCharacters, txt.Text, New Char() {m_SpaceReplacement(0)}, ExtString.CharacterCasing.Normal, False)) Then
+                    (Not ExtString.Validate(General.Common.CharValidationTypes.HexCharacters, txt.Text, If(String.IsNullOrEmpty(m_SpaceReplacement), Nothing, New Char() {m_SpaceReplacement(0)}), ExtString.CharacterCasing.Normal, False)) Then
                         If String.IsNullOrEmpty(err.GetError(txt)) Then
                             err.SetError(txt, My.Resources.IDS_WRITE_SIMPLE_ERROR_TEXT_VALIDATION)
                             Me.ValidateErrorProviders()
@@ -810,6 +811,8 @@ Public Class GuiCmdWriteSimple
                     ruleChecker = New RuleChecker(-1)
                 Else
                     'check for custom text box lengths
+                    iMinChars = -1
+                    iMaxChars = -1
                     If m_TextBoxMaxLength.ContainsKey(txtBox.Name) Then
                         iMaxChars = m_TextBoxMaxLength(txtBox.Name)
                     End If
