@@ -96,7 +96,7 @@ Public Class IecProfileBufferModel
   Private Const LOAD_PROFILE_COMMAND_CODE As String = "P.01"
   Private Const LOAD_PROFILE_ATTRIBUTE_INDEX As Integer = 18
   Private Const EVENT_LOG_COMMAND_CODE As String = "P.98"
-  Private Const EVENT_LOG_ATTRIBUTE_INDEX As Integer = 18
+  Private Const EVENT_LOG_ATTRIBUTE_INDEX As Integer = 2
   Private Const COLUMN_CAPTURE_PERIOD As Integer = 2
   Private Const COLUMN_NUMBER_REGISTERS As Integer = 3
   Private Const MINIMUM_HEADER_ITEMS As Integer = 4
@@ -614,7 +614,7 @@ Public Class IecProfileBufferModel
 #Region "Methods: [Private]Helpers"
 
   ''' <summary>
-  ''' Both known codes map to 18; any other code gives 0.
+  ''' The load profile code maps to 18, the event log code to 2; any other code gives 0.
   ''' </summary>
   Private Function GetAttributeIndex(ByVal aCommandCode As String) As Integer
     Select Case aCommandCode
