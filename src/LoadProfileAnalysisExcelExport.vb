@@ -83,7 +83,7 @@ Public Class LoadProfileAnalysisExcelExport
                                 ' written. Column 3 goes to sheet column 2, column 4 to column
                                 ' 3, and so on, which lines the values up with the headers
                                 ' above.
-                                For j As Integer = 1 To System.Math.Min(LoadProfileModel.GridData.Items.Columns.Count - 1, maxColumn)
+                                For j As Integer = 1 To System.Math.Min(LoadProfileModel.GridData.Items.Columns.Count - 1, maxColumn + metaInfoOffset)
                                     profileBuffer(i, j - 1) = LoadProfileModel.GridData.Items.Rows(i).Item(j)
                                     'write cell by cell because DataTab doesn't provide access on columns by name and column access by index could change 
                                     If Not 2 = j Then
