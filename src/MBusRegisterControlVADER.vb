@@ -123,7 +123,10 @@ Public Class MBusRegisterControlVADER
     ''' </summary>
     Private Function GetasHEXInfoString(ByVal aString As String) As String
         If Not String.IsNullOrEmpty(aString) AndAlso IsNumeric(aString) Then
-            Return String.Concat("0x", StringNumberConversionUtility.Int2Hex(CInt(aString), 1))
+            Try
+                Return String.Concat("0x", StringNumberConversionUtility.Int2Hex(CInt(aString), 1))
+            Catch ex As OverflowException
+            End Try
         End If
         Return "0x"
     End Function
