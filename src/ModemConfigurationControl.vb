@@ -234,7 +234,7 @@ Public Class ModemConfigurationControl
             timeWin.WindowType = TimeWindowControl.WindowTypes.ModemTimeWindow
             m_MyDynTabPage.Text = My.Resources.CUStringResource.TimeWindow
             timeWin.HasEnbleDisableCheckBox = False
-            m_MyDynTabPage.Init(Me.m_MyDynTabPage.TabIndex + 1, Me.m_ComSettingsType)
+            m_MyDynTabPage.Init(Me.grpCommSettings.Parent.TabIndex + 1, Me.m_ComSettingsType)
             ' DirectCast throws if m_Dlg is not a dlgCommUnitSettings.
             Dim dlg = DirectCast(Me.m_Dlg, dlgCommUnitSettings)
             dlg.tabCUSettings.Controls.Add(Me.m_MyDynTabPage)
