@@ -67,9 +67,9 @@ Public Class MultiTimeWindowControl
 
         Dim Months As New Collection
         ' These keys are written as the first hex byte of the monthly recurrence.
-        Months.Add(254, My.Resources.IDS_FIRST)
-        Months.Add(251, My.Resources.IDS_LAST)
-        Months.Add(1, My.Resources.IDS_2ND_LAST)
+        Months.Add(New KeyValueItem("254", My.Resources.IDS_FIRST), Key:=Nothing)
+        Months.Add(New KeyValueItem("251", My.Resources.IDS_LAST), Key:=Nothing)
+        Months.Add(New KeyValueItem("1", My.Resources.IDS_2ND_LAST), Key:=Nothing)
         For lIndex = 2 To 28
             KeyValueItem = New KeyValueItem(CStr(lIndex), CStr(lIndex))
 
