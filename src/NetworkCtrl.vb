@@ -520,7 +520,7 @@ Public Class NetworkCtrl
             End If
 
             ires = CInt(m_SecCurrentRes.Substring(0, 1))
-            m_SecCurrentDispScaler = m_SecCurrentDispScaler - ires
+            m_SecCurrentScaler = m_SecCurrentDispScaler - ires
         End If
     End Sub
 
@@ -566,7 +566,7 @@ Public Class NetworkCtrl
         ' those used when the values were read.
         values.Item("ActivePowerThreshold") = Math.Round(m_ActivePowerThreshold * 10 ^ ires / 10 ^ m_PowerDispScaler, 0).ToString()
         values.Item("ActivePowerClearThreshold") = Math.Round(m_ActivePowerClearThreshold * 10 ^ ires / 10 ^ m_PowerDispScaler, 0).ToString()
-        values.Item("RectivePowerThreshold") = Math.Round(m_ReactivePowerThreshold * 10 ^ ires / 10 ^ m_PowerDispScaler, 0).ToString()
+        values.Item("ReactivePowerThreshold") = Math.Round(m_ReactivePowerThreshold * 10 ^ ires / 10 ^ m_PowerDispScaler, 0).ToString()
         values.Item("ReactivePowerClearThreshold") = Math.Round(m_ReactivePowerClearThreshold * 10 ^ ires / 10 ^ m_PowerDispScaler, 0).ToString()
 
     End Sub
@@ -683,7 +683,10 @@ Public Class NetworkCtrl
             If ((myInt <> m_I2) And myInt < cMinCurrent Or myInt > cMaxCurrent) Then
                 Me.IsValid = False
             Else
-                Me.IsValid = True
+                ' The panel stays invalid while the voltage field still shows an error.
+                Me.IsValid = (ErrorProviderNetwork.GetError(TextBoxVoltage) = String.Empty)
+                ErrorProviderNetwork.SetError(TextBoxCurrent, String.Empty)
+                Return True
             End If
         End If
         If Me.IsValid Then
