@@ -74,12 +74,12 @@ Public Class PINHandlerControl
             tboAnswerNotProtectedPIN.Text = aValues.GetValue("PIN_NotProtectedAnswer")
         End If
 
-        If (aValues.Contains("PINonSIM")) Then
+        If (aValues.Contains("TimeWindowSetting1")) Then
             ' Quick fix Normaly PIN on SIM order is first donc check on which device file is inited
             cboPINonSIM.SelectedValue = "1" 'firstvalue
             ' The dataset holds the inverse of what the combo shows, so a stored "0" selects "1".
             ' Values other than "0" and "1" pass through Invert unchanged.
-            cboPINonSIM.SelectedValue = Invert(aValues.GetValue("PINonSIM"))
+            cboPINonSIM.SelectedValue = Invert(aValues.GetValue("TimeWindowSetting1"))
         End If
 
     End Sub
