@@ -224,7 +224,7 @@ Public Class ProfileBufferFeature
   Public ReadOnly Property CompactReadDataRecoveryEnabled As Boolean _
                                                    Implements NORLANIA.dMAP110.WPF.IProfileBufferFeature.CompactReadDataRecoveryEnabled
     Get
-      Return m_ProfileBufferModel.IsNullDataPresent
+      Return m_ProfileBufferModel.CompactReadDataRecoveryEnabled
     End Get
   End Property
 #End Region
