@@ -23,6 +23,12 @@ Public Class RangePickerHandler
         Dim DefaultOption As String = m_GuiCmd.CommandManager.GetElementString(m_GuiCmd.CommandName, "DefaultOption", "1")
         Dim HasBlockSize As String = m_GuiCmd.CommandManager.GetElementString(m_GuiCmd.CommandName, "HasBlockSize", "")
 
+        Dim OldDlg As IDisposable = TryCast(m_Dlg, IDisposable)
+        If Not OldDlg Is Nothing Then
+            OldDlg.Dispose()
+        End If
+        m_Dlg = Nothing
+
         If RangePicker = "1" Then
             If HasBlockSize = "1" Then
                 m_Dlg = New dlgRangePicker1(Me.m_GuiCmd.MAP110Client, True)
