@@ -212,7 +212,7 @@ Partial Class RegisterResolutionCtrl
         Me.ComboBoxPosActive.Items.AddRange(New Object() {resources.GetString("ComboBoxPosActive.Items"), resources.GetString("ComboBoxPosActive.Items1"), resources.GetString("ComboBoxPosActive.Items2")})
         resources.ApplyResources(Me.ComboBoxPosActive, "ComboBoxPosActive")
         Me.ComboBoxPosActive.Name = "ComboBoxPosActive"
-        Me.ComboBoxPosActive.TabStop = false
+        Me.ComboBoxPosActive.TabStop = true
         Me.ComboBoxPosActive.Tag = "m_sRes1"
         '
         'LabelPosActive
