@@ -67,7 +67,7 @@ Public Class RegisterResolutionCtrl
     Private cKeyValuePmax7 As New KeyValueItem("32M", "00.000 MVA", cScaler_M)
     Private cKeyValuePmax8 As New KeyValueItem("41M", "0.0000 MVA", cScaler_M)
 
-    Private cKeyValuePcum1 As New KeyValueItem("16k", "00000.0 kVA", cScaler_k)
+    Private cKeyValuePcum1 As New KeyValueItem("16k", "000000.0 kVA", cScaler_k)
     Private cKeyValuePcum2 As New KeyValueItem("25k", "00000.00 kVA", cScaler_k)
     Private cKeyValuePcum3 As New KeyValueItem("34k", "0000.000 kVA", cScaler_k)
     Private cKeyValuePcum4 As New KeyValueItem("43k", "000.0000 kVA", cScaler_k)
@@ -227,6 +227,13 @@ Public Class RegisterResolutionCtrl
         sScaler5 = sScaler5.Substring(sScaler5.Length - 2)
 
         sScalerDemand = sScalerDemand.Substring(sScaler5.Length - 2)
+
+        If (StringNumberConversionUtility.Hex2Int(values.Item("Resolution/ScalerGroup1")) <> m_nScalerGroup1) Or (StringNumberConversionUtility.Hex2Int(values.Item("Resolution/ScalerGroup2")) <> m_nScalerGroup2) Or (StringNumberConversionUtility.Hex2Int(values.Item("Resolution/ScalerGroup3")) <> m_nScalerGroup3) Or (StringNumberConversionUtility.Hex2Int(values.Item("Resolution/ScalerGroup5")) <> m_nScalerGroup5) Then
+            m_MainDlg.ParameterChanged = True
+        End If
+        If m_HasDemand AndAlso ((values.Item("DemandPmaxResolution") <> m_sResPmax) Or (values.Item("DemandPcumResolution") <> m_sResPcum) Or (values.Item("DemandRegister/Scale") <> m_nScalerDemand.ToString)) Then
+            m_MainDlg.ParameterChanged = True
+        End If
 
         Dim nDispScaler As Integer = 3 '3 = k, 6 = M
         If m_MainDlg.MesurementScaler = 1 Then
