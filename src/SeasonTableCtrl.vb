@@ -396,9 +396,11 @@ Public Class SeasonTableCtrl
     '   set global endDate to the global table
     '------------------------------------------------------------------------------
     Private Sub setEndDate()
+        Dim ownsGuard As Boolean = False
         Try
             If m_ProcessingSeasonDataAllowed Then
                 m_ProcessingSeasonDataAllowed = False
+                ownsGuard = True
 
                 ' All season dates live in the year of the reference date, so only day and month
                 ' carry meaning. enddate is the last day of that year's last month in m_Cal, for
@@ -489,7 +491,9 @@ Public Class SeasonTableCtrl
             Trace.WriteLine("Exception in SeasonTableCtrl.setEndDate()")
             Trace.WriteLine(e.Message)
         Finally
-            m_ProcessingSeasonDataAllowed = True
+            If ownsGuard Then
+                m_ProcessingSeasonDataAllowed = True
+            End If
         End Try
     End Sub
 
@@ -810,6 +814,8 @@ Public Class SeasonTableCtrl
         Catch ex As Exception
             Trace.WriteLine("Exception in SeasonTableCtrl.MenuItemPaste_Click()")
             Trace.WriteLine(ex.Message)
+            m_ProcessingSeasonDataAllowed = True
+            m_CheckingSeasonDataAllowed = True
         End Try
     End Sub
 
