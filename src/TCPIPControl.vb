@@ -557,6 +557,7 @@ Partial Public Class TCPIPControl
         aValues.SetValue("TCPIP_RemoteIpAddress", Me.tboAddrCentralStation.Text, False)
 
         aValues.SetValue("TCPIP_GatewayIpAddress", Me.tboGatewayIpAddress.Text, False)
+        aValues.SetValue("TCPIP_SubnetMask", Me.tboSubnetMask.Text, False)
         ' With a static address mode the subnet mask and CU address keys are dropped from the
         ' command data.
         If "True" = IPAddressMode Then
@@ -571,7 +572,6 @@ Partial Public Class TCPIPControl
             ' the central site IP-Adress not visible, not used
             aValues.Remove("TCPIP_RemoteIpAddress")
         End If
-        aValues.SetValue("TCPIP_SubnetMask", Me.tboSubnetMask.Text, False)
 
         ' the Modem Reset control is shown only in one case, remove if is not visible
         If HasNetworkReset Then
@@ -690,6 +690,13 @@ Partial Public Class TCPIPControl
         ' other types the page built first is kept.
         If Me.TCPIPType = TCPIPTypes.Ethernet Then
             CType(Me.m_Dlg, dlgCommUnitSettings).tabCUSettings.Controls().Remove(Me.m_MyDynTabPage)
+            If Me.m_MyDynTabPage IsNot Nothing Then
+                Me.m_MyDynTabPage.Dispose()
+            End If
+            Dim aOldSettings As IDisposable = TryCast(Me.m_ComSettingsType, IDisposable)
+            If aOldSettings IsNot Nothing Then
+                aOldSettings.Dispose()
+            End If
             Me.m_MyDynTabPage = Nothing
         End If
 
@@ -793,7 +800,7 @@ Partial Public Class TCPIPControl
     End Sub
 
     Private Sub tboAliveIntervalmin_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tboAliveIntervalmin.KeyPress
-        Static aKeyValidation As New KeyValidation(CharValidationTypes.Fractional, CharacterCasing.Normal, False, True, True)
+        Static aKeyValidation As New KeyValidation(CharValidationTypes.Integer, CharacterCasing.Normal, False, True, True)
 		If m_IsInitialised Then
 			e.Handled = Not aKeyValidation.Validate(e.KeyChar)
 		End If
