@@ -1,4 +1,5 @@
 Imports System.Collections.ObjectModel
+Imports System.Globalization
 Imports NORLANIA.dMAP110.Common
 Imports NORLANIA.General.Client.GUILayer.Windows
 Imports NORLANIA.General.Common
@@ -136,10 +137,10 @@ Public Class TimeWindowControl
             KeyValueItem.SetSelectedIndexOrFirst(cboOperatingMode, aValues.GetValue("TimeWindowOpMode"))
         End If
         If aValues.Contains(sPrefix & "StartTime0") Then
-            Me.dtpStartTime.Value = CDate(aValues.GetValue(sPrefix & "StartTime0"))
+            Me.dtpStartTime.Value = ParseStoredTime(aValues.GetValue(sPrefix & "StartTime0"))
         End If
         If aValues.Contains(sPrefix & "EndTime0") Then
-            Me.dtpEndTime.Value = CDate(aValues.GetValue(sPrefix & "EndTime0"))
+            Me.dtpEndTime.Value = ParseStoredTime(aValues.GetValue(sPrefix & "EndTime0"))
         End If
         If aValues.Contains(sPrefix & "Reccurence0") Then
             Dim Recurrence As String = aValues.GetValue(sPrefix & "Reccurence0")
@@ -421,6 +422,14 @@ Public Class TimeWindowControl
             Case "0"
         End Select
         Return aValue
+    End Function
+
+    Private Function ParseStoredTime(ByVal sValue As String) As Date
+        Dim dtValue As Date
+        If Date.TryParseExact(sValue, "dd.MM.yyyy HH:mm:ss", CultureInfo.InvariantCulture, DateTimeStyles.None, dtValue) Then
+            Return dtValue
+        End If
+        Return CDate(sValue)
     End Function
 
     Private Sub tboRingsWithinTW_KeyPress(sender As Object, e As KeyPressEventArgs) Handles tboRingsWithinTW.KeyPress
