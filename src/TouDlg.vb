@@ -527,6 +527,7 @@ Public Class TouDlg
     Public Function openFile(ByVal AFileName As String) As Boolean
         Me.m_FileName = AFileName
         Me.cmdLoad_Click(Nothing, Nothing)
+        Return True
     End Function
 
     ''' <summary>
@@ -610,7 +611,7 @@ Public Class TouDlg
     Private Sub IDactive_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles IDactive.Validating
         If ValidateID(IDactive.Text) Then
             ErrorProviderTOU.SetError(CType(sender, Control), "")
-            IsValid = True 'VALDOMASSEG-1007
+            IsValid = ValidateID(IDpassive.Text) 'VALDOMASSEG-1007
         Else
             ErrorProviderTOU.SetError(CType(sender, Control), My.Resources.GeneralTouResources.TOU_ACTIVE_ID)
             IsValid = False 'VALDOMASSEG-1007
@@ -621,7 +622,7 @@ Public Class TouDlg
     Private Sub IDpassive_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles IDpassive.Validating
         If ValidateID(IDpassive.Text) Then
             ErrorProviderTOU.SetError(CType(sender, Control), "")
-            IsValid = True 'VALDOMASSEG-1007
+            IsValid = ValidateID(IDactive.Text) 'VALDOMASSEG-1007
         Else
             ErrorProviderTOU.SetError(CType(sender, Control), My.Resources.GeneralTouResources.TOU_PASSIVE_ID)
             IsValid = False 'VALDOMASSEG-1007
