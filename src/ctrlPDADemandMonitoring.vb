@@ -175,15 +175,14 @@ Partial Public Class ctrlPDADemandMonitoring
                     'EA-4578 Enabled accuracy options to "0.00"
                     If TextValue(1).Length > DecimalPlaceNumber Then
                         txtMonitor.Text = txtMonitor.Text.Substring(0, txtMonitor.Text.Length - (TextValue(1).Length - DecimalPlaceNumber))
-                        Row.Threshold = CDbl(txtMonitor.Text)
                     ElseIf TextValue(1).Length < DecimalPlaceNumber Then
                         txtMonitor.Text = txtMonitor.Text.PadRight(txtMonitor.Text.Length + (DecimalPlaceNumber - TextValue(1).Length), "0"c)
-                        Row.Threshold = CDbl(txtMonitor.Text)
                     End If
+                    Row.Threshold = Double.Parse(txtMonitor.Text, Globalization.CultureInfo.InvariantCulture)
                 Case 1
                     'EA-4578 Enabled accuracy options to "0.00"
                     txtMonitor.Text = String.Format("{0}.{1}", txtMonitor.Text, New String("0"c, DecimalPlaceNumber))
-                    Row.Threshold = CDbl(txtMonitor.Text)
+                    Row.Threshold = Double.Parse(txtMonitor.Text, Globalization.CultureInfo.InvariantCulture)
                 Case 0
                     txtMonitor.Text = TextValue(0)
                     Row.Threshold = CDbl(txtMonitor.Text)
@@ -206,7 +205,7 @@ Partial Public Class ctrlPDADemandMonitoring
             ' These checks run after the Try and can overwrite a cleared error, so the last
             ' failing rule decides the shown message.
             If Not String.IsNullOrEmpty(txtMonitor.Text) Then
-                If GetMinimumValue(cboMonitor.SelectedIndex + 1) > CDbl(txtMonitor.Text) Then
+                If GetMinimumValue(cboMonitor.SelectedIndex + 1) > Double.Parse(txtMonitor.Text, Globalization.CultureInfo.InvariantCulture) Then
                     Me.DemandThresholdErrorProvider.SetError(txtMonitor, MessageCenter.GetMessage("IDS_ERR_VALUE_OUT_OF_RANGE"))
                     RaiseEvent ErrorStateChanged()
                 End If
@@ -381,7 +380,7 @@ Partial Public Class ctrlPDADemandMonitoring
 
                 If Not String.IsNullOrEmpty(txtMonitor.Text) Then
 
-                    If GetMinimumValue(cboMonitor.SelectedIndex + 1) > CDbl(txtMonitor.Text) Then
+                    If GetMinimumValue(cboMonitor.SelectedIndex + 1) > Double.Parse(txtMonitor.Text, Globalization.CultureInfo.InvariantCulture) Then
                         Me.DemandThresholdErrorProvider.SetError(txtMonitor, MessageCenter.GetMessage("IDS_ERR_VALUE_OUT_OF_RANGE"))
                         RaiseEvent ErrorStateChanged()
                     End If
@@ -449,7 +448,7 @@ Partial Public Class ctrlPDADemandMonitoring
                             bRetVal = False
                         End If
                         If Not String.IsNullOrEmpty(txtMonitor.Text) Then
-                            If GetMinimumValue(cboMonitor.SelectedIndex + 1) > CDbl(txtMonitor.Text) Then
+                            If GetMinimumValue(cboMonitor.SelectedIndex + 1) > Double.Parse(txtMonitor.Text, Globalization.CultureInfo.InvariantCulture) Then
                                 bRetVal = False
                             End If
                             If CmdHeader.AllDeviceInfos.checkModelId("B40") Then
@@ -518,7 +517,7 @@ Partial Public Class ctrlPDADemandMonitoring
     ''' </summary>
     Public Sub SetMonitorThreshold(ByVal aMonitorIndex As Integer, ByVal aValue As String)
         If CmdHeader.AllDeviceInfos.checkModelId("B40") Then
-            Dim DisplayValue As Double = CDbl(aValue) * CmdHeader.GetDemandRegisterDisplayScalerFactor()
+            Dim DisplayValue As Double = Double.Parse(aValue, Globalization.CultureInfo.InvariantCulture) * CmdHeader.GetDemandRegisterDisplayScalerFactor()
             CmdHeader.SetMonitorThreshold(aMonitorIndex, CLng(DisplayValue))
         Else
             CmdHeader.SetMonitorThreshold(aMonitorIndex, CLng(aValue.Replace(".", "")))
@@ -530,6 +529,6 @@ Partial Public Class ctrlPDADemandMonitoring
     ''' GetLimit.
     ''' </summary>
     Public Function GetValue(ByVal aValue As String) As Long
-        Return CLng(CDbl(aValue) * CmdHeader.GetDemandRegisterDisplayScalerFactor())
+        Return CLng(Double.Parse(aValue, Globalization.CultureInfo.InvariantCulture) * CmdHeader.GetDemandRegisterDisplayScalerFactor())
     End Function
 End Class
