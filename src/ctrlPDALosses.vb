@@ -11,6 +11,12 @@ Partial Public Class ctrlPDALosses
     ''' </summary>
     Private m_IsInitialised As Boolean = False
     Private m_WireFactor As Double = 1
+    ''' <summary>
+    ''' The header holds the meter's resistances. A 3-wire meter's are shown divided by these, and
+    ''' written back multiplied by them.
+    ''' </summary>
+    Private m_IronWireDivisor As Double = 1
+    Private m_CopperWireDivisor As Double = 1
     Dim ActiveIronResistor As Double = 1
     Dim ActiveIronPower As Double = 1
     Dim ActiveCopperResistor As Double = 1
@@ -60,17 +66,19 @@ Partial Public Class ctrlPDALosses
         Me.ReactiveCopperResistor = Me.CmdHeader.ReactiveCopperResistor
 
         If Me.CmdHeader.AllDeviceInfos.has3Wire Then
-            Me.ActiveIronResistor /= 2
-            Me.ActiveCopperResistor /= 1.5
-            Me.ReactiveIronResistor /= 2
-            Me.ReactiveCopperResistor /= 1.5
+            Me.m_IronWireDivisor = 2
+            Me.m_CopperWireDivisor = 1.5
+            Me.ActiveIronResistor /= Me.m_IronWireDivisor
+            Me.ActiveCopperResistor /= Me.m_CopperWireDivisor
+            Me.ReactiveIronResistor /= Me.m_IronWireDivisor
+            Me.ReactiveCopperResistor /= Me.m_CopperWireDivisor
         End If
 
         ' Iron resistances are kept as whole numbers and copper resistances to 3 places.
-        Me.ActiveIronResistor = Math.Round(Me.CmdHeader.ActiveIronResistor, 0)
-        Me.ActiveCopperResistor = Math.Round(Me.CmdHeader.ActiveCopperResistor, DIGITS_COPPER_RESISTOR)
-        Me.ReactiveIronResistor = Math.Round(Me.CmdHeader.ReactiveIronResistor, 0)
-        Me.ReactiveCopperResistor = Math.Round(Me.CmdHeader.ReactiveCopperResistor, DIGITS_COPPER_RESISTOR)
+        Me.ActiveIronResistor = Math.Round(Me.ActiveIronResistor, 0)
+        Me.ActiveCopperResistor = Math.Round(Me.ActiveCopperResistor, DIGITS_COPPER_RESISTOR)
+        Me.ReactiveIronResistor = Math.Round(Me.ReactiveIronResistor, 0)
+        Me.ReactiveCopperResistor = Math.Round(Me.ReactiveCopperResistor, DIGITS_COPPER_RESISTOR)
 
         ' Iron is shown in kilo units, so 123456 becomes "123.456".
         Me.TextBoxActiveIronRes.Text = Math.Round(Me.ActiveIronResistor / KILO_FACTOR, 3).ToString
@@ -178,7 +186,7 @@ Partial Public Class ctrlPDALosses
         Else
             Me.TextBoxActiveIronRes.Text = aValue.ToString
         End If
-        Me.CmdHeader.ActiveIronResistor = Me.ActiveIronResistor
+        Me.CmdHeader.ActiveIronResistor = Me.ActiveIronResistor * Me.m_IronWireDivisor
     End Sub
     Private Sub ReactiveIronPowChanged()
         ' Same conversion as ActiveIronPowChanged, for the reactive values.
@@ -189,7 +197,7 @@ Partial Public Class ctrlPDALosses
             Me.ReactiveIronResistor = aValue * KILO_FACTOR
         End If
         Me.TextBoxReactiveIronRes.Text = aValue.ToString
-        Me.CmdHeader.ReactiveIronResistor = Me.ReactiveIronResistor
+        Me.CmdHeader.ReactiveIronResistor = Me.ReactiveIronResistor * Me.m_IronWireDivisor
     End Sub
     Private Sub ActiveCopperPowChanged()
         Dim aPhysicalValue As Double = 0
@@ -201,12 +209,12 @@ Partial Public Class ctrlPDALosses
             Me.ActiveCopperResistor = aPhysicalValue
             Me.TextBoxActiveCopperRes.Text = aPhysicalValue.ToString
         End If
-        Me.CmdHeader.ActiveCopperResistor = Me.ActiveCopperResistor
+        Me.CmdHeader.ActiveCopperResistor = Me.ActiveCopperResistor * Me.m_CopperWireDivisor
     End Sub
     Private Sub ReactiveCopperPowChanged()
         Me.ReactiveCopperResistor = Math.Round((Me.ReactiveCopperPower * KILO_FACTOR / (Me.m_WireFactor * (Me.CmdHeader.PrimaryNominalCurrent ^ 2))), 3)
         Me.TextBoxReactiveCopperRes.Text = Me.ReactiveCopperResistor.ToString
-        Me.CmdHeader.ReactiveCopperResistor = Me.ReactiveCopperResistor
+        Me.CmdHeader.ReactiveCopperResistor = Me.ReactiveCopperResistor * Me.m_CopperWireDivisor
     End Sub
 
     ''' <summary>
@@ -256,6 +264,7 @@ Partial Public Class ctrlPDALosses
             ' Assigned before the text is written, so the TextChanged handler sees the snapped
             ' value as current.
             Me.ActiveIronResistor = aPhysicalValue
+            Me.CmdHeader.ActiveIronResistor = Me.ActiveIronResistor * Me.m_IronWireDivisor
             aPhysicalValue /= KILO_FACTOR
             Me.TextBoxActiveIronRes.Text = aPhysicalValue.ToString
             Me.ActiveIronResChanged()
@@ -282,7 +291,7 @@ Partial Public Class ctrlPDALosses
                     If Not aNewValue = Me.ActiveIronResistor Then
                         aNewValueKilo = Math.Round(aNewValueKilo, DIGITS_IRON_RESISTOR)
                         Me.ActiveIronResistor = aNewValueKilo * KILO_FACTOR
-                        Me.CmdHeader.ActiveIronResistor = Me.ActiveIronResistor
+                        Me.CmdHeader.ActiveIronResistor = Me.ActiveIronResistor * Me.m_IronWireDivisor
                         ' Assigning Text moves the caret, so its position is saved and restored
                         ' while the user types.
                         Dim aCaretPos = Me.TextBoxActiveIronRes.SelectionStart
@@ -316,7 +325,7 @@ Partial Public Class ctrlPDALosses
                     If Not aNewValue = Me.ActiveCopperResistor Then
                         aNewValue = Math.Round(aNewValue, DIGITS_COPPER_RESISTOR)
                         Me.ActiveCopperResistor = aNewValue
-                        Me.CmdHeader.ActiveCopperResistor = Me.ActiveCopperResistor
+                        Me.CmdHeader.ActiveCopperResistor = Me.ActiveCopperResistor * Me.m_CopperWireDivisor
                         Dim aCaretPos = Me.TextBoxActiveCopperRes.SelectionStart
                         Me.TextBoxActiveCopperRes.Text = aNewValue.ToString()
                         Me.TextBoxActiveCopperRes.SelectionStart = aCaretPos
@@ -342,7 +351,7 @@ Partial Public Class ctrlPDALosses
                     If Not aNewValue = Me.ReactiveIronResistor Then
                         aNewValueKilo = Math.Round(aNewValueKilo, DIGITS_IRON_RESISTOR)
                         Me.ReactiveIronResistor = aNewValueKilo * KILO_FACTOR
-                        Me.CmdHeader.ReactiveIronResistor = Me.ReactiveIronResistor
+                        Me.CmdHeader.ReactiveIronResistor = Me.ReactiveIronResistor * Me.m_IronWireDivisor
                         Dim aCaretPos = Me.TextBoxReactiveIronRes.SelectionStart
                         Me.TextBoxReactiveIronRes.Text = aNewValueKilo.ToString()
                         Me.TextBoxReactiveIronRes.SelectionStart = aCaretPos
@@ -365,7 +374,7 @@ Partial Public Class ctrlPDALosses
                     If Not aNewValue = Me.ReactiveCopperResistor Then
                         aNewValue = Math.Round(aNewValue, DIGITS_COPPER_RESISTOR)
                         Me.ReactiveCopperResistor = aNewValue
-                        Me.CmdHeader.ReactiveCopperResistor = Me.ReactiveCopperResistor
+                        Me.CmdHeader.ReactiveCopperResistor = Me.ReactiveCopperResistor * Me.m_CopperWireDivisor
                         Dim aCaretPos = Me.TextBoxReactiveCopperRes.SelectionStart
                         Me.TextBoxReactiveCopperRes.Text = aNewValue.ToString()
                         Me.TextBoxReactiveCopperRes.SelectionStart = aCaretPos
