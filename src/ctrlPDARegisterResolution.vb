@@ -754,7 +754,7 @@ Public Class ctrlPDARegisterResolution
         Base = Base + 2
 
         Me.CtrlDigitDemandMaximum.UpdateFormatKey((Me.GetFormatHexKey(Base)))
-        Me.LabelCumMaxDemandDigitsValue.Text = Me.GetDigitsPerSecond(aKey)
+        Me.LabelCumMaxDemandDigitsValue.Text = Me.GetDigitsPerSecond(Me.GetFormatHexKey(Base))
 
     End Sub
 
