@@ -460,8 +460,9 @@ Partial Public Class dMAP110
 
     Protected Overrides Sub HandleMnuItemImageFileGeneratorClick()
         ' The dialog is modal, so this call returns only when it is closed.
-        Dim dlg As New ImageTransferFileGeneratorDialog(Me)
-        dlg.ShowDialog()
+        Using dlg As New ImageTransferFileGeneratorDialog(Me)
+            dlg.ShowDialog()
+        End Using
     End Sub
 
     Private Sub UpdateCommandTree()
