@@ -132,7 +132,7 @@ Partial Public Class dMAP110
             If HasError Then
                 Log.WriteEntry(EventLogEntryType.[Error], clsAppEventLog.EventLogCategories.LogError, _sCommandMessage)
             Else
-                Log.WriteEntry(EventLogEntryType.[Error], clsAppEventLog.EventLogCategories.LogCommandOutput, _sCommandMessage)
+                Log.WriteEntry(EventLogEntryType.Information, clsAppEventLog.EventLogCategories.LogCommandOutput, _sCommandMessage)
             End If
         End If
     End Sub
@@ -147,11 +147,11 @@ Partial Public Class dMAP110
         If (aGuiCmd.CommandType <> GuiCmdBase.CommandTypes.GUILayer) OrElse ((aGuiCmd.CommandType = GuiCmdBase.CommandTypes.GUILayer) AndAlso (aGuiCmd.HasGuiLayerError)) Then
             CheckNewDevice(aGuiCmd)
             If Not String.IsNullOrEmpty(aGuiCmd.CommandMessage) Then
-                iIndex = m_oGuiCmd.CommandMessage.IndexOfAny(New Char() {CrChr})
+                iIndex = m_oGuiCmd.CommandMessage.IndexOf(CrLf, StringComparison.Ordinal)
                 If iIndex > -1 Then
                     sCommandText = m_oGuiCmd.CommandMessage.Substring(0, iIndex)
-                    ' A CR is taken as the first half of CR LF, so the status text starts two
-                    ' characters after it. A bare LF is skipped by one. With no line break the
+                    ' A CR LF pair is found first, so the status text starts two characters
+                    ' after the CR. A bare CR or LF is skipped by one. With no line break the
                     ' whole message is the command text and the status stays Nothing.
                     sStatusText = m_oGuiCmd.CommandMessage.Substring(iIndex + 2)
                 Else
