@@ -100,7 +100,7 @@ Partial Public Class dMAP110
                             Dim caledar As Calendar = Nothing
                             ' Only the exact text "PersianCalendar" selects the Persian calendar.
                             ' Any other value falls back to Gregorian.
-                            If touDS.TOUProperties(0).CalendarBase = "PersianCalendar" Then
+                            If touDS IsNot Nothing AndAlso touDS.TOUProperties(0).CalendarBase = "PersianCalendar" Then
                                 caledar = New PersianCalendar()
                             Else
                                 caledar = New GregorianCalendar()
@@ -141,15 +141,14 @@ Partial Public Class dMAP110
 
                         Case Else
 
-                            ' Only elements that carry attributes are treated as commands. All
+                            ' Only elements that carry a Type attribute are treated as commands. All
                             ' others are skipped and reading continues.
-                            If objXmlReader.HasAttributes Then
+                            If objXmlReader.HasAttributes AndAlso objXmlReader.GetAttribute("Type") IsNot Nothing Then
                                 Dim commandTypeText As String = objXmlReader.GetAttribute("Type")
                                 Dim isReadCommand As Boolean = False
                                 ' The Type attribute is first matched by name against
                                 ' GuiCmdBase.CommandTypes, then against CmdDataSet types, where
-                                ' WriteFromFileCmd also counts as a read. If Type is missing,
-                                ' Enum.IsDefined throws and the load ends.
+                                ' WriteFromFileCmd also counts as a read.
                                 If [Enum].IsDefined(GetType(GuiCmdBase.CommandTypes), commandTypeText) Then
                                     isReadCommand = GuiCmdBase.CCommandTypes(commandTypeText) = GuiCmdBase.CommandTypes.ReadCmd
                                 Else
@@ -195,9 +194,11 @@ Partial Public Class dMAP110
                                     SetChildProperties(childBase)
 
                                     childBase.Show()
-                                    ' The title is set after Show and replaces the plain window
+                                    ' When device info is known, the title is set after Show and replaces the plain window
                                     ' name with the window name, device ID and model label.
-                                    childBase.Text = String.Format("{0} - {1} - {2}", windowName, objDeviceInfo.DlmsDeviceId, objDeviceInfo.ModelLabel)
+                                    If objDeviceInfo IsNot Nothing Then
+                                        childBase.Text = String.Format("{0} - {1} - {2}", windowName, objDeviceInfo.DlmsDeviceId, objDeviceInfo.ModelLabel)
+                                    End If
 
                                     m_NewChildDialog = childBase
 
@@ -210,6 +211,8 @@ Partial Public Class dMAP110
 
                 End If
             End While
+            ' Every recognised element returns above, so reaching here means the file holds no result.
+            Throw New InvalidDataException("No result found in the file.")
 
         Finally
             If xmlFileStream IsNot Nothing Then
@@ -412,6 +415,9 @@ Partial Public Class dMAP110
                                         'when the command name is not corrct, try to load with the old loader
                                         Try
                                             LoadOldXmlFile(objOpenFileDialog.FileName)
+                                            If Not IsNothing(Me.m_NewChildDialog) Then
+                                                errorText = String.Empty
+                                            End If
                                         Catch ex As Exception
                                             ' Old-format failures are only traced. The user sees
                                             ' at most errorText from the first attempt.
