@@ -252,7 +252,7 @@ Partial Public Class dMAP110CUSignalStrengthLogControl
                         ' Column 1's width is its text length less 8, capped at 18. For example, a
                         ' 20-character value gives 12 and a 30-character value gives 18.
                         If row(i).ToString().Length - tempVar <= MaxLenght Then
-                            maxDigit(i) = row(i).ToString().Length - tempVar
+                            maxDigit(i) = Math.Max(0, row(i).ToString().Length - tempVar)
                         Else
                             maxDigit(i) = MaxLenght
                         End If
@@ -279,7 +279,7 @@ Partial Public Class dMAP110CUSignalStrengthLogControl
                                 maxDigit(i) = tempVar
                             End If
                         ElseIf row(i + Nth).ToString().Length - tempVar <= MaxLenght Then 'if lenght is bigger than 8 then check the data value lenght
-                            maxDigit(i) = row(i + Nth).ToString().Length - tempVar
+                            maxDigit(i) = Math.Max(0, row(i + Nth).ToString().Length - tempVar)
                         Else
                             maxDigit(i) = MaxLenght
                         End If
@@ -336,13 +336,13 @@ Partial Public Class dMAP110CUSignalStrengthLogControl
                         ' The stored index is printed one-based, so 0 prints as 1. The cell must
                         ' hold a boxed Integer, or DirectCast throws.
                         array(i) = DirectCast(row(i + Nth), Integer) + 1
-                    ElseIf i = 2 Then
-                        ' The dB conversion is chosen by position within the tab (2 and 8), not by
+                    ElseIf i + Nth = 2 AndAlso Not IsDBNull(row(i + Nth)) Then
+                        ' The dB conversion is chosen by source column position (2 and 8), not by
                         ' header text as the grid formatting does.
                         Dim value As String
                         value = CType(row(i + Nth), String)
                         array(i) = Model.GetdBValue(value) 'settingup dB values for 0-0:240.20;4 type data class key 
-                    ElseIf i = 8 Then
+                    ElseIf i + Nth = 8 AndAlso Not IsDBNull(row(i + Nth)) Then
                         Dim value As String
                         value = CType(row(i + Nth), String)
                         array(i) = Model.GetSignalPowerdBValue(value) 'settingup dB values for 0-0:240.20;23 type data class key 
@@ -490,7 +490,7 @@ Partial Public Class dMAP110CUSignalStrengthLogControl
                 myPrintServer = New PrintServer(My.Settings.CurrentPrintServer)
                 ' Get the local and connected printers.
                 printQueueTypes = New EnumeratedPrintQueueTypes() {EnumeratedPrintQueueTypes.Local, EnumeratedPrintQueueTypes.Connections}
-                myPrintServer.GetPrintQueues(printQueueTypes)
+                myPrintServer.GetPrintQueues(printQueueTypes).Dispose()
                 ' Now get the connected printers which is either a local or network printer.
                 myPrintQueues = myPrintServer.GetPrintQueues()
                 ' The saved printer is matched by share name only. With no match, the dialog keeps
@@ -571,6 +571,12 @@ Partial Public Class dMAP110CUSignalStrengthLogControl
         Finally
             ' Reset the Windows Form Mouse Cursor to the default for the control.
             frmOwner.Cursor = System.Windows.Forms.Cursors.Default
+            If myPrintQueues IsNot Nothing Then
+                myPrintQueues.Dispose()
+            End If
+            If myPrintServer IsNot Nothing Then
+                myPrintServer.Dispose()
+            End If
         End Try
 
     End Sub
