@@ -19,6 +19,11 @@ Public Class dMAP110CUSignalStrengthLogModel
     ''' cell in this list.
     ''' </summary>
     Private m_ProviderList As GSMProviderList = Nothing
+
+    ''' <summary>
+    ''' Sheet row offset of the current Excel export, set by ExportExcelData.
+    ''' </summary>
+    Private m_ExcelRowOffset As Integer = 0
 #End Region
 
 
@@ -215,6 +220,7 @@ Public Class dMAP110CUSignalStrengthLogModel
                 lSplash.Increment(1, Nothing)
 
 
+                m_ExcelRowOffset = rowOffset
                 ExportExcelRangeData(aExcelApplication, 0, lNumOfRows, 1, lNumOfColumns - 1, IExcelProxy.XlColorIndex.xlColorIndexPaleBlue, lSplash)
 
                 aExcelApplication.AutofitAllActiveColumns()
@@ -260,6 +266,7 @@ Public Class dMAP110CUSignalStrengthLogModel
 
         For lColumnIndex As Integer = aColumnFrom To aColumnTo
             lExcelColumnIndex = lColumnIndex + lColumnOffset
+            Array.Clear(lCells, 0, lCells.Length)
 
             ' Only columns that have a field type and String data are converted through
             ' GetExcelFormattedCellValue. Binary columns are not converted.
@@ -273,7 +280,7 @@ Public Class dMAP110CUSignalStrengthLogModel
                     Next
                 End If
             End If
-            Dim lExcelContentStartRow As Integer = aDataRowOffset + 2
+            Dim lExcelContentStartRow As Integer = m_ExcelRowOffset + aDataRowOffset + 2
             ' Columns 2 and 8 are written one cell at a time, because each value is converted
             ' on its own and column 2 also gets a back colour per row. All other columns are
             ' written in a single range call.
