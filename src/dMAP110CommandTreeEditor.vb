@@ -1006,7 +1006,7 @@ Public Class dMAP110CommandTreeEditor
                 If (aTreeItemType = sCommandTreeItemMatching.TypeValue) AndAlso (String.Equals(aParentTreeItemId, sCommandTreeItemMatching.TreeItemsRowParent.ID)) Then
                     ' When a protocol is given, a matching item must have at least one command,
                     ' since only its first command's protocol is compared.
-                    If (IsNothing(aCommandProtocol)) OrElse (String.Equals(aCommandProtocol, sCommandTreeItemMatching.GetCommandsRows()(0).Protocol)) Then
+                    If (IsNothing(aCommandProtocol)) OrElse ((0 < sCommandTreeItemMatching.GetCommandsRows().Length) AndAlso String.Equals(aCommandProtocol, sCommandTreeItemMatching.GetCommandsRows()(0).Protocol)) Then
                         ' The match is found in the translated copy, but the row returned is the
                         ' one with the same ID in the original table, so later reads see the
                         ' original values.
@@ -2505,7 +2505,9 @@ Public Class dMAP110CommandTreeEditor
                     ' for the next cell.
                     e.Graphics.TranslateTransform(0, sSize.Width)
                     e.Graphics.RotateTransform(-90)
-                    e.Graphics.DrawString(e.Value.ToString, Me.Font, New SolidBrush(gvCommands.ColumnHeadersDefaultCellStyle.ForeColor), New PointF(sVertRect.Y, sVertRect.X))
+                    Using sHeaderBrush As New SolidBrush(gvCommands.ColumnHeadersDefaultCellStyle.ForeColor)
+                        e.Graphics.DrawString(e.Value.ToString, Me.Font, sHeaderBrush, New PointF(sVertRect.Y, sVertRect.X))
+                    End Using
                     e.Graphics.RotateTransform(90)
                     e.Graphics.TranslateTransform(0, -sSize.Width)
                     ' Handled stops the grid from painting its own header text over the rotated
@@ -2644,9 +2646,10 @@ Public Class dMAP110CommandTreeEditor
 
                 Catch ex As Exception
                     'Continue to finally/dispose block
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, "Excel Export")
                 Finally
 
-                    ' Excel is shown even after a failed export, since the inner Catch swallows
+                    ' Excel is shown even after a failed export, since the inner Catch handles
                     ' the exception; whatever was written stays visible.
                     sExcelApp.Visible = True
                 End Try
