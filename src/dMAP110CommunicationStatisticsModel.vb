@@ -22,6 +22,10 @@ Public Class dMAP110CommunicationStatisticsModel
     ''' Row labels indexed by overall counter position, filled once in the constructor.
     ''' </summary>
     Private m_CounterDescriptions As List(Of String) = Nothing
+    ''' <summary>
+    ''' Sheet row offset of the running Excel export, set in ExportExcelData.
+    ''' </summary>
+    Private m_ExcelRowOffset As Integer = 0
 
 #Region "Constructors"
 
@@ -185,6 +189,7 @@ Public Class dMAP110CommunicationStatisticsModel
         Dim lProxyArrayField As DeviceDescriptionDataSet.FieldsRow = Nothing
         Dim lProxyStructField As DeviceDescriptionDataSet.FieldsRow = Nothing
 
+        m_ProxyDeviceDescription = Nothing
         InitProxyDeviceDescription(aCommunicationStatisticsObject, lProxyAttribute, lProxyArrayField, lProxyStructField)
 
         Dim lItemIndex As Int32 = 0
@@ -364,6 +369,7 @@ Public Class dMAP110CommunicationStatisticsModel
 
         'Calculated as offset relative to the number of used rows(headers, etc) + rowOffset + number of datarows - 1
         Dim lDataFirstRow As Integer = 2 + rowOffset
+        m_ExcelRowOffset = rowOffset
         ' Example: rowOffset 0 and 23 grid rows give data rows 2 to 24, and 24 is returned.
         Dim lDataLastRow As Integer = lDataFirstRow + lNumberOfGridRows - 1
 
@@ -390,8 +396,8 @@ Public Class dMAP110CommunicationStatisticsModel
 
                 splash.Increment(1, Nothing)
 
-                ' Offsets and row counts match the order of InitCounterDescriptions. The grid
-                ' must hold at least 23 rows, or the row lookup in ExportExcelRangeData fails.
+                ' Offsets and row counts match the order of InitCounterDescriptions. Groups are
+                ' cut short where the grid holds fewer rows.
                 ExportExcelRangeData(aExcelApplication, 0, 4, 1, lNumberOfGridColumns - 1, IExcelProxy.XlColorIndex.xlColorIndex37, splash)   'Modem Counters
                 ExportExcelRangeData(aExcelApplication, 4, 4, 1, lNumberOfGridColumns - 1, IExcelProxy.XlColorIndex.xlColorIndex19, splash)   'IPT Counters
                 ExportExcelRangeData(aExcelApplication, 8, 13, 1, lNumberOfGridColumns - 1, IExcelProxy.XlColorIndex.xlColorIndex35, splash)  'TCP Counters
@@ -419,6 +425,9 @@ Public Class dMAP110CommunicationStatisticsModel
     ''' </summary>
     Private Overloads Sub ExportExcelRangeData(ByVal aExcelApplication As IExcelProxy, ByVal aDataRowOffset As Integer, ByVal aNumOfRows As Integer, _
                                                ByVal aColumnFrom As Integer, ByVal aColumnTo As Integer, ByVal aColorIndex As IExcelProxy.XlColorIndex, ByVal splProgress As PercentageProgressSplash)
+        aNumOfRows = Math.Min(aNumOfRows, GridData.Items.Rows.Count - aDataRowOffset)
+        If aNumOfRows <= 0 Then Return
+
         ' A column vector of aNumOfRows x 1 cells, matching the one-column target range.
         Dim lValues(aNumOfRows - 1, 0) As Object
         Dim lCosemDataType As CosemDataType = Nothing
@@ -439,9 +448,9 @@ Public Class dMAP110CommunicationStatisticsModel
                 End If
             End If
 
-            ' Sheet row = grid row + 2. Example: the TCP group (offset 8, 13 rows) lands on
-            ' sheet rows 10 to 22.
-            Dim lRow As Integer = aDataRowOffset + 2
+            ' Sheet row = row offset + grid row + 2. Example: with row offset 0 the TCP group
+            ' (offset 8, 13 rows) lands on sheet rows 10 to 22.
+            Dim lRow As Integer = m_ExcelRowOffset + aDataRowOffset + 2
             aExcelApplication.ActiveWorksheetFormattedRangeAsObject(lRow, lColumnToOffset, lRow + aNumOfRows - 1, lColumnToOffset, GetExcelNumberFormat(lColumn, lValues), IExcelProxy.CellTextOrientations.xlDown, GetExcelHorizontalAlignmentFormat(lColumn), IExcelProxy.XlVAlign.xlVAlignTop, False, _
                                                                     IExcelProxy.XlUnderlineStyle.xlUnderlineStyleNone, IExcelProxy.XlColorIndex.xlColorIndex56, IExcelProxy.XlLineStyle.xlContinuous, IExcelProxy.XlLineStyle.xlContinuous, IExcelProxy.XlLineStyle.xlContinuous, IExcelProxy.XlLineStyle.xlContinuous, IExcelProxy.XlLineStyle.xlContinuous, IExcelProxy.XlLineStyle.xlContinuous, IExcelProxy.XlLineStyle.xlLineStyleNone, IExcelProxy.XlLineStyle.xlLineStyleNone, aColorIndex) = lValues
             ' The progress bar advances once per exported column.
