@@ -17,6 +17,7 @@ Public Class dMAP110ListOfWirelessDevicesModel
     Private m_ListOfWirelessDevicesFieldsRow As DeviceDescriptionDataSet.FieldsRow = Nothing
     Private m_DeviceInfo As IDeviceInformation = Nothing
     Private m_DeviceTypesInfo As Dictionary(Of String, String) = New Dictionary(Of String, String)
+    Private m_ExcelRowOffset As Integer = 0
 
 #End Region
 
@@ -108,7 +109,7 @@ Public Class dMAP110ListOfWirelessDevicesModel
 
         ' The splash advances once after the headers, once per exported column and once after
         ' autofit.
-        Using splProgress As PercentageProgressSplash = Me.CreateSplash(aOwner, firstRowIndex + columnCount - 2)
+        Using splProgress As PercentageProgressSplash = Me.CreateSplash(aOwner, columnCount + 1)
             With aExcelApplication
                 Try
                     'Row Labels
@@ -146,6 +147,7 @@ Public Class dMAP110ListOfWirelessDevicesModel
 
                     splProgress.Increment(1, Nothing)
 
+                    m_ExcelRowOffset = rowOffset
                     ExportExcelRangeData(aExcelApplication, 0, rowCount, 1, columnCount - 1, IExcelProxy.XlColorIndex.xlColorIndex36, splProgress)
 
                     aExcelApplication.AutofitAllActiveColumns()
@@ -181,8 +183,12 @@ Public Class dMAP110ListOfWirelessDevicesModel
                         range(value, 0) = GetExcelFormattedCellValue(columnDataType, GridData.Items.Rows(value + aDataRowOffset)(columnIndex))
                     Next
                 End If
+            Else
+                For value As Integer = 0 To (aNumOfRows - 1)
+                    range(value, 0) = GridData.Items.Rows(value + aDataRowOffset)(columnIndex)
+                Next
             End If
-            firstRowIndex = aDataRowOffset + 2
+            firstRowIndex = aDataRowOffset + 2 + m_ExcelRowOffset
 
             aExcelApplication.ActiveWorksheetFormattedRangeAsObject(firstRowIndex, firstColumnIndex, firstRowIndex + aNumOfRows - 1, firstColumnIndex, _
                                                                        GetExcelNumberFormat(columnIndex, range), _
