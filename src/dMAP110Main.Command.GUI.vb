@@ -222,6 +222,7 @@ Public Class dMAP110CommandDataLoader
             If 1 <> ModelDataSet.DDs.Count OrElse 0 >= ModelDataSet.Objects.Count Then
                 m_ErrorText = My.Resources.MAPMessages.IDS_FILE_FORMAT_ERROR
                 m_ErrorTitle = My.Resources.MAPMessages.IDS_FILEOPEN_ERROR
+                tSuccessful = False
             Else
                 tSuccessful = True
                 Dim tDDRow As DeviceDescriptionDataSet.DDsRow = m_ModelDataSet.SingletonDD
@@ -632,7 +633,7 @@ Public Class dMAP110CommandDataLoader
     ''' the logical name.
     ''' </summary>
     Private Function GetCommandName() As String
-        Dim tLogicalName As String = Nothing
+        Dim tLogicalName As String = String.Empty
 
         Dim tModelID As String = ModelDataSet.SingletonDD.DDModelID
         Dim tCommandName As String = String.Empty
