@@ -373,11 +373,12 @@ Public Class dMAP110ProfileBufferModel
         If 18 <= uuid_Hex.Length Then
           Dim hexValue As System.Numerics.BigInteger = 0
 
-          If (System.Numerics.BigInteger.TryParse(uuid_Hex.Substring(0, 18),
+          If (System.Numerics.BigInteger.TryParse("0" & uuid_Hex.Substring(0, 18),
                                                   Globalization.NumberStyles.AllowHexSpecifier,
                                                   Nothing,
                                                   hexValue)) Then
-            ' The decimal value is left-padded to 20 digits and split into five groups of four.
+            ' The decimal value is left-padded to 20 digits and split into five groups of four,
+            ' the last group keeping any further digits.
             ' Example: "0000000000000000FF" becomes 255 and shows as "0000-0000-0000-0000-0255".
             uuid_Hex = hexValue.ToString.PadLeft(20, "0"c)
 
@@ -389,7 +390,7 @@ Public Class dMAP110ProfileBufferModel
             uuid.Append("-")
             uuid.Append(uuid_Hex.Substring(12, 4))
             uuid.Append("-")
-            uuid.Append(uuid_Hex.Substring(16, 4))
+            uuid.Append(uuid_Hex.Substring(16))
 
             lValue = uuid.ToString
 
@@ -520,7 +521,7 @@ Public Class dMAP110ProfileBufferModel
           ' This only runs for columns switched to String in CreateDataColumnAt. Padding widths
           ' follow the type size: 2, 4, 8 or 16 hex digits. Example: UNSIGNED 10 becomes "A" and
           ' then "0A". PadLeft never shortens a longer value.
-          aDataColumnValue = Hex(CLng(aDataColumnValue))
+          aDataColumnValue = Hex(CULng(aDataColumnValue))
 
           Select Case lFieldType
             Case MAP.Common.CosemTypes.CosemDataTypes.UNSIGNED
