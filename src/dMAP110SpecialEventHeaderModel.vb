@@ -109,6 +109,7 @@ Public Class dMAP110SpecialEventHeaderModel
           ' Column infos are loaded before InitDataBinding because InitArrayItemTable and
           ' CreateDataColumnAt read ColumnInformations. The title is set afterwards because its
           ' setter writes into the GridData that InitDataBinding creates.
+          m_DeviceDescription = m_Data
           m_ColumnInformation = m_GuiCmdHeader.GetColumnInfos()
           InitDataBinding(Nothing, False)
           GridTableTitle = String.Format("{0} - {1}", m_CommandLabel, m_GuiCmdHeader.DeviceInfo.DeviceID)
@@ -632,12 +633,19 @@ Public Class dMAP110SpecialEventHeaderModel
       For ic As Integer = 1 To viColumnCount
         ' Each data column reads the first child field of the attribute named by its model id.
         viColumnField = GetField(ColumnInformations(ic - 1).ModelId)
-        viRowValues(ic) = GetDataColumnValueAt(ic, viColumnField)
+        If Not IsNothing(viColumnField) Then
+          viRowValues(ic) = GetDataColumnValueAt(ic, viColumnField)
+        End If
       Next
 
       ' False keeps the loaded row in the Added state instead of accepting changes.
       Dim newR = .LoadDataRow(viRowValues, False)
-      newR.SetColumnError(0, viColumnField.FirstError)
+      For ic As Integer = 1 To viColumnCount
+        viColumnField = GetField(ColumnInformations(ic - 1).ModelId)
+        If Not IsNothing(viColumnField) Then
+          newR.SetColumnError(ic, viColumnField.FirstError)
+        End If
+      Next
 
       .EndLoadData()
     End With
@@ -798,6 +806,8 @@ Public Class dMAP110SpecialEventHeaderModel
               ' "1.84467440737096E+19".
               If GetType(String) Is GridData.Items.Columns(aDataColumnIndex).DataType Then
                 viColumnValue = viDblValue.ToString(CultureInfo.InvariantCulture)
+              Else
+                viColumnValue = viDblValue
               End If
 
             Case CosemTypes.CosemDataTypes.bcd,
