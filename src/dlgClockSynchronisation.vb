@@ -48,7 +48,12 @@ Public Class dlgClockSynchronisation
             Else
                 ' The list keys are built from strings, so the value is converted to a string to
                 ' match an item's Key.
+                Dim lPreviousIndex As Integer = Me.cboSynchronisationWindow.SelectedIndex
                 Me.cboSynchronisationWindow.SelectedValue = CStr(value)
+                If (-1 = Me.cboSynchronisationWindow.SelectedIndex) Then
+                    Me.cboSynchronisationWindow.SelectedIndex = lPreviousIndex
+                    Me.SynchronisationWindowError = String.Format(My.Resources.IDS_CLOCK_SYNC_ERR_OUT_OF_RANGE, value)
+                End If
             End If
         End Set
     End Property
