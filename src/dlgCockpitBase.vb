@@ -167,10 +167,12 @@ Public Class dlgCockpitBase
     ''' kept on My.Forms.dMAP110 as the next initial directory.
     ''' </summary>
     Protected Overridable Sub SaveAs(Optional ByVal aFileName As String = Nothing)
+        If Not IsNothing(aFileName) Then
+            GuiCmdBaseClass.WriteXmlCommandResult(aFileName, GetGuiCmdHeader(), GetGuiCmdData(), Nothing, XmlWriteMode.WriteSchema)
+            Return
+        End If
         If Not IsNothing(My.Forms.dMAP110.MySaveAsDataPath) Then
             dlgSaveFile.InitialDirectory = My.Forms.dMAP110.MySaveAsDataPath
-        Else
-            My.Forms.dMAP110 = New Forms.dMAP110()
         End If
 
         dlgSaveFile.RestoreDirectory = True
@@ -373,22 +375,21 @@ Public Class dlgCockpitBase
 #Region "Private"
     ''' <summary>
     ''' Copies screen pixels rather than rendering the controls, so anything over the panel ends up
-    ''' in the image. The form is brought to the front first, and the source point moves down by the
-    ''' toolbar height only while the toolbar is visible.
+    ''' in the image. The form is brought to the front first.
     ''' </summary>
     Private Sub GetFormImage()
         Dim g As Graphics = pnlContent.CreateGraphics
         Dim lPanelSize = pnlContent.Size
-        Dim lOffset As Integer = 0
+        If m_FormImage IsNot Nothing Then m_FormImage.Dispose()
         m_FormImage = New Bitmap(lPanelSize.Width, lPanelSize.Height, g)
+        g.Dispose()
         Dim grphcs As Graphics = Graphics.FromImage(m_FormImage)
-        Dim lPagePosition As Point = Me.PointToClient(pnlContent.Location)
+        ' The panel's location already lies below the toolbar while the toolbar is visible.
+        Dim lPagePosition As Point = Me.PointToScreen(pnlContent.Location)
 
-        If tlbCockpit.Visible Then
-            lOffset = tlbCockpit.Height
-        End If
         Me.BringToFront()
-        grphcs.CopyFromScreen(-lPagePosition.X, -lPagePosition.Y + lOffset, 0, 0, lPanelSize)
+        grphcs.CopyFromScreen(lPagePosition.X, lPagePosition.Y, 0, 0, lPanelSize)
+        grphcs.Dispose()
     End Sub
 
 #End Region
