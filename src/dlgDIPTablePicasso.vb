@@ -227,9 +227,9 @@ Partial Public Class dlgDIPTablePicasso
 
         If Not IsNothing(GuiCmd) AndAlso Not IsNothing(GuiCmd.DeviceInfos) Then
             If IsNothing(TimeStamp) Then
-                title = String.Format("{0} - {1}", GuiCmd.DeviceInfos.DlmsDeviceId, DeviceInfo.ModelId)
+                title = String.Format("{0} - {1}", GuiCmd.DeviceInfos.DlmsDeviceId, GuiCmd.DeviceInfos.ModelId)
             Else
-                title = String.Format("{0} - {1} ({2})", DeviceInfo.DlmsDeviceId, DeviceInfo.ModelId, TimeStamp)
+                title = String.Format("{0} - {1} ({2})", GuiCmd.DeviceInfos.DlmsDeviceId, GuiCmd.DeviceInfos.ModelId, TimeStamp)
             End If
         ElseIf Not IsNothing(DeviceInfo) Then
             If IsNothing(TimeStamp) Then
@@ -453,10 +453,14 @@ Partial Public Class dlgDIPTablePicasso
 
     Private Sub GetFormImage()
         ' Capture GraphicsImage'
+        If Not IsNothing(FormImage) Then
+            FormImage.Dispose()
+        End If
         FormImage = New Bitmap(Me.Width, Me.Height)
         ' DrawToBitmap renders the form's controls into the bitmap at full form size.
         Me.DrawToBitmap(FormImage, New Rectangle(0, 0, Me.Width, Me.Height))
         Dim g As Graphics = Graphics.FromImage(FormImage)
+        g.Dispose()
     End Sub
 #End Region
 
