@@ -121,6 +121,11 @@ Public Class dlgDemandMonitoringThresholds
             ' parses as the index.
             Dim I As Integer = CInt(CurrentMonitorVal.Name.Replace("txtMonitor", ""))
             UpateThresholdValue(I)
+            If Not cmdOk.Enabled Then
+                ' cmdOk's DialogResult has already been set on the form; reset it so the dialog stays open.
+                Me.DialogResult = Windows.Forms.DialogResult.None
+                Exit Sub
+            End If
         End If
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
