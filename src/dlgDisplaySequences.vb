@@ -275,7 +275,7 @@ Public Class dlgDisplaySequences
         Dim nextPos As Integer
 
         ' Get the selected DisplaySequencesInMeterRow.
-        removeObjectItem = Me.DisplaySequencesInMeter.Rows.Item(ObjectListDataGridView.CurrentRow.Index)
+        removeObjectItem = CType(CmdDataBindingSource.Current, DataRowView).Row
 
         ' Set the next list Position 
         nextPos = CInt(CType(CType(CmdDataBindingSource.Current, DataRowView).Row, CmdDisplaySequencesDataSet.DisplaySequencesInMeterRow)("ZeroBasedListPosition"))
@@ -411,19 +411,23 @@ Public Class dlgDisplaySequences
         Dim obisCode As String = Nothing
 
         Me.DisplaySequencesInMeter.DefaultView.Sort = "ZeroBasedListPosition ASC"
-        For Each row As CmdDisplaySequencesDataSet.DisplaySequencesInMeterRow In Me.DisplaySequencesInMeter.DefaultView.Table.Rows()
+        If e.ListChangedType = System.ComponentModel.ListChangedType.ItemAdded Then
+            ' An added row is the last table row and still has the default position; it goes to the end of the list.
+            Me.DisplaySequencesInMeter.Rows(Me.DisplaySequencesInMeter.Rows.Count - 1)("ZeroBasedListPosition") = Me.DisplaySequencesInMeter.Rows.Count
+        End If
+        For Each row As CmdDisplaySequencesDataSet.DisplaySequencesInMeterRow In Me.DisplaySequencesInMeter.Select("", "ZeroBasedListPosition ASC")
             ' Setting the row values below raises ItemChanged again. Skipping that type stops the
             ' handler from re-entering itself and renumbering on plain edits.
             If Not e.ListChangedType = System.ComponentModel.ListChangedType.ItemChanged Then
                 If row.RowState = DataRowState.Detached Then ' row deleted
                     counter += 1
                 Else
-                    ' Positions are handed out in table row order, not in the order of the sorted
-                    ' view.
+                    ' Positions are handed out in the order of the current positions, as in the
+                    ' sorted view.
                     If counter <= Me.DisplaySequencesInMeter.Rows.Count Then
                         row("ZeroBasedListPosition") = zeroBasedListPosition
-                        row("OBIS") = LogicalNamesUtility.GetDisplayObisCode(Me.DisplaySequencesInMeter.Rows(counter).Item(1).ToString, 0, Nothing)
-                        row("Register") = LogicalNamesUtility.GetDescription(Me.DisplaySequencesInMeter.Rows(counter).Item(1).ToString, 0, 0, Nothing, 0, Nothing)
+                        row("OBIS") = LogicalNamesUtility.GetDisplayObisCode(row.Item(1).ToString, 0, Nothing)
+                        row("Register") = LogicalNamesUtility.GetDescription(row.Item(1).ToString, 0, 0, Nothing, 0, Nothing)
 
                         row("CaptureObjectName") = Strings.Left(CStr(row("CaptureObjectName")), InStrRev(CStr(row("CaptureObjectName")), ".")) + CStr(zeroBasedListPosition)
 
