@@ -40,6 +40,7 @@ Partial Class dlgEngMenuMaxRetriesRetryTimeout
         '
         'cmdCancel
         '
+        Me.cmdCancel.CausesValidation = False
         Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         resources.ApplyResources(Me.cmdCancel, "cmdCancel")
         Me.cmdCancel.Name = "cmdCancel"
