@@ -252,7 +252,7 @@ Public Class dlgFirmwareUpdateLogVader
 
     End Sub
 
-    Private Sub ctrlProfileFirmware_OpenFileDialogCancelled(sender As Object, e As EventArgs)
+    Private Sub ctrlProfileFirmware_OpenFileDialogCancelled(sender As Object, e As EventArgs) Handles ctrlProfileFirmware.OpenFileDialogCancelled
         RaiseEvent ContextMenuOpenCommandClick(Me, New EventArgs)
     End Sub
 End Class
