@@ -11,6 +11,7 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelection
     Public Delegate Function FileSelectionDelegate() As Boolean
     Public Delegate Function FileNameDelgate() As String
     Public ImagePreparedEvent As EventWaitHandle = Nothing
+    Private m_ImageFileName As String = Nothing
     Public Sub New()
 
         ' This call is required by the designer.
@@ -90,6 +91,7 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelection
 
     Protected Overrides Sub cmdNext_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         UpdateWorkInProgress(True, Global.NORLANIA.dMAP110.Client.Forms.My.Resources.Resources.IDS_FUP_PREPARING_IMAGE)
+        m_ImageFileName = GetImageFileName()
         Me.PassEvent(IFirmwareUpdateDialogManager.EventTypes.PrepareImage)
         ' Blocks the calling thread until another party sets the event after handling
         ' PrepareImage. Because the handle auto-resets, each click consumes exactly one Set.
@@ -113,9 +115,9 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelection
     Public ReadOnly Property ImageFileName() As String
         Get
             If Me.txtImageFileSelection.InvokeRequired Then
-                Trace.WriteLine("Invoke GetImageFileName")
-                Dim f = New FileNameDelgate(AddressOf GetImageFileName)
-                Return f.Invoke
+                ' The UI thread waits in cmdNext_Click while the image is prepared, so it cannot
+                ' run an Invoke; the name it took before waiting is returned.
+                Return m_ImageFileName
             Else
                 Return GetImageFileName()
             End If
@@ -170,8 +172,8 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelection
                     Me.txtImageFileSelection.Tag = Path.GetDirectoryName(filename)
                     Me.txtImageFileSelection.Text = Path.GetFileName(filename)
                     Me.lblDirectoryPath.Text = CStr(Me.txtImageFileSelection.Tag)
-                ElseIf Directory.Exists(filename) OrElse Directory.Exists(Path.GetDirectoryName(filename)) Then
-                    Me.txtImageFileSelection.Tag = Path.GetDirectoryName(filename)
+                ElseIf Directory.Exists(filename) Then
+                    Me.txtImageFileSelection.Tag = filename
                     Me.txtImageFileSelection.Text = "*.img"
                     Me.lblDirectoryPath.Text = CStr(Me.txtImageFileSelection.Tag)
                 End If
