@@ -7,6 +7,7 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelectionCU
     Inherits dlgFirmwareUpdateBaseHorizontal
 
     Public ImagePreparedEvent As EventWaitHandle = Nothing
+    Private m_ImageFileName As String = Nothing
 
     Public Delegate Function FileNameDelgate() As String
     Public Delegate Function FileSelectionDelegate() As Boolean
@@ -54,7 +55,7 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelectionCU
     ''' <returns></returns>
     ''' <remarks></remarks>
     Protected Overrides Function ValidateStep() As Boolean
-        errDialogNotCompleted.Dispose()
+        errDialogNotCompleted.Clear()
 
         ValidateStep = True
 
@@ -85,6 +86,7 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelectionCU
         ' The progress display stays up until after the base Next handler has run.
         Me.UpdateWorkInProgress(True, My.Resources.Resources.IDS_FUP_PREPARING_IMAGE)
 
+        m_ImageFileName = GetImageFileName()
         Me.PassEvent(IFirmwareUpdateDialogManager.EventTypes.PrepareImage)
         ' Blocks until ImagePreparedEvent is signalled. Something that handles PrepareImage
         ' must call Set once for each click, or this call never returns.
@@ -101,9 +103,9 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelectionCU
     Public ReadOnly Property ImageFileName() As String
         Get
             If Me.txtImageFileSelection.InvokeRequired Then
-                Trace.WriteLine("Invoke GetImageFileName")
-                Dim d As New dlgFirmwareUpdateStep1FirmwareSelectionCU.FileNameDelgate(AddressOf GetImageFileName)
-                Return d.Invoke()
+                ' The UI thread waits in cmdNext_Click while the image is prepared, so it cannot
+                ' run an Invoke; the name it took before waiting is returned.
+                Return m_ImageFileName
             Else
                 Return GetImageFileName()
             End If
@@ -157,9 +159,10 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelectionCU
 
     Private Sub txtImageFileSelection_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtImageFileSelection.TextChanged
         Dim selectedImageFile As String = Me.txtImageFileSelection.Text
+        Dim isValidPath As Boolean = selectedImageFile.IndexOfAny(Path.GetInvalidPathChars()) < 0
 
         ' A bare file name leaves Tag alone, so it is joined with the directory chosen before.
-        If Not String.IsNullOrWhiteSpace(selectedImageFile) AndAlso Not String.IsNullOrWhiteSpace(Path.GetDirectoryName(selectedImageFile)) Then
+        If isValidPath AndAlso Not String.IsNullOrWhiteSpace(selectedImageFile) AndAlso Not String.IsNullOrWhiteSpace(Path.GetDirectoryName(selectedImageFile)) Then
 
             If Not File.Exists(selectedImageFile) Then
 
@@ -192,7 +195,7 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelectionCU
         End If
 
         ' Runs after every edit. An empty message clears the icon.
-        If File.Exists(Me.ImageFileName) Then
+        If isValidPath AndAlso File.Exists(Me.ImageFileName) Then
             Me.errDialogNotCompleted.SetError(Me.txtImageFileSelection, "")
         Else
             Me.errDialogNotCompleted.SetError(Me.txtImageFileSelection, My.Resources.Resources.IDS_FUP_FILE_DOES_NOT_EXIST)
