@@ -32,6 +32,9 @@ Public Class dlgFormBrowser
     ''' </summary>
     Private Sub dlgFormBrowser_Disposed(sender As Object, e As EventArgs) Handles Me.FormClosing
         CloseAllForms()
+        For Each row As dlgFormBrowserDataSet.ValidFormsRow In dsFormBrowser.ValidForms.Rows
+            DirectCast(row.FormObject, Form).Dispose()
+        Next
     End Sub
 
 #End Region
@@ -149,7 +152,7 @@ Public Class dlgFormBrowser
         assemblyList.Add(Reflection.Assembly.LoadFrom("NORLANIA.MAP.Client.GUILayer.Windows.dll"))
 
         For Each ass As Assembly In assemblyList
-            max = ass.GetTypes.Count
+            max += ass.GetTypes.Count
         Next
         'Initialize progress bar
         InitStatusbar(value, max - 1)
@@ -422,16 +425,19 @@ Public Class dlgFormBrowser
     ''' </summary>
     ''' <param name="aForm">Screen to capture --> Form</param>
     Private Sub GetFormImage(aForm As Form)
-        Dim MyGraphics As Graphics = Me.CreateGraphics()
-        Dim s As Size = aForm.Size
+        Using MyGraphics As Graphics = Me.CreateGraphics()
+            Dim s As Size = aForm.Size
 
-        formImage = New Bitmap(s.Width, s.Height, MyGraphics)
+            If formImage IsNot Nothing Then formImage.Dispose()
+            formImage = New Bitmap(s.Width, s.Height, MyGraphics)
 
-        Dim memoryGraphics As Graphics = Graphics.FromImage(formImage)
-        Me.PointToClient(aForm.Location)
-        ' Location is in screen coordinates for a top-level form. The bitmap has the form's outer
-        ' size, including border and title bar.
-        memoryGraphics.CopyFromScreen(aForm.Location.X, aForm.Location.Y, 0, 0, s)
+            Using memoryGraphics As Graphics = Graphics.FromImage(formImage)
+                Me.PointToClient(aForm.Location)
+                ' Location is in screen coordinates for a top-level form. The bitmap has the form's outer
+                ' size, including border and title bar.
+                memoryGraphics.CopyFromScreen(aForm.Location.X, aForm.Location.Y, 0, 0, s)
+            End Using
+        End Using
 
     End Sub
 
