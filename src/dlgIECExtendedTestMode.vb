@@ -94,6 +94,12 @@ Public Class dlgIECExtendedTestMode
     Private Sub rbEtmUserDefined_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
         Handles rbEtmUserDefined.CheckedChanged
         tbUserDefined.Enabled = rbEtmUserDefined.Checked
+        If rbEtmUserDefined.Checked Then
+            CheckMeasuredQuantity()
+        Else
+            m_ErrorProvider.SetError(tbUserDefined, String.Empty)
+            OK_Button.Enabled = True
+        End If
     End Sub
 
     Private Sub tbUserDefined_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
