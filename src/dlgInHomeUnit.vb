@@ -52,10 +52,10 @@ Public Class dlgInHomeUnit
         End Get
         Set(ByVal value As String)
             m_CurrencyText = value
-            ' The tabs get the unit with a fixed "/100" suffix, independent of CurrencyFactor.
+            ' The tabs get the unit with the divisor suffix given by CurrencyFactor.
             ' Each tab's first control must be the cast type.
-            CType(TabPage3.Controls(0), SecondMediumIHUControl).SetCurrency(value & "/100")
-            CType(TabPage2.Controls(0), ElectricityIHUControl).SetCurrency(value & "/100")
+            CType(TabPage3.Controls(0), SecondMediumIHUControl).SetCurrency(value & CurrencyFactorText)
+            CType(TabPage2.Controls(0), ElectricityIHUControl).SetCurrency(value & CurrencyFactorText)
         End Set
     End Property
 
