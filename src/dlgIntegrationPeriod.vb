@@ -356,6 +356,8 @@ Public Class dlgIntegrationPeriod
                 cmdOk.Enabled = False
             Catch ex As InvalidCastException
                 cmdOk.Enabled = False
+            Catch ex As OverflowException
+                cmdOk.Enabled = False
             End Try
             cbLockDetentTime.Checked = False
             cbLockDetentTime.ImageIndex = 1
@@ -534,8 +536,20 @@ Public Class dlgIntegrationPeriod
         Dim result As Boolean = False
         If m_GuiCmd.DeviceInfos.hasLoadProfile OrElse m_GuiCmd.DeviceInfos.has2ndLoadProfile Then
             If Not IsNothing(m_TempData) Then
+                Dim newPeriodLength As Integer = m_PeriodLength
+                Dim newNumberOfSubintervals As Integer = m_NumberOfSubintervals
+                Dim newSubIntervalLength As Integer = m_SubIntervalLength
+                If Not IsNothing(PeriodLength.SelectedValue) Then
+                    newPeriodLength = CInt(PeriodLength.SelectedValue)
+                End If
+                If Not IsNothing(NumOfSubIntervals.SelectedValue) Then
+                    newNumberOfSubintervals = CInt(NumOfSubIntervals.SelectedValue)
+                End If
+                If Not IsNothing(NumOfSubIntervals.SelectedItem) Then
+                    newSubIntervalLength = CInt(CType(NumOfSubIntervals.SelectedItem, DataRowView).Row.Item("SubIntLengthNum"))
+                End If
                 With DirectCast(m_TempData.IntegrationPeriodTable(0), GuiCmdIntegrationPeriodDataSet.IntegrationPeriodTableRow)
-                    .DoResetLoadProfile = (m_PeriodLength <> .PeriodLength OrElse m_NumberOfSubintervals <> .NumberOfSubintervals OrElse m_SubIntervalLength <> .SubIntervalLength)
+                    .DoResetLoadProfile = (m_PeriodLength <> newPeriodLength OrElse m_NumberOfSubintervals <> newNumberOfSubintervals OrElse m_SubIntervalLength <> newSubIntervalLength)
                     result = .DoResetLoadProfile
                 End With
             End If
