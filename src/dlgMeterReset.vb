@@ -79,7 +79,7 @@ Partial Public Class dlgMeterReset : Implements IBaseResetDlg
         cbdate1.Enabled = False
 
         ' Mask out the weekday controls
-        If vDeviceInfo.isEosFirmware() Then
+        If vDeviceInfo IsNot Nothing AndAlso vDeviceInfo.isEosFirmware() Then
             rbEveryDay.Hide()
             cbday4.Hide()
             cbday5.Hide()
@@ -105,8 +105,8 @@ Partial Public Class dlgMeterReset : Implements IBaseResetDlg
         For CheckBoxes As Integer = 0 To m_CheckBoxDatesCol.Count - 1
             AddHandler m_CheckBoxDatesCol(CheckBoxes).CheckedChanged, AddressOf cbdateAll_CheckedChanged
         Next
-        cbPerformDemandReset.Visible = m_DeviceInfo.isFoxFunctionalRangeKorea()
-        grpMaxResetsPerMonth.Visible = m_DeviceInfo.isFoxFunctionalRangeTedas()
+        cbPerformDemandReset.Visible = m_DeviceInfo IsNot Nothing AndAlso m_DeviceInfo.isFoxFunctionalRangeKorea()
+        grpMaxResetsPerMonth.Visible = m_DeviceInfo IsNot Nothing AndAlso m_DeviceInfo.isFoxFunctionalRangeTedas()
 
         Me.ResizeRedraw = True
     End Sub
