@@ -283,9 +283,9 @@ Public Class dlgPrimaryDataAdaption
         Dim logicalName As String = CmdHeader.GetPulseOutputXLogicalName(aPulseOutputID)
         Dim description As String = String.Empty
 
-        If Not String.IsNullOrEmpty(logicalName) Then
-            ' m_GuiCmd is only set by the GuiCmdPDA constructor, so outputs with a logical name
-            ' need an instance built that way.
+        If Not String.IsNullOrEmpty(logicalName) AndAlso m_GuiCmd IsNot Nothing Then
+            ' m_GuiCmd is only set by the GuiCmdPDA constructor; without it the logical name
+            ' description is left out of the caption.
             description = LogicalNamesUtility.GetDescription(logicalName, 0, 0, Nothing, 0, m_GuiCmd.DeviceInfos.ModelId)
 
             terminal.Append(" ")
