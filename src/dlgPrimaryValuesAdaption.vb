@@ -174,7 +174,7 @@ Public Class dlgPrimaryValuesAdaption
 			  energyDirectionValid = energyDirectionValid And energyDirOutput.IsValid
 		  End If
 	  Next
-	  m_IsPulseOutputValid = energyDirectionValid
+	  m_IsPulseOutputValid = pulseOutputValid And energyDirectionValid
 	  If (energyDirectionValid) Then
 		  TabPageEnergyDirection.ImageIndex = -1
 	  Else
