@@ -177,6 +177,7 @@ Public Class dlgProfileConfig
         Dim CaptureObjectItem As Object = Nothing
         Dim ZeroBasedListPosition As Integer = 0
 
+        If IsNothing(ObjectSourceDataGridView.CurrentRow) Then Exit Sub
         CaptureObjectItem = CmdData.Tables("ProfileConfigAvailable").Rows(ObjectSourceDataGridView.CurrentRow.Index)
         ' A row is moved only when the meter list has a current row, so nothing is added to an
         ' empty list.
@@ -185,7 +186,13 @@ Public Class dlgProfileConfig
 
             ' The row is imported as a copy first, and the original is removed only
             ' afterwards.
+            CmdDataBindingSource.RaiseListChangedEvents = False
             CmdData.Tables("ProfileConfigInMeter").ImportRow(CType(CaptureObjectItem, DataRow))
+            With CmdData.Tables("ProfileConfigInMeter").Rows
+                .Item(.Count - 1)("ZeroBasedListPosition") = .Count - 1
+            End With
+            CmdDataBindingSource.RaiseListChangedEvents = True
+            CmdDataBindingSource.ResetBindings(False)
             CmdData.Tables("ProfileConfigAvailable").Rows.Remove(CType(CaptureObjectItem, DataRow))
         End If
 
@@ -198,7 +205,7 @@ Public Class dlgProfileConfig
         Dim CaptureObjectItem As Object = Nothing
         Dim ZeroBasedListPosition As Integer = 0
 
-        CaptureObjectItem = CmdData.Tables("ProfileConfigInMeter").Rows(ObjectListDataGridView.CurrentRow.Index)
+        CaptureObjectItem = CType(CmdDataBindingSource.Current, DataRowView).Row
         ZeroBasedListPosition = CInt(CType(CType(CmdDataBindingSource.Current, DataRowView).Row, CmdProfileConfigDataSet.ProfileConfigInMeterRow)("ZeroBasedListPosition"))
         ' This repeats the rule from UpdateGuiState that the first two entries cannot be
         ' removed.
@@ -315,10 +322,9 @@ Public Class dlgProfileConfig
         Dim tableRows As Integer = 0
         Dim dataBindSrc As Integer = 0
 
-        ' DefaultView.Table is the table itself, so rows are walked in storage order, not in
-        ' the sorted order.
+        ' Rows are walked in list position order, so the renumbering keeps the order shown.
         CmdData.Tables("ProfileConfigInMeter").DefaultView.Sort = "ZeroBasedListPosition ASC"
-        For Each CmdRow As CmdProfileConfigDataSet.ProfileConfigInMeterRow In CmdData.Tables("ProfileConfigInMeter").DefaultView.Table.Rows
+        For Each CmdRow As CmdProfileConfigDataSet.ProfileConfigInMeterRow In CmdData.Tables("ProfileConfigInMeter").Select("", "ZeroBasedListPosition ASC")
             ' The cell edits below raise ItemChanged themselves, and this check keeps them
             ' from starting the renumbering again.
             If e.ListChangedType <> ComponentModel.ListChangedType.ItemChanged Then
@@ -329,8 +335,8 @@ Public Class dlgProfileConfig
                 Else
                     If tableRows <= CmdData.Tables("ProfileConfigInMeter").Rows.Count Then
                         CmdRow("ZeroBasedListPosition") = dataBindSrc
-                        CmdRow("OBIS") = GetDisplayObisCode(CmdData.Tables("ProfileConfigInMeter").Rows(tableRows).Item(2).ToString)
-                        CmdRow("Register") = GetDescription(CmdData.Tables("ProfileConfigInMeter").Rows(tableRows).Item(2).ToString)
+                        CmdRow("OBIS") = GetDisplayObisCode(CmdRow.Item(2).ToString)
+                        CmdRow("Register") = GetDescription(CmdRow.Item(2).ToString)
                         CmdRow("CaptureObjectName") = CType(Strings.Left(CStr(CmdRow("CaptureObjectName")), InStrRev(CStr(CmdRow("CaptureObjectName")), ".")), String) & CStr((dataBindSrc))
                         tableRows += 1
                         dataBindSrc += 1
