@@ -29,6 +29,7 @@ Public Class dlgRangePicker2
 
     ' NORLANIA-3293
     Private IsTimeUpdating As Boolean = True
+    Private IsDateAdjusting As Boolean = False
 
     ''' <summary>
     ''' The span arithmetic uses toDate's calendar, so both controls must share the calendar that
@@ -43,7 +44,7 @@ Public Class dlgRangePicker2
         AdjustFromDateTime()
     End Sub
 
-    Private Sub rbDay_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbMonth.CheckedChanged
+    Private Sub rbDay_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rbDay.CheckedChanged
         AdjustFromDateTime()
     End Sub
 
@@ -55,6 +56,8 @@ Public Class dlgRangePicker2
         AdjustFromDateTime()
     End Sub
     Private Sub AdjustFromDateTime()
+        If IsDateAdjusting Then Exit Sub
+        IsDateAdjusting = True
         Dim newFromDate As New DateTime
         If rbDay.Checked Then
             newFromDate = toDate.CurrentCalendar.AddDays(toDate.Value, -1)
@@ -70,8 +73,11 @@ Public Class dlgRangePicker2
         ' start of 08:31.
         fromTime.Value = toTime.Value
         fromTime.Value = fromTime.Value.AddMinutes(1)
+        IsDateAdjusting = False
     End Sub
     Private Sub AdjustToDate()
+        If IsDateAdjusting Then Exit Sub
+        IsDateAdjusting = True
         Dim newToDate As New DateTime
         If rbDay.Checked Then
             newToDate = toDate.CurrentCalendar.AddDays(fromDate.Value, 1)
@@ -81,6 +87,7 @@ Public Class dlgRangePicker2
             newToDate = toDate.CurrentCalendar.AddMonths(fromDate.Value, 1)
         End If
         toDate.Value = newToDate
+        IsDateAdjusting = False
     End Sub
 
     Public Function GetToDate() As String Implements IRangePickerDialog.GetToDate
