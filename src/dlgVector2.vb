@@ -215,7 +215,7 @@ Public Class dlgVector2
         Get
             Dim sId As String = ""
 
-            If (Not IsNothing(GuiCmdHeader)) Then
+            If (Not IsNothing(GuiCmdHeader) AndAlso Not IsNothing(GuiCmdHeader.DeviceInfo) AndAlso Not String.IsNullOrEmpty(GuiCmdHeader.DeviceInfo.DeviceID)) Then
                 sId = GuiCmdHeader.DeviceInfo.DeviceID
 
                 ' Slash, backslash and dot become underscores because the id is used in the file
