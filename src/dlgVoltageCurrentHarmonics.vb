@@ -362,6 +362,7 @@ Public Class dlgVoltageCurrentHarmonics
                 With crtDipTable.Series(i)
                     'do NOT modify the color, the serie color
                     objColor = .Points(j - 1).Color
+                    If objColor.IsEmpty Then objColor = .Color
                     ' The pair -1/-1 resets every point to full opacity. Any other input dims all
                     ' points to alpha 50 except the selected ones.
                     If -1 = rowIndex AndAlso -1 = columnIndex Then
@@ -382,7 +383,7 @@ Public Class dlgVoltageCurrentHarmonics
 
                     End If
                     ' Only the alpha channel changes here. The red, green and blue parts are
-                    ' carried over from the point's own colour.
+                    ' carried over from the point's own colour, or the series colour if it has none.
                     .Points(j - 1).Color = Color.FromArgb(alpha, objColor.R, objColor.G, objColor.B)
                 End With
             Next
@@ -563,9 +564,11 @@ Public Class dlgVoltageCurrentHarmonics
 
     Private Sub GetFormImage()
         ' The bitmap covers the whole form, including its border and title bar.
+        If Me.FormImage IsNot Nothing Then Me.FormImage.Dispose()
         Me.FormImage = New Bitmap(Me.Width, Me.Height)
         Me.DrawToBitmap(Me.FormImage, New Rectangle(0, 0, Me.Width, Me.Height))
         Dim g As Graphics = Graphics.FromImage(Me.FormImage)
+        g.Dispose()
     End Sub
 
     Private Sub crtDipTable_GetToolTipText(ByVal sender As Object, ByVal e As System.Windows.Forms.DataVisualization.Charting.ToolTipEventArgs)
