@@ -102,7 +102,7 @@ Public Class DynCheckBox
         ' One ToolTip is created on first use and reused, so a later call replaces the text
         ' instead of adding a second tip.
         If (m_ToolTip Is Nothing) Then
-            m_ToolTip = New ToolTip()
+            m_ToolTip = New ToolTip(components)
         End If
         m_ToolTip.SetToolTip(Me, sToolTip)
     End Sub
@@ -750,6 +750,7 @@ Public Class DynTabPage
 #End Region
 #Region "scanning"
         For Each ctrl As Control In rControl
+            tmpString = String.Empty
             ' Only DynTextBox and DynComboBox report errors; other controls are searched only for
             ' their children.
             If TypeOf ctrl Is DynTextBox Then
