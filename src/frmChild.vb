@@ -254,8 +254,8 @@ Partial Public Class frmChild
             ' tip.
             If ht.Column = -1 OrElse ht.Row = -1 Then
                 sToolTipText = String.Empty
-                sRow = 0
-                sColumn = 0
+                sRow = -1
+                sColumn = -1
             Else
 
                 ' Staying on the same cell while the tip is active returns early, so moving within
@@ -290,7 +290,7 @@ Partial Public Class frmChild
                                 If Me.IsClassDefinitionRowBased Then
                                     ' Row-based tables must carry the columns OBIS, DisplayValue,
                                     ' Class and ValueAttributeIndex. A missing one throws, and the
-                                    ' empty Catch below then leaves the tip as it was.
+                                    ' Catch below then hides the tip.
                                     Dim rOBIS As Object = CType(DataGrid1.DataSource, DataTable).Rows(sRow).Item("OBIS")
                                     Dim rDisplayValue As Object = CType(DataGrid1.DataSource, DataTable).Rows(sRow).Item("DisplayValue")
                                     Dim rClassID As Object = CType(DataGrid1.DataSource, DataTable).Rows(sRow).Item("Class")
@@ -354,10 +354,10 @@ Partial Public Class frmChild
                                         Select Case rHeaderInfo.Unit
                                             Case "Class 8"
                                                 If sText.LastIndexOf(")") - sText.LastIndexOf("(") = 3 Then
-                                                    ' Passes the two characters after the first "(".
-                                                    ' With a single "(" this equals the part checked
-                                                    ' above, e.g. "xx(AB)" gives "AB".
-                                                    sToolTipText = m_EventAnalyser.GetAnalyserText(sText.Substring(sText.IndexOf("(") + 1, 2), 2, sCaption, iRoot, m_DeviceInfo, True)
+                                                    ' Passes the two characters after the last "(",
+                                                    ' which is the part checked above, e.g. "xx(AB)"
+                                                    ' gives "AB".
+                                                    sToolTipText = m_EventAnalyser.GetAnalyserText(sText.Substring(sText.LastIndexOf("(") + 1, 2), 2, sCaption, iRoot, m_DeviceInfo, True)
                                                 Else
                                                     sToolTipText = m_EventAnalyser.GetAnalyserText(sText, sText.Length(), sCaption, iRoot, m_DeviceInfo, True)
                                                 End If
@@ -376,13 +376,14 @@ Partial Public Class frmChild
                                 ' it is wider than the cell.
                                 If String.IsNullOrEmpty(sToolTipText) Then
                                     Dim oBound As Rectangle = Me.DataGrid1.GetCellBounds(sRow, sColumn)
-                                    Dim gGraphics As Graphics = Me.DataGrid1.CreateGraphics
-                                    Dim drawString As SizeF = gGraphics.MeasureString(sText, DataGrid1.Font)
-                                    Dim gw As Integer = oBound.Width()
-                                    Dim fw As Single = drawString.Width()
-                                    If CInt(fw) > gw Then
-                                        sToolTipText = sText
-                                    End If
+                                    Using gGraphics As Graphics = Me.DataGrid1.CreateGraphics
+                                        Dim drawString As SizeF = gGraphics.MeasureString(sText, DataGrid1.Font)
+                                        Dim gw As Integer = oBound.Width()
+                                        Dim fw As Single = drawString.Width()
+                                        If CInt(fw) > gw Then
+                                            sToolTipText = sText
+                                        End If
+                                    End Using
                                 End If
 
                             Case System.Windows.Forms.DataGrid.HitTestType.ColumnHeader
@@ -408,6 +409,7 @@ Partial Public Class frmChild
                 sToolTip.Active = False
             End If
         Catch
+            sToolTip.Active = False
         End Try
     End Sub
 
@@ -443,6 +445,7 @@ Partial Public Class frmChild
         ' template through this reference.
         m_MainWindow = CType(Me.ParentForm, dMAP110)
         Me.ActivateGrid()
+        MyBase.OnLoad(e)
     End Sub
 
     Public Sub DisplayAsGrid()
@@ -525,7 +528,7 @@ Partial Public Class frmChild
                         excelProxy.PageSetupLeftHeader = m_DeviceInfo.DlmsDeviceId
                         ' The right header is set only when both dates are present.
                         If Not String.IsNullOrEmpty(sFromDate) And Not String.IsNullOrEmpty(sToDate) Then
-                            excelProxy.PageSetupRightHeader = "from" & sFromDate & " to " & sToDate
+                            excelProxy.PageSetupRightHeader = "from " & sFromDate & " to " & sToDate
                         End If
                         excelProxy.ChangeActiveWorksheetName(Me.GetFileName())
 
@@ -631,9 +634,11 @@ Partial Public Class frmChild
         If Not String.IsNullOrEmpty(strVisibleValue) Then
             ' Takes everything between the last "(" and the last ")". For "12 (0A1F)", "(" is at 3
             ' and ")" at 8, so the length is 8 - 3 - 1 = 4, giving "0A1F". Text without
-            ' parentheses gives a length of -1, and Substring then throws.
+            ' parentheses gives a length of -1 and is returned as it is.
             iLength = strVisibleValue.LastIndexOf(")") - strVisibleValue.LastIndexOf("(") - 1
-            strVisibleValue = strVisibleValue.Substring(strVisibleValue.LastIndexOf("(") + 1, iLength)
+            If iLength >= 0 Then
+                strVisibleValue = strVisibleValue.Substring(strVisibleValue.LastIndexOf("(") + 1, iLength)
+            End If
         End If
 
         Return strVisibleValue
