@@ -545,6 +545,40 @@ Public Class TouTests
     End Sub
 
     ''' <summary>
+    ''' The meter's special days have no year; copied and pasted through the context menu, they are
+    ''' all kept.
+    ''' </summary>
+    <Fact>
+    Public Sub SpecialDaysWithoutAYearCopiedAndPastedAreKept()
+        Dim shown As New List(Of String)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim dlg As TouDlg = TryCast(f, TouDlg)
+                If dlg Is Nothing Then Return False
+                Dim days As NORLANIA.MAP.Common.TOUData.SPECIAL_DAYDataTable = dlg.TouData.SPECIAL_DAY
+                Dim text As Func(Of String) = Function() String.Join(";", days.Select(Function(r) r.DayMonth.ToString("MM-dd") & "|" & r.DayTable & "|" & r.IsYearNull()))
+                shown.Add(text())
+                dlg.SpecialDayTableCtrl.MenuItemCopy.PerformClick()
+                dlg.SpecialDayTableCtrl.MenuItemPaste.PerformClick()
+                shown.Add(text())
+                f.DialogResult = DialogResult.Cancel
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+        Assert.Equal(2, shown.Count)
+        Assert.Contains("|True", shown(0))
+        Assert.DoesNotContain("|False", shown(0))
+        Assert.Equal(shown(0), shown(1))
+    End Sub
+
+    ''' <summary>
     ''' An emptied standing charge of the tariff dialog is refused on leaving the field: it is marked
     ''' with the error, and the charge written and read back is the one before.
     ''' </summary>
