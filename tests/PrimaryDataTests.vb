@@ -149,6 +149,30 @@ Public Class PrimaryDataTests
     End Sub
 
     <Fact>
+    Public Sub PrimaryDataRefusesAPulseWeightWhosePulseConstantRoundsToZero()
+        Dim shown As String = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgPrimaryDataAdaption)(
+            Sub(d)
+                ' 5000 per pulse lies within the weights up to 20000, but gives the constant 1000 / 5000 = 0.2, rounded to 0.
+                Dim pulse As ctrlPDAPulseOutput = d.ctrlPulseOutput1
+                pulse.ComboBoxPulseUnit.SelectedIndex = 0
+                pulse.TextBoxPulse.Text = "5000"
+                PressEnter(pulse.TextBoxPulse)
+                shown = pulse.ErrorProviderPulseOutput.GetError(pulse.TextBoxPulse) & "|" & d.ButtonOk.Enabled
+                d.ButtonCancel.PerformClick()
+            End Sub))
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                SetUserGroup(main, LicenseClass.UserGroups.Professional)
+                RunCommand(main, PDA, GuiCmdBase.CommandTypes.WriteCmd)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+        Assert.Equal(MessageCenter.GetMessage("IDS_PVA_RANGE_ERR") & "|False", shown)
+    End Sub
+
+    <Fact>
     Public Sub PrimaryDataCalculatesThePowersAndRefusesVoltagePulseConstantAndLossOutOfRange()
         Dim shown As New List(Of String)
         Dim errors As New List(Of String)
