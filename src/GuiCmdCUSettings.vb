@@ -205,7 +205,7 @@ Public Class GuiCmdCUSettings
 
                         Case "TCPIP"
                             If (k = 2) Then
-                                AddTabPage(Devcfg.Length - k, CInt(Devcfg.Substring(k, 1)))
+                                AddTabPage(Devcfg.Length - k, CInt(Devcfg.Substring(k, 1)), m_CmdValueKeyValue)
                             End If
 
                         ' Any other option, including an empty one, adds a tab for every
