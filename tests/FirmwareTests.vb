@@ -579,6 +579,29 @@ Public Class FirmwareTests
     End Sub
 
     <Fact>
+    Public Sub TheSegmentDownloadV2RefusesACodeFileOfTheWrongSizeAndNamesTheSizeTheMeterReserved()
+        Dim lImage As String = Nothing
+        Dim lShortCode As String = WriteCodeFile("FW-4.04", 7, lImage)
+        Dim lRun As New DownloadRun
+        Try
+            Using watcher As New ModalFormWatcher(AnsweringDownload(lShortCode, Nothing, lRun))
+                Dim main As dMAP110 = StartMainWindow(watcher)
+                SetUserGroup(main, LicenseClass.UserGroups.Engineering)
+                Try
+                    RunCommand(main, "FirmwareDownloadV2", GuiCmdBase.CommandTypes.ExecuteCmd)
+                    ' 7 segments in the file, where the meter reserved 8.
+                    Assert.Equal("Failed", lRun.States("InitiateDownload"))
+                    Assert.Matches(" 7 .* 8$", lRun.Messages("InitiateDownload"))
+                Finally
+                    CloseMainWindow(main)
+                End Try
+            End Using
+        Finally
+            File.Delete(lShortCode)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FirmwareInformationShowsTheFirmwareTheMeterActivatedLast()
         Dim lImage As String = Nothing
         Dim lCode As String = WriteCodeFile("FW-2.05", 8, lImage)
