@@ -183,7 +183,7 @@ Public Class GuiCmdImageTransferBulkPicasso
     ''' <summary>
     ''' An empty or whitespace setting is returned unchanged. A bare "*.img" or "*.hfz", or a
     ''' folder that no longer exists, gives "*.img" in the versioned user documents folder.
-    ''' Otherwise the stored path is returned.
+    ''' Otherwise the stored path is returned if the file exists, else "*.img" in its folder.
     ''' </summary>
     Public Function GetImageFileName() As String
         Dim fullPathImageFileName As String = String.Empty
@@ -196,7 +196,7 @@ Public Class GuiCmdImageTransferBulkPicasso
         If String.IsNullOrEmpty(imageFileName) OrElse "*.img" = imageFileName OrElse "*.hfz" = imageFileName OrElse (Not System.IO.Directory.Exists(path)) Then
             fullPathImageFileName = System.IO.Path.Combine(AppDataPath.VersionedUserDocuments, defaultFileName)
         Else
-            If Not System.IO.File.Exists(imageFileName) AndAlso Not System.IO.Directory.Exists(path) Then
+            If Not System.IO.File.Exists(imageFileName) Then
                 fullPathImageFileName = System.IO.Path.Combine(path, "*.img")
             Else
                 fullPathImageFileName = imageFileName

@@ -212,8 +212,8 @@ Public Class GuiCmdImageTransferBulkPicassoV1
     ''' <summary>
     ''' Returns the saved bulk file selection. An empty or whitespace setting is returned
     ''' unchanged. "*.img", "*.hfz" or a path whose directory does not exist gives "*.img" in
-    ''' the versioned user documents folder. Otherwise the saved path is returned as is, e.g.
-    ''' "C:\fw\a.img" when C:\fw exists.
+    ''' the versioned user documents folder. Otherwise the saved path is returned if the file
+    ''' exists, else "*.img" in its directory.
     ''' </summary>
     Public Function GetImageFileName() As String
         Dim tmpFileName As String = String.Empty
@@ -225,7 +225,7 @@ Public Class GuiCmdImageTransferBulkPicassoV1
             Dim selectedFile As String = "*.img"
             If String.IsNullOrEmpty(tmpFileName) OrElse "*.img" = tmpFileName OrElse "*.hfz" = tmpFileName OrElse Not Directory.Exists(tmpDirectory) Then
                 selectedFile = Path.Combine(NORLANIA.General.Common.AppDataPath.VersionedUserDocuments, "*.img")
-            ElseIf File.Exists(tmpFileName) OrElse Directory.Exists(tmpDirectory) Then
+            ElseIf File.Exists(tmpFileName) Then
                 selectedFile = tmpFileName
             Else
                 selectedFile = Path.Combine(tmpDirectory, "*.img")

@@ -178,8 +178,8 @@ Public Class GuiCmdImageTransferPicassoE355 : Inherits GuiCmdWpfFeatureWizardDia
   ''' <summary>
   ''' The stored path is chosen per image type, and type None uses the general setting. If the path
   ''' is empty, equals "*.img", or its directory does not exist, the result is "*.img" under
-  ''' VersionedUserDocuments. Otherwise the stored path is returned unchanged, whether or not the
-  ''' file itself exists.
+  ''' VersionedUserDocuments. Otherwise the stored path is returned if the file exists, else
+  ''' "*.img" in its directory.
   ''' </summary>
   Public Function GetImageFileName() As String
     Dim lFilePath As String = Global.NORLANIA.dMAP110.Client.Forms.My.MySettings.Default.Tool_FirmwareFileSelection
@@ -195,7 +195,7 @@ Public Class GuiCmdImageTransferPicassoE355 : Inherits GuiCmdWpfFeatureWizardDia
     If (String.IsNullOrEmpty(lFilePath) OrElse "*.img" = lFilePath OrElse Not System.IO.Directory.Exists(lDir)) Then
       lFilePathAndName = Path.Combine(AppDataPath.VersionedUserDocuments, "*.img")
     Else
-      If File.Exists(lFilePath) OrElse Directory.Exists(lDir) Then
+      If File.Exists(lFilePath) Then
         lFilePathAndName = lFilePath
       Else
         lFilePathAndName = Path.Combine(lDir, "*.img")

@@ -226,13 +226,12 @@ Public Class GuiCmdImageTransferVader
         Dim lDirectory As String = If(String.IsNullOrEmpty(lImageFileName), String.Empty, System.IO.Path.GetDirectoryName(lImageFileName))
         Dim lResult As String = "*.img"
         ' An empty name, a plain "*.img" or a missing folder falls back to "*.img" in the
-        ' versioned user documents folder. Otherwise the saved path is returned as it is. For
-        ' example, C:\Fw\a.img is returned while C:\Fw exists, even if the file itself is
-        ' gone.
+        ' versioned user documents folder. Otherwise the saved path is returned if the file
+        ' exists, else "*.img" in its folder.
         If String.IsNullOrEmpty(lImageFileName) OrElse "*.img" = lImageFileName OrElse Not IO.Directory.Exists(lDirectory) Then
             lResult = IO.Path.Combine(General.Common.AppDataPath.VersionedUserDocuments, "*.img")
         Else
-            If IO.File.Exists(lImageFileName) OrElse IO.Directory.Exists(lDirectory) Then
+            If IO.File.Exists(lImageFileName) Then
                 lResult = lImageFileName
             Else
                 lResult = IO.Path.Combine(lDirectory, "*.img")
