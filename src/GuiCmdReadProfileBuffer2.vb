@@ -245,6 +245,7 @@ Public Class GuiCmdReadProfileBuffer2
     ' Parameters are read again from the header on each call, so the feature gets the current
     ' set.
     Me.m_CommandParameters = Me.GetParameters(CmdHeader.Parameters)
+    Me.m_CommandParameters.Add("CommandType", Me.CommandType.ToString())
     If (Me.m_DeviceInfo.IsE355Family(Me.m_DeviceInfo.ModelId, 1, 1)) Then
       Me.Feature = New E355ProfileBufferFeature(aFeatureTitle, _
                                                 Me.WpfDeviceInformation, _
