@@ -148,6 +148,13 @@ Public Class GuiCmdIECEventLog
             If n.Name = "MaskDlmsId" Then
                 DeviceInfos = New DeviceInformation(n.Value, DeviceInfos.ModelId, DeviceInfos.Firmware, DeviceInfos.ConfigId, DeviceInfos.SoftwareConfigId, DeviceInfos.TransmittingContacts)
             ElseIf n.Name = "MyValue" Then
+                oErrorCodes = New Collection
+                oHDS = New DataSet("Header")
+                oDS = New DataSet("Data")
+                oHDS.Tables.Add("t")
+                oHDT = oHDS.Tables(0)
+                oDS.Tables.Add("t")
+                oDT = oDS.Tables(0)
                 Dim dataPart As String = n.Value
                 ' CR and LF are removed so that records are split on "P.98" alone.
                 dataPart = dataPart.Replace(Chr(10), "")
