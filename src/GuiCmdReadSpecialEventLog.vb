@@ -48,6 +48,7 @@ Public Class GuiCmdReadSpecialEventLog
             NewChild = m_frmActiveChild
         Else
             sHistCmd = sHistCmd & vbCrLf & MessageCenter.GetMessage("IDS_NoData")
+            m_frmActiveChild.Dispose()
         End If
 
         CommandMessage = CommandMessage & vbTab & sHistCmd
