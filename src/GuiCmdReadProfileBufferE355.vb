@@ -362,10 +362,6 @@ Public Class GuiCmdReadProfileBufferE355
                 ' converter has been loaded into the header.
                 If Me.MAP110Client.BlCommandManager.LoadConverterToCmdHeader(CmdHeader, DeviceInfos, False) Then
 
-                    ' The load path uses its own host dialog. ExecuteCommand uses the one set
-                    ' up by InitDialog.
-                    Dim lWpfHostDlg As WPFHost = New WPFHost(False)
-
                     Me.CmdHeader.InitializeModelObjectMappings(CmdData)
 
                     ' get attributes
@@ -445,6 +441,9 @@ Public Class GuiCmdReadProfileBufferE355
                             Throw New MAPException("IDS_NoDevice", MAPException.ExceptionInfoTypes.Information)
                         End If
 
+                        ' The load path uses its own host dialog. ExecuteCommand uses the one set
+                        ' up by InitDialog.
+                        Dim lWpfHostDlg As WPFHost = New WPFHost(False)
                         CType(lWpfHostDlg.WPFElementHost, System.Windows.Forms.Integration.ElementHost).Child = CType(Feature, E355ProfileBufferFeature).BufferView
                         lWpfHostDlg.PanelButtons.Visible = False
 
