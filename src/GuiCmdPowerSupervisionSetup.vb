@@ -42,9 +42,9 @@ Public Class GuiCmdPowerSupervisionSetup
 			' Read commands only; writes keep the visibility from InitFeatureBase.
 			featureControl.Visibility = DeviceDocTreeDataSet.VisibilityStates.Visible
 		End If
-		' Nothing when no feature matched; True is still returned.
+		' Nothing when no feature matched; False is then returned.
 		Feature = featureControl
-		Return True
+		Return Not IsNothing(featureControl)
 	End Function
 
 	''' <summary>
