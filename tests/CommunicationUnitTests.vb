@@ -145,6 +145,29 @@ Public Class CommunicationUnitTests
     End Sub
 
     <Fact>
+    Public Sub SmsTestIsReadyWhenTheEnabledControlValueHasAHexLetter()
+        Dim ready As Boolean = False
+        Using watcher As New ModalFormWatcher(Function(f As Form)
+                                                  Dim dialog As dlgSMSTest = TryCast(f, dlgSMSTest)
+                                                  If dialog Is Nothing OrElse Not dialog.btnStatus.Enabled Then Return False
+                                                  ready = True
+                                                  dialog.btnClose.PerformClick()
+                                                  Return True
+                                              End Function)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                ' 0B: bit 0 (SMS enabled) is set.
+                CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter.SetValue("SMSTest", "SmsControl", "0B")
+                Dim logged As String = RunCommand(main, "SMSTest", GuiCmdBase.CommandTypes.ExecuteCmd)
+                Assert.True(ready)
+                Assert.DoesNotContain(main.CommandAndTreeTextManager.GetCommandText("SMSTest", GuiCmdBase.CommandTypes.ExecuteCmd, dMAP110CommandAndTreeTextManager.TextTypes.ERROR_TEXT), logged)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ProtocolConverterTellsTheProtocolOfAChannelFromClassAndLogicalName()
         Dim device As New DeviceInformation("NLA0012345678901", "D12", "D12.03", "0102030405")
         Dim channel1 As New clsProtocolConverter("CHANNEL1", device)
