@@ -312,7 +312,7 @@ Partial Public Class TCPIPControl
                 CType(Me.m_ComSettingsType, TimeWindowControl).WindowType = TimeWindowControl.WindowTypes.CommWindow
                 Me.m_MyDynTabPage.Text = My.Resources.CUStringResource.CommWindow
             End If
-            Me.m_MyDynTabPage.Init(Me.m_MyDynTabPage.TabIndex + 1, Me.m_ComSettingsType)
+            Me.m_MyDynTabPage.Init(Me.grpCommSettings.Parent.TabIndex + 1, Me.m_ComSettingsType)
             CType(Me.m_Dlg, dlgCommUnitSettings).tabCUSettings.Controls().Add(Me.m_MyDynTabPage)
             Me.m_ComSettingsType.SetDeviceInfo(Me.m_DeviceInfo)
             CType(Me.m_ComSettingsType, TimeWindowControl).InitType(Me.m_MyDynTabPage, Me.m_Translation, Me.m_Dlg)
