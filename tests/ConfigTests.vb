@@ -406,6 +406,25 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
+    Public Sub ALongNumberTypedAsTheDifOfAnE355MBusRegisterShowsNoHexValue()
+        Dim shown As String = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgMBusConfigurationVADER)(
+            Sub(d)
+                Dim register As MBusRegisterControlVADER = DirectCast(d.TabControl1.TabPages(1).Controls(0), MBusRegisterControlVADER)
+                register.cboMBusValue.SelectedIndex = 0
+                register.tbDIF.Text = "123456789012"
+                shown = register.lblDIFInfo.Text
+                d.Cancel_Button.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter.ModelId = "E355A01"
+                                        RunCommand(main, "MBusConfig1", GuiCmdBase.CommandTypes.WriteCmd)
+                                    End Sub)
+        End Using
+        Assert.Equal("0x", shown)
+    End Sub
+
+    <Fact>
     Public Sub CommunicationSettingsWrittenWithOkAreReadBack()
         Dim shown As String = Nothing
         Using watcher As New ModalFormWatcher(Answer(Of dlgMeterCommunicationSettings)(
