@@ -123,6 +123,28 @@ Public Class PrimaryDataTests
     End Sub
 
     <Fact>
+    Public Sub PrimaryDataOfAThreeWireMeterShowsTheLossesPerPhaseAndAChangedResistanceIsReadBack()
+        Dim shown As String = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgPrimaryDataAdaption)(
+            Sub(d)
+                shown = d.ctrlLosses.TextBoxActiveIronRes.Text & "|" & d.ctrlLosses.TextBoxActiveCopperRes.Text
+                d.ctrlLosses.TextBoxActiveIronRes.Text = "60"
+                d.ButtonOk.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main, meter)
+                                        meter.Firmware = "E650.02"
+                                        meter.ModelId = "E650F05"
+                                        Assert.Contains("Primary data written.", RunCommand(main, PDA, GuiCmdBase.CommandTypes.WriteCmd))
+                                        Assert.Equal("120000", meter.GetValue(PDA, "ActiveIronResistor"))
+                                        RunCommand(main, PDA, GuiCmdBase.CommandTypes.ReadCmd)
+                                        Assert.Equal("60", DirectCast(ResultWindow(main), dlgPrimaryDataAdaption).ctrlLosses.TextBoxActiveIronRes.Text)
+                                    End Sub)
+        End Using
+        ' Two measuring elements (E650F05): the meter's 100 kOhm and 0.5 Ohm show as 50 kOhm and 0.333 Ohm.
+        Assert.Equal("50|0.333", shown)
+    End Sub
+
+    <Fact>
     Public Sub PrimaryDataOfTheStartingMeterWithoutPrimaryValuesIsReadAndAChangedPulseConstantIsReadBack()
         ' The meter the program starts with (model D12) has no primary values: the dialog leaves
         ' the transformer page out and shows the pulse outputs.
