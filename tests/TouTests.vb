@@ -777,4 +777,34 @@ Public Class TouTests
         End Using
     End Sub
 
+    ''' <summary>On an Advantis unit an active calendar name out of 0..255 keeps OK off, also after a valid passive name.</summary>
+    <Fact>
+    Public Sub AnInvalidActiveNameKeepsOkOffAfterAValidPassiveName()
+        Dim okEnabled As New List(Of Boolean)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim dlg As TouDlg = TryCast(f, TouDlg)
+                If dlg Is Nothing Then Return False
+                Dim validate As Reflection.MethodInfo = GetType(Control).GetMethod("OnValidating", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                dlg.IDactive.Text = "300"
+                validate.Invoke(dlg.IDactive, {New ComponentModel.CancelEventArgs()})
+                okEnabled.Add(dlg.cmdOk.Enabled)
+                dlg.IDpassive.Text = "5"
+                validate.Invoke(dlg.IDpassive, {New ComponentModel.CancelEventArgs()})
+                okEnabled.Add(dlg.cmdOk.Enabled)
+                f.DialogResult = DialogResult.Cancel
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter.ModelId = "T23"
+                RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+        Assert.Equal({False, False}, okEnabled)
+    End Sub
+
 End Class
