@@ -820,6 +820,8 @@ Public Class dMAP110SpecialEventHeaderModel
               ' As with the numbers above, text is produced only for String columns.
               If GetType(String) Is GridData.Items.Columns(aDataColumnIndex).DataType Then
                 viColumnValue = viIntValue.ToString(CultureInfo.InvariantCulture)
+              Else
+                viColumnValue = viIntValue
               End If
           End Select
 
