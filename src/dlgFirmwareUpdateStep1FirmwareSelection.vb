@@ -69,7 +69,7 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelection
     End Sub
 
     Protected Overrides Function ValidateStep() As Boolean
-        Me.errDialogNotCompleted.Dispose()
+        Me.errDialogNotCompleted.Clear()
         Dim LOK As Boolean = True
 
         ' A FileError value not listed below leaves the message empty, which clears the icon but
