@@ -161,11 +161,12 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelection
         If String.IsNullOrWhiteSpace(filename) Then
             Exit Sub
         End If
+        Dim isValidPath As Boolean = filename.IndexOfAny(Path.GetInvalidPathChars()) < 0
         ' Only text with a directory part is split into Tag and Text. Setting Text below raises
         ' TextChanged again with a bare name, which skips this block and ends the recursion. For
         ' example, typing "C:\fw\abc" when "C:\fw\abc.img" exists gives Tag "C:\fw" and Text
         ' "abc.img".
-        If Not String.IsNullOrWhiteSpace(Path.GetDirectoryName(filename)) Then
+        If isValidPath AndAlso Not String.IsNullOrWhiteSpace(Path.GetDirectoryName(filename)) Then
             If Not File.Exists(filename) Then
                 If File.Exists(filename + ".img") Then
                     filename &= ".img"
@@ -184,7 +185,7 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelection
 
             End If
         End If
-        If File.Exists(Me.ImageFileName) Then
+        If isValidPath AndAlso File.Exists(Me.ImageFileName) Then
             Me.errDialogNotCompleted.SetError(Me.txtImageFileSelection, "")
         Else
             Me.errDialogNotCompleted.SetError(Me.txtImageFileSelection, My.Resources.Resources.IDS_FUP_FILE_DOES_NOT_EXIST)
