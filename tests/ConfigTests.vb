@@ -256,6 +256,29 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
+    Public Sub DisplaySequenceKeepsTheOrderTheUserMovedWhenAnEntryIsRemovedAndAnotherAdded()
+        Using watcher As New ModalFormWatcher(Answer(Of dlgDisplaySequences)(
+            Sub(d)
+                ' 1-0:2.8.0 is moved above 1-0:1.8.0, then 0-0:1.0.0 is removed and 1-0:3.8.0 added.
+                d.ObjectListDataGridView.CurrentCell = d.ObjectListDataGridView.Rows(2).Cells(0)
+                d.MoveUpButton.PerformClick()
+                d.ObjectListDataGridView.CurrentCell = d.ObjectListDataGridView.Rows(0).Cells(0)
+                d.RemoveButton.PerformClick()
+                d.ObjectSourceDataGridView.CurrentCell = d.ObjectSourceDataGridView.Rows(0).Cells(0)
+                d.AddButton.PerformClick()
+                d.OK_Button.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        RunCommand(main, "DisplaySequences", GuiCmdBase.CommandTypes.WriteCmd)
+                                        RunCommand(main, "DisplaySequences", GuiCmdBase.CommandTypes.ReadCmd)
+                                        Dim result As dlgDisplaySequences = DirectCast(ResultWindow(main), dlgDisplaySequences)
+                                        Assert.Equal({"1-0:2.8.0*255", "1-0:1.8.0*255", "1-0:3.8.0*255"},
+                                                     (From r As DataGridViewRow In result.ObjectListDataGridView.Rows Select CStr(r.Cells("OBIS").Value)).ToArray())
+                                    End Sub)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub EnergyRegisterOfTheSecondLedIsChosenFromTheMetersRegistersWithoutSummations()
         Dim offered As String() = Nothing
         Using watcher As New ModalFormWatcher(Answer(Of dlgEnergyReg2LED)(
