@@ -86,6 +86,21 @@ Public Class ClockTests
     End Sub
 
     <Fact>
+    Public Sub AClockSynchronisationWindowTheListDoesNotOfferIsMarkedWhenRead()
+        Using watcher As New ModalFormWatcher(Function(f) False)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter.SetValue("ClockSynchronisation", "SynchronisationWindow", "45")
+                RunCommand(main, "ClockSynchronisation", GuiCmdBase.CommandTypes.ReadCmd)
+                Dim shown As dlgClockSynchronisation = Assert.IsType(Of dlgClockSynchronisation)(ResultWindow(main))
+                Assert.Contains("45", shown.SynchronisationWindowError)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DaylightSavingSettingsAreWrittenAndReadBackAndAnInvalidDeviationKeepsOkDisabled()
         Dim okWithBadDeviation As Boolean = True
         Dim answer As Func(Of Form, Boolean) =
