@@ -226,7 +226,7 @@ Public Class DynComboBox
 #Region "method"
     Public Sub SetToolTip(ByVal sToolTip As String) Implements IDynForms.SetToolTip
         If (m_ToolTip Is Nothing) Then
-            m_ToolTip = New ToolTip()
+            m_ToolTip = New ToolTip(components)
         End If
         m_ToolTip.SetToolTip(Me, sToolTip)
     End Sub
@@ -329,7 +329,7 @@ Public Class DynForm
 #Region "method"
     Public Sub SetToolTip(ByVal sToolTip As String) Implements IDynForms.SetToolTip
         If (mToolTip Is Nothing) Then
-            mToolTip = New ToolTip()
+            mToolTip = New ToolTip(components)
         End If
         mToolTip.SetToolTip(Me, sToolTip)
     End Sub
@@ -427,7 +427,7 @@ Public Class DynLabel
 #Region "method"
     Public Sub SetToolTip(ByVal sToolTip As String) Implements IDynForms.SetToolTip
         If (m_ToolTip Is Nothing) Then
-            m_ToolTip = New ToolTip()
+            m_ToolTip = New ToolTip(components)
         End If
         m_ToolTip.SetToolTip(Me, sToolTip)
     End Sub
@@ -526,7 +526,7 @@ Public Class DynRadioButton
 #Region "method"
     Public Sub SetToolTip(ByVal sToolTip As String) Implements IDynForms.SetToolTip
         If (mToolTip Is Nothing) Then
-            mToolTip = New ToolTip()
+            mToolTip = New ToolTip(components)
         End If
         mToolTip.SetToolTip(Me, sToolTip)
     End Sub
@@ -644,7 +644,7 @@ Public Class DynTextBox
 #Region "method"
     Public Sub SetToolTip(ByVal sToolTip As String) Implements IDynForms.SetToolTip
         If (m_ToolTip Is Nothing) Then
-            m_ToolTip = New ToolTip()
+            m_ToolTip = New ToolTip(components)
         End If
         m_ToolTip.SetToolTip(Me, sToolTip)
     End Sub
