@@ -609,6 +609,7 @@ Public Class frmChildSpecialEventLog
         mainwindow = CType(Me.ParentForm, dMAP110)
 
         ActivateGrid()
+        MyBase.OnLoad(e)
     End Sub
 
     Protected Overrides Sub WriteTextContent(ByRef sw As System.IO.StreamWriter)
