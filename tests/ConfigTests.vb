@@ -72,6 +72,39 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
+    Public Sub IntegrationPeriodRefusesADetentTimeTooLongForANumber()
+        Dim okEnabled As Boolean = True
+        Using watcher As New ModalFormWatcher(Answer(Of dlgIntegrationPeriod)(
+            Sub(d)
+                d.cbLockDetentTime.Checked = False
+                d.DetentTime.Text = "99999999999"
+                okEnabled = d.cmdOk.Enabled
+                d.cmdCancel.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main) RunCommand(main, "IntegrationPeriod", GuiCmdBase.CommandTypes.WriteCmd))
+        End Using
+        Assert.False(okEnabled)
+    End Sub
+
+    <Fact>
+    Public Sub IntegrationPeriodChangedOnAMeterWithALoadProfileWarnsThatTheProfileIsReset()
+        Using watcher As New ModalFormWatcher(Answer(Of dlgIntegrationPeriod)(
+            Sub(d)
+                d.PeriodLength.SelectedValue = 30
+                ' Clicked after the watcher's turn, so that it answers the warning.
+                d.BeginInvoke(Sub() d.cmdOk.PerformClick())
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        Dim meter As NORLANIA.dMAP110.Server.SimulatedMeter = CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter
+                                        meter.ModelId = "E355A01"
+                                        meter.Firmware = "E355.01"
+                                        RunCommand(main, "IntegrationPeriod", GuiCmdBase.CommandTypes.WriteCmd)
+                                    End Sub)
+            Assert.Contains(MessageCenter.GetMessage("IDS_WARNING_INTERATION_PERIOD"), watcher.Messages)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CapturePeriodWrittenWithOkIsReadBack()
         Using watcher As New ModalFormWatcher(Answer(Of dlgCapturePeriods)(
             Sub(d)
@@ -217,6 +250,26 @@ Public Class ConfigTests
             WithMainWindow(watcher, Sub(main) RunCommand(main, "ProfileConfig", GuiCmdBase.CommandTypes.WriteCmd))
         End Using
         Assert.Equal({"0:False", "1:False", "2:True", "0:False"}, states)
+    End Sub
+
+    <Fact>
+    Public Sub ProfileConfigKeepsAMovedObjectInPlaceWhenAnotherIsAdded()
+        Using watcher As New ModalFormWatcher(Answer(Of dlgProfileConfig)(
+            Sub(d)
+                d.ObjectListDataGridView.CurrentCell = d.ObjectListDataGridView.Rows(3).Cells(0)
+                d.MoveUpButton.PerformClick()
+                d.ObjectSourceDataGridView.CurrentCell = d.ObjectSourceDataGridView.Rows(0).Cells(0)
+                d.AddButton.PerformClick()
+                d.OK_Button.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        RunCommand(main, "ProfileConfig", GuiCmdBase.CommandTypes.WriteCmd)
+                                        RunCommand(main, "ProfileConfig", GuiCmdBase.CommandTypes.ReadCmd)
+                                        Dim result As dlgProfileConfig = DirectCast(ResultWindow(main), dlgProfileConfig)
+                                        Assert.Equal({"0-0:1.0.0*255", "0-0:96.10.1*255", "1-0:2.8.0*255", "1-0:1.8.0*255", "1-0:3.8.0*255"},
+                                                     (From r As DataGridViewRow In result.ObjectListDataGridView.Rows Select CStr(r.Cells("OBIS").Value)).ToArray())
+                                    End Sub)
+        End Using
     End Sub
 
     <Fact>
