@@ -112,7 +112,7 @@ Public Class AdvModemConfigurationControl : Inherits ComSettingsTypeControl
             m_MyDynTabPage = New DynTabPage
             oTimeWindowControl.WindowType = TimeWindowControl.WindowTypes.ModemTimeWindow
             m_MyDynTabPage.Text = My.Resources.CUStringResource.TimeWindow
-            m_MyDynTabPage.Init(m_MyDynTabPage.TabIndex + 1, m_ComSettingsType)
+            m_MyDynTabPage.Init(grpCommSettings.Parent.TabIndex + 1, m_ComSettingsType)
             du.tabCUSettings.Controls.Add(m_MyDynTabPage)
 
             m_ComSettingsType.SetDeviceInfo(m_DeviceInfo)
