@@ -95,11 +95,11 @@ Public Class MultiTimeWindowControl
         Dim Reccurence As String = Prefix & "Reccurence" & m_WindowNumber
 
         If aValues.Contains(StartTime) = True Then
-            Me.dtpStartTime.Value = CDate(aValues.GetValue(StartTime))
+            Me.dtpStartTime.Value = TimeWindowControl.ParseStoredTime(aValues.GetValue(StartTime))
         End If
 
         If aValues.Contains(EndTime) = True Then
-            Me.dtpEndTime.Value = CDate(aValues.GetValue(EndTime))
+            Me.dtpEndTime.Value = TimeWindowControl.ParseStoredTime(aValues.GetValue(EndTime))
         End If
 
         If aValues.Contains(Reccurence) = True Then

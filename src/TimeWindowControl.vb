@@ -424,7 +424,7 @@ Public Class TimeWindowControl
         Return aValue
     End Function
 
-    Private Function ParseStoredTime(ByVal sValue As String) As Date
+    Friend Shared Function ParseStoredTime(ByVal sValue As String) As Date
         Dim dtValue As Date
         If Date.TryParseExact(sValue, "dd.MM.yyyy HH:mm:ss", CultureInfo.InvariantCulture, DateTimeStyles.None, dtValue) Then
             Return dtValue
