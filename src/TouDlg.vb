@@ -423,6 +423,7 @@ Public Class TouDlg
         Catch ex As Exception
             Trace.WriteLine("Exception in TouDlg.MenuItemCopy120_Click()")
             Trace.WriteLine(ex.Message)
+            MAPInteraction.MsgBox(ex.Message, MsgBoxStyle.Critical, Nothing)
         Finally
             xmlTw.Close()
             sw.Close()
