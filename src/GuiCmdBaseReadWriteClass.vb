@@ -121,6 +121,7 @@ Public MustInherit Class GuiCmdBaseReadWriteClass : Inherits GuiCmdBaseClass
         If False = String.IsNullOrEmpty(CommandErrorMessage) Then
           'etwas im GetCmd war fehlerhaft
           CommandMessage = CommandAndTreeTextManager.GetCommandText(Me.CommandName, CommandTypes.ReadCmd, dMAP110CommandAndTreeTextManager.TextTypes.ERROR_TEXT)
+          CloseSession()
           bResult = False
         End If
 
