@@ -208,9 +208,9 @@ Public Class PulseOutput
             ' 65535 is the "no limit" result of GetMaxFrequencyLimit. The 0 check also keeps the
             ' division below from dividing by zero. Both cases fall back to the fixed constants.
             If (65535 <> nMaxFrequencyLimit) And (nMaxFrequencyLimit <> 0) Then
-                ' Example: Pmax 1080, one element, resolution 1, limit 50 gives 1080 / 540000 =
-                ' 0.002, so the maximum constant is 500.
-                m_fMinPulseValue = Math.Round(fPmax * nNumOfElements / (10800 * fResolution * nMaxFrequencyLimit), 6)
+                ' Example: Pmax 1080, one element, resolution 1, limit 50 gives 1080 * 3 / 180000 =
+                ' 0.018, the pulse value at which SetOutputFrequency gives the limit.
+                m_fMinPulseValue = Math.Round(fPmax * 3 / (3600 * nNumOfElements * fResolution * nMaxFrequencyLimit), 6)
                 ' The maximum constant is kept as the reciprocal of the minimum value. If the
                 ' rounded minimum is 0, this becomes infinity.
                 m_fMaxPulseConstant = Math.Round(1 / m_fMinPulseValue, 6)
