@@ -56,11 +56,11 @@ Public Class AdvPINHandlerControl
         If aValues.Contains("PIN_NotProtectedAnswer") = True Then
             tboAnswerNotProtectedPIN.Text = aValues.GetValue("PIN_NotProtectedAnswer")
         End If
-        If aValues.Contains("PINonSIM") = True Then
+        If aValues.Contains("TimeWindowSetting1") = True Then
             ' The combo is set to "1" before the stored value is applied, so it always passes
             ' through "1" first and each assignment can raise SelectedIndexChanged.
             cboPINonSIM.SelectedValue = "1"
-            cboPINonSIM.SelectedValue = aValues.GetValue("PINonSIM")
+            cboPINonSIM.SelectedValue = aValues.GetValue("TimeWindowSetting1")
         End If
 
     End Sub
@@ -93,8 +93,8 @@ Public Class AdvPINHandlerControl
             aValues.SetValue("TimeWindowSetting1", CStr(cboPINonSIM.SelectedValue), False)
         End If
 
-        ' PINonSIM is read in InitValues but is never written back. Both PINonSIM keys are always
-        ' dropped from the output.
+        ' The setting is read from and written back to TimeWindowSetting1. Both PINonSIM keys are
+        ' always dropped from the output.
         aValues.Remove("PINonSIM")
         aValues.Remove("PINonSIM2")
 
