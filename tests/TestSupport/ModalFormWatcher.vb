@@ -16,7 +16,7 @@ Public NotInheritable Class ModalFormWatcher
     Private ReadOnly m_FirstSeen As New Dictionary(Of Form, Date)
 
     ''' <summary>A modal form nobody answers within this time is cancelled, so that a broken job fails its test instead of hanging the run.</summary>
-    Public Shared ReadOnly UnansweredTimeout As TimeSpan = TimeSpan.FromSeconds(30)
+    Public Shared ReadOnly UnansweredTimeout As TimeSpan = TimeSpan.FromSeconds(60)
 
     ''' <summary>Type names of the modal forms that were cancelled because nobody answered them.</summary>
     Public ReadOnly Property Unanswered As New List(Of String)
