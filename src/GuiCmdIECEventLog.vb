@@ -148,6 +148,13 @@ Public Class GuiCmdIECEventLog
             If n.Name = "MaskDlmsId" Then
                 DeviceInfos = New DeviceInformation(n.Value, DeviceInfos.ModelId, DeviceInfos.Firmware, DeviceInfos.ConfigId, DeviceInfos.SoftwareConfigId, DeviceInfos.TransmittingContacts)
             ElseIf n.Name = "MyValue" Then
+                oErrorCodes = New Collection
+                oHDS = New DataSet("Header")
+                oDS = New DataSet("Data")
+                oHDS.Tables.Add("t")
+                oHDT = oHDS.Tables(0)
+                oDS.Tables.Add("t")
+                oDT = oDS.Tables(0)
                 Dim dataPart As String = n.Value
                 ' CR and LF are removed so that records are split on "P.98" alone.
                 dataPart = dataPart.Replace(Chr(10), "")
@@ -164,8 +171,8 @@ Public Class GuiCmdIECEventLog
                     If endPos < 0 Then
                         oErrorCodes.Add(ParseData(dataPart, 0), Nothing, Nothing, Nothing)
                     Else
-                        oErrorCodes.Add(ParseData(dataPart.Substring(startPos, endPos), 0), Nothing, Nothing, Nothing)
-                        dataPart = dataPart.Remove(startPos, endPos)
+                        oErrorCodes.Add(ParseData(dataPart.Substring(startPos, endPos - startPos), 0), Nothing, Nothing, Nothing)
+                        dataPart = dataPart.Remove(startPos, endPos - startPos)
                     End If
 
                     startPos = dataPart.IndexOf("P.98")

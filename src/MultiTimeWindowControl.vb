@@ -67,9 +67,9 @@ Public Class MultiTimeWindowControl
 
         Dim Months As New Collection
         ' These keys are written as the first hex byte of the monthly recurrence.
-        Months.Add(254, My.Resources.IDS_FIRST)
-        Months.Add(251, My.Resources.IDS_LAST)
-        Months.Add(1, My.Resources.IDS_2ND_LAST)
+        Months.Add(New KeyValueItem("254", My.Resources.IDS_FIRST), Key:=Nothing)
+        Months.Add(New KeyValueItem("251", My.Resources.IDS_LAST), Key:=Nothing)
+        Months.Add(New KeyValueItem("1", My.Resources.IDS_2ND_LAST), Key:=Nothing)
         For lIndex = 2 To 28
             KeyValueItem = New KeyValueItem(CStr(lIndex), CStr(lIndex))
 
@@ -95,11 +95,11 @@ Public Class MultiTimeWindowControl
         Dim Reccurence As String = Prefix & "Reccurence" & m_WindowNumber
 
         If aValues.Contains(StartTime) = True Then
-            Me.dtpStartTime.Value = CDate(aValues.GetValue(StartTime))
+            Me.dtpStartTime.Value = TimeWindowControl.ParseStoredTime(aValues.GetValue(StartTime))
         End If
 
         If aValues.Contains(EndTime) = True Then
-            Me.dtpEndTime.Value = CDate(aValues.GetValue(EndTime))
+            Me.dtpEndTime.Value = TimeWindowControl.ParseStoredTime(aValues.GetValue(EndTime))
         End If
 
         If aValues.Contains(Reccurence) = True Then

@@ -11,6 +11,7 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelection
     Public Delegate Function FileSelectionDelegate() As Boolean
     Public Delegate Function FileNameDelgate() As String
     Public ImagePreparedEvent As EventWaitHandle = Nothing
+    Private m_ImageFileName As String = Nothing
     Public Sub New()
 
         ' This call is required by the designer.
@@ -68,7 +69,7 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelection
     End Sub
 
     Protected Overrides Function ValidateStep() As Boolean
-        Me.errDialogNotCompleted.Dispose()
+        Me.errDialogNotCompleted.Clear()
         Dim LOK As Boolean = True
 
         ' A FileError value not listed below leaves the message empty, which clears the icon but
@@ -90,6 +91,7 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelection
 
     Protected Overrides Sub cmdNext_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         UpdateWorkInProgress(True, Global.NORLANIA.dMAP110.Client.Forms.My.Resources.Resources.IDS_FUP_PREPARING_IMAGE)
+        m_ImageFileName = GetImageFileName()
         Me.PassEvent(IFirmwareUpdateDialogManager.EventTypes.PrepareImage)
         ' Blocks the calling thread until another party sets the event after handling
         ' PrepareImage. Because the handle auto-resets, each click consumes exactly one Set.
@@ -113,9 +115,9 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelection
     Public ReadOnly Property ImageFileName() As String
         Get
             If Me.txtImageFileSelection.InvokeRequired Then
-                Trace.WriteLine("Invoke GetImageFileName")
-                Dim f = New FileNameDelgate(AddressOf GetImageFileName)
-                Return f.Invoke
+                ' The UI thread waits in cmdNext_Click while the image is prepared, so it cannot
+                ' run an Invoke; the name it took before waiting is returned.
+                Return m_ImageFileName
             Else
                 Return GetImageFileName()
             End If
@@ -159,19 +161,20 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelection
         If String.IsNullOrWhiteSpace(filename) Then
             Exit Sub
         End If
+        Dim isValidPath As Boolean = filename.IndexOfAny(Path.GetInvalidPathChars()) < 0
         ' Only text with a directory part is split into Tag and Text. Setting Text below raises
         ' TextChanged again with a bare name, which skips this block and ends the recursion. For
         ' example, typing "C:\fw\abc" when "C:\fw\abc.img" exists gives Tag "C:\fw" and Text
         ' "abc.img".
-        If Not String.IsNullOrWhiteSpace(Path.GetDirectoryName(filename)) Then
+        If isValidPath AndAlso Not String.IsNullOrWhiteSpace(Path.GetDirectoryName(filename)) Then
             If Not File.Exists(filename) Then
                 If File.Exists(filename + ".img") Then
                     filename &= ".img"
                     Me.txtImageFileSelection.Tag = Path.GetDirectoryName(filename)
                     Me.txtImageFileSelection.Text = Path.GetFileName(filename)
                     Me.lblDirectoryPath.Text = CStr(Me.txtImageFileSelection.Tag)
-                ElseIf Directory.Exists(filename) OrElse Directory.Exists(Path.GetDirectoryName(filename)) Then
-                    Me.txtImageFileSelection.Tag = Path.GetDirectoryName(filename)
+                ElseIf Directory.Exists(filename) Then
+                    Me.txtImageFileSelection.Tag = filename
                     Me.txtImageFileSelection.Text = "*.img"
                     Me.lblDirectoryPath.Text = CStr(Me.txtImageFileSelection.Tag)
                 End If
@@ -182,7 +185,7 @@ Public Class dlgFirmwareUpdateStep1FirmwareSelection
 
             End If
         End If
-        If File.Exists(Me.ImageFileName) Then
+        If isValidPath AndAlso File.Exists(Me.ImageFileName) Then
             Me.errDialogNotCompleted.SetError(Me.txtImageFileSelection, "")
         Else
             Me.errDialogNotCompleted.SetError(Me.txtImageFileSelection, My.Resources.Resources.IDS_FUP_FILE_DOES_NOT_EXIST)

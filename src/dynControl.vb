@@ -102,7 +102,7 @@ Public Class DynCheckBox
         ' One ToolTip is created on first use and reused, so a later call replaces the text
         ' instead of adding a second tip.
         If (m_ToolTip Is Nothing) Then
-            m_ToolTip = New ToolTip()
+            m_ToolTip = New ToolTip(components)
         End If
         m_ToolTip.SetToolTip(Me, sToolTip)
     End Sub
@@ -226,7 +226,7 @@ Public Class DynComboBox
 #Region "method"
     Public Sub SetToolTip(ByVal sToolTip As String) Implements IDynForms.SetToolTip
         If (m_ToolTip Is Nothing) Then
-            m_ToolTip = New ToolTip()
+            m_ToolTip = New ToolTip(components)
         End If
         m_ToolTip.SetToolTip(Me, sToolTip)
     End Sub
@@ -329,7 +329,7 @@ Public Class DynForm
 #Region "method"
     Public Sub SetToolTip(ByVal sToolTip As String) Implements IDynForms.SetToolTip
         If (mToolTip Is Nothing) Then
-            mToolTip = New ToolTip()
+            mToolTip = New ToolTip(components)
         End If
         mToolTip.SetToolTip(Me, sToolTip)
     End Sub
@@ -427,7 +427,7 @@ Public Class DynLabel
 #Region "method"
     Public Sub SetToolTip(ByVal sToolTip As String) Implements IDynForms.SetToolTip
         If (m_ToolTip Is Nothing) Then
-            m_ToolTip = New ToolTip()
+            m_ToolTip = New ToolTip(components)
         End If
         m_ToolTip.SetToolTip(Me, sToolTip)
     End Sub
@@ -526,7 +526,7 @@ Public Class DynRadioButton
 #Region "method"
     Public Sub SetToolTip(ByVal sToolTip As String) Implements IDynForms.SetToolTip
         If (mToolTip Is Nothing) Then
-            mToolTip = New ToolTip()
+            mToolTip = New ToolTip(components)
         End If
         mToolTip.SetToolTip(Me, sToolTip)
     End Sub
@@ -644,7 +644,7 @@ Public Class DynTextBox
 #Region "method"
     Public Sub SetToolTip(ByVal sToolTip As String) Implements IDynForms.SetToolTip
         If (m_ToolTip Is Nothing) Then
-            m_ToolTip = New ToolTip()
+            m_ToolTip = New ToolTip(components)
         End If
         m_ToolTip.SetToolTip(Me, sToolTip)
     End Sub
@@ -750,6 +750,7 @@ Public Class DynTabPage
 #End Region
 #Region "scanning"
         For Each ctrl As Control In rControl
+            tmpString = String.Empty
             ' Only DynTextBox and DynComboBox report errors; other controls are searched only for
             ' their children.
             If TypeOf ctrl Is DynTextBox Then

@@ -72,6 +72,39 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
+    Public Sub IntegrationPeriodRefusesADetentTimeTooLongForANumber()
+        Dim okEnabled As Boolean = True
+        Using watcher As New ModalFormWatcher(Answer(Of dlgIntegrationPeriod)(
+            Sub(d)
+                d.cbLockDetentTime.Checked = False
+                d.DetentTime.Text = "99999999999"
+                okEnabled = d.cmdOk.Enabled
+                d.cmdCancel.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main) RunCommand(main, "IntegrationPeriod", GuiCmdBase.CommandTypes.WriteCmd))
+        End Using
+        Assert.False(okEnabled)
+    End Sub
+
+    <Fact>
+    Public Sub IntegrationPeriodChangedOnAMeterWithALoadProfileWarnsThatTheProfileIsReset()
+        Using watcher As New ModalFormWatcher(Answer(Of dlgIntegrationPeriod)(
+            Sub(d)
+                d.PeriodLength.SelectedValue = 30
+                ' Clicked after the watcher's turn, so that it answers the warning.
+                d.BeginInvoke(Sub() d.cmdOk.PerformClick())
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        Dim meter As NORLANIA.dMAP110.Server.SimulatedMeter = CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter
+                                        meter.ModelId = "E355A01"
+                                        meter.Firmware = "E355.01"
+                                        RunCommand(main, "IntegrationPeriod", GuiCmdBase.CommandTypes.WriteCmd)
+                                    End Sub)
+            Assert.Contains(MessageCenter.GetMessage("IDS_WARNING_INTERATION_PERIOD"), watcher.Messages)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CapturePeriodWrittenWithOkIsReadBack()
         Using watcher As New ModalFormWatcher(Answer(Of dlgCapturePeriods)(
             Sub(d)
@@ -220,6 +253,26 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
+    Public Sub ProfileConfigKeepsAMovedObjectInPlaceWhenAnotherIsAdded()
+        Using watcher As New ModalFormWatcher(Answer(Of dlgProfileConfig)(
+            Sub(d)
+                d.ObjectListDataGridView.CurrentCell = d.ObjectListDataGridView.Rows(3).Cells(0)
+                d.MoveUpButton.PerformClick()
+                d.ObjectSourceDataGridView.CurrentCell = d.ObjectSourceDataGridView.Rows(0).Cells(0)
+                d.AddButton.PerformClick()
+                d.OK_Button.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        RunCommand(main, "ProfileConfig", GuiCmdBase.CommandTypes.WriteCmd)
+                                        RunCommand(main, "ProfileConfig", GuiCmdBase.CommandTypes.ReadCmd)
+                                        Dim result As dlgProfileConfig = DirectCast(ResultWindow(main), dlgProfileConfig)
+                                        Assert.Equal({"0-0:1.0.0*255", "0-0:96.10.1*255", "1-0:2.8.0*255", "1-0:1.8.0*255", "1-0:3.8.0*255"},
+                                                     (From r As DataGridViewRow In result.ObjectListDataGridView.Rows Select CStr(r.Cells("OBIS").Value)).ToArray())
+                                    End Sub)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DisplaySequenceChangedListAndTimeoutAreReadBackAndARefusedChangeKeepsTheList()
         Dim shown As String = Nothing
         Dim errorText As String = Nothing
@@ -253,6 +306,29 @@ Public Class ConfigTests
         End Using
         Assert.Equal("3|2|10|1-0:1.8.0*255", shown)
         Assert.Equal(MessageCenter.GetMessage("IDS_RULE_MaxValue") & " 300", errorText)
+    End Sub
+
+    <Fact>
+    Public Sub DisplaySequenceKeepsTheOrderTheUserMovedWhenAnEntryIsRemovedAndAnotherAdded()
+        Using watcher As New ModalFormWatcher(Answer(Of dlgDisplaySequences)(
+            Sub(d)
+                ' 1-0:2.8.0 is moved above 1-0:1.8.0, then 0-0:1.0.0 is removed and 1-0:3.8.0 added.
+                d.ObjectListDataGridView.CurrentCell = d.ObjectListDataGridView.Rows(2).Cells(0)
+                d.MoveUpButton.PerformClick()
+                d.ObjectListDataGridView.CurrentCell = d.ObjectListDataGridView.Rows(0).Cells(0)
+                d.RemoveButton.PerformClick()
+                d.ObjectSourceDataGridView.CurrentCell = d.ObjectSourceDataGridView.Rows(0).Cells(0)
+                d.AddButton.PerformClick()
+                d.OK_Button.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        RunCommand(main, "DisplaySequences", GuiCmdBase.CommandTypes.WriteCmd)
+                                        RunCommand(main, "DisplaySequences", GuiCmdBase.CommandTypes.ReadCmd)
+                                        Dim result As dlgDisplaySequences = DirectCast(ResultWindow(main), dlgDisplaySequences)
+                                        Assert.Equal({"1-0:2.8.0*255", "1-0:1.8.0*255", "1-0:3.8.0*255"},
+                                                     (From r As DataGridViewRow In result.ObjectListDataGridView.Rows Select CStr(r.Cells("OBIS").Value)).ToArray())
+                                    End Sub)
+        End Using
     End Sub
 
     <Fact>
@@ -403,6 +479,25 @@ Public Class ConfigTests
         Assert.Equal({"ncdI000W|5|1 Volume|2 CorrectedVolume|11 EnergyWattHour|0 NoUnit",
                       "ncdI000W|17|1 Volume|2 CorrectedVolume|13 EnergyWattHour|0 NoUnit"}, shown)
         Assert.Equal("Value OUT OF Range|False", portError)
+    End Sub
+
+    <Fact>
+    Public Sub ALongNumberTypedAsTheDifOfAnE355MBusRegisterShowsNoHexValue()
+        Dim shown As String = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgMBusConfigurationVADER)(
+            Sub(d)
+                Dim register As MBusRegisterControlVADER = DirectCast(d.TabControl1.TabPages(1).Controls(0), MBusRegisterControlVADER)
+                register.cboMBusValue.SelectedIndex = 0
+                register.tbDIF.Text = "123456789012"
+                shown = register.lblDIFInfo.Text
+                d.Cancel_Button.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter.ModelId = "E355A01"
+                                        RunCommand(main, "MBusConfig1", GuiCmdBase.CommandTypes.WriteCmd)
+                                    End Sub)
+        End Using
+        Assert.Equal("0x", shown)
     End Sub
 
     <Fact>

@@ -412,6 +412,41 @@ Public Class TouTests
     End Sub
 
     <Fact>
+    Public Sub ATariffFileThatBeginsWithAnXmlDeclarationLoadsInTheDialog()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "tarifftests_" & Guid.NewGuid().ToString("N") & ".xml")
+        Dim firstSeen As New Dictionary(Of Form, DateTime)
+        Dim loaded As Double = 0
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim dlg As dlgTariffTableDS = TryCast(f, dlgTariffTableDS)
+                If dlg Is Nothing Then Return AnswerFileDialog(f, file, firstSeen)
+                dlg.BeginInvoke(Sub()
+                                    CurrentPrices(dlg).Rows(1)("Block1") = 99.5
+                                    ClickToolBarButton(dlg, dlg.TariffSaveToolBarButton)
+                                    ' Saved again by an XML editor, which writes the declaration first.
+                                    XDocument.Load(file).Save(file)
+                                    firstSeen.Clear()
+                                    CurrentPrices(dlg).Rows(1)("Block1") = 1.0
+                                    ClickToolBarButton(dlg, dlg.TariffOpenToolBarButton)
+                                    loaded = CDbl(CurrentPrices(dlg).Rows(1)("Block1"))
+                                    dlg.DialogResult = DialogResult.Cancel
+                                End Sub)
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "TariffTableDS", GuiCmdBase.CommandTypes.WriteCmd)
+                Assert.StartsWith("<?xml", IO.File.ReadAllText(file))
+                Assert.Equal(99.5, loaded)
+            Finally
+                CloseMainWindow(main)
+                IO.File.Delete(file)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ATariffWithoutANameIsRefusedAndTheMeterKeepsItsName()
         Dim names As New List(Of String)
         Dim answer As Func(Of Form, Boolean) =
@@ -542,6 +577,40 @@ Public Class TouTests
         Assert.NotEqual(copied(0), copied(1))
         Assert.NotEqual(copied(2), copied(3))
         Assert.Equal({copied(0), copied(2)}, readBack)
+    End Sub
+
+    ''' <summary>
+    ''' The meter's special days have no year; copied and pasted through the context menu, they are
+    ''' all kept.
+    ''' </summary>
+    <Fact>
+    Public Sub SpecialDaysWithoutAYearCopiedAndPastedAreKept()
+        Dim shown As New List(Of String)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim dlg As TouDlg = TryCast(f, TouDlg)
+                If dlg Is Nothing Then Return False
+                Dim days As NORLANIA.MAP.Common.TOUData.SPECIAL_DAYDataTable = dlg.TouData.SPECIAL_DAY
+                Dim text As Func(Of String) = Function() String.Join(";", days.Select(Function(r) r.DayMonth.ToString("MM-dd") & "|" & r.DayTable & "|" & r.IsYearNull()))
+                shown.Add(text())
+                dlg.SpecialDayTableCtrl.MenuItemCopy.PerformClick()
+                dlg.SpecialDayTableCtrl.MenuItemPaste.PerformClick()
+                shown.Add(text())
+                f.DialogResult = DialogResult.Cancel
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+        Assert.Equal(2, shown.Count)
+        Assert.Contains("|True", shown(0))
+        Assert.DoesNotContain("|False", shown(0))
+        Assert.Equal(shown(0), shown(1))
     End Sub
 
     ''' <summary>
@@ -706,6 +775,36 @@ Public Class TouTests
                 CloseMainWindow(main)
             End Try
         End Using
+    End Sub
+
+    ''' <summary>On an Advantis unit an active calendar name out of 0..255 keeps OK off, also after a valid passive name.</summary>
+    <Fact>
+    Public Sub AnInvalidActiveNameKeepsOkOffAfterAValidPassiveName()
+        Dim okEnabled As New List(Of Boolean)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim dlg As TouDlg = TryCast(f, TouDlg)
+                If dlg Is Nothing Then Return False
+                Dim validate As Reflection.MethodInfo = GetType(Control).GetMethod("OnValidating", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                dlg.IDactive.Text = "300"
+                validate.Invoke(dlg.IDactive, {New ComponentModel.CancelEventArgs()})
+                okEnabled.Add(dlg.cmdOk.Enabled)
+                dlg.IDpassive.Text = "5"
+                validate.Invoke(dlg.IDpassive, {New ComponentModel.CancelEventArgs()})
+                okEnabled.Add(dlg.cmdOk.Enabled)
+                f.DialogResult = DialogResult.Cancel
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter.ModelId = "T23"
+                RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+        Assert.Equal({False, False}, okEnabled)
     End Sub
 
 End Class
