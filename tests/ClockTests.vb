@@ -1,6 +1,6 @@
 Imports NORLANIA.MAP.Licensing
 
-''' <summary>Clock and time commands (issue 4), through the main window against the meter stand-in.</summary>
+''' <summary>Clock and time commands, through the main window against the meter stand-in.</summary>
 <Collection("Main window")>
 Public Class ClockTests
 

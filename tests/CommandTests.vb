@@ -2,7 +2,7 @@ Imports NORLANIA.dMAP110.Common
 Imports NORLANIA.MAP.Common
 Imports NORLANIA.MAP.Licensing
 
-''' <summary>Running a command (issue 3): generic reads and writes through the main window and the rules they rest on.</summary>
+''' <summary>Running a command: generic reads and writes through the main window and the rules they rest on.</summary>
 <Collection("Main window")>
 Public Class CommandTests
 

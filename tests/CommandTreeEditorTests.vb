@@ -7,7 +7,7 @@ Imports NORLANIA.General.Common
 Imports NORLANIA.MAP.Licensing
 
 ''' <summary>
-''' The command tree editor (issue 15): opened from the tree's menu "UserCmdTrees", which follows the
+''' The command tree editor: opened from the tree's menu "UserCmdTrees", which follows the
 ''' licence (developer mode = UseExpertConfigurationAllowed), so every test sets the user group
 ''' NORLANIADevelopment by its own call first.
 ''' </summary>

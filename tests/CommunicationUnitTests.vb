@@ -1,7 +1,7 @@
 Imports NORLANIA.MAP.Common
 Imports NORLANIA.MAP.Licensing
 
-''' <summary>Communication-unit settings, GSM installation and SMS test (issue 9), through the main window against the meter stand-in.</summary>
+''' <summary>Communication-unit settings, GSM installation and SMS test, through the main window against the meter stand-in.</summary>
 <Collection("Main window")>
 Public Class CommunicationUnitTests
 

@@ -3,7 +3,7 @@ Imports NORLANIA.MAP.Common
 Imports NORLANIA.MAP.Licensing
 
 ''' <summary>
-''' Meter configuration dialogs (issue 8): each job through the main window (the dialog opens
+''' Meter configuration dialogs: each job through the main window (the dialog opens
 ''' with the meter's values; a change written with OK is read back; a wrong entry is refused and
 ''' nothing is written), then the rules they rest on.
 ''' </summary>

@@ -4,8 +4,8 @@ Imports NORLANIA.MAP.Common
 Imports NORLANIA.MAP.Licensing
 
 ''' <summary>
-''' Emergency readout and load profile analysis (issue 6) and the emergency readout feature
-''' (issue 11), through the main window against the meter stand-in.
+''' Emergency readout and load profile analysis and the emergency readout feature, through the
+''' main window against the meter stand-in.
 ''' </summary>
 <Collection("Main window")>
 Public Class EmergencyReadoutTests

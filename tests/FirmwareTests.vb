@@ -3,7 +3,7 @@ Imports System.Security.Cryptography
 Imports System.Text
 Imports NORLANIA.MAP.Licensing
 
-''' <summary>The firmware update wizard (issue 10) against the simulated meter.</summary>
+''' <summary>The firmware update wizard against the simulated meter.</summary>
 <Collection("Main window")>
 Public Class FirmwareTests
 

@@ -3,7 +3,7 @@ Imports NORLANIA.dMAP110.Server
 Imports NORLANIA.MAP.Licensing
 
 ''' <summary>
-''' Primary values and primary data adaption (issue 8): each job through the main window (the
+''' Primary values and primary data adaption: each job through the main window (the
 ''' dialog opens with the meter's values; a change written with OK is read back; a wrong entry is
 ''' refused and nothing is written), then the calculations the dialogs rest on.
 ''' </summary>

@@ -3,7 +3,7 @@ Imports System.IO
 Imports NORLANIA.MAP.Common
 Imports NORLANIA.MAP.Licensing
 
-''' <summary>Load profiles, logs and event buffers (issue 6), through the main window against the meter stand-in.</summary>
+''' <summary>Load profiles, logs and event buffers, through the main window against the meter stand-in.</summary>
 <Collection("Main window")>
 Public Class ProfileTests
 

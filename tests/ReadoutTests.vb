@@ -2,7 +2,7 @@ Imports NORLANIA.dMAP110.Server
 Imports NORLANIA.MAP.Licensing
 
 ''' <summary>
-''' Readouts, current values, status and value-to-log commands (issue 7): each job through the
+''' Readouts, current values, status and value-to-log commands: each job through the
 ''' main window (values to the log, a grid or a dialog as the meter holds them; the writes without
 ''' a dialog; the payment-mode branch; the vector cockpit), then the rules they rest on.
 ''' </summary>

@@ -1,6 +1,6 @@
 Imports NORLANIA.MAP.Licensing
 
-''' <summary>The start (issue 2): the main window through the program's own path, and the rules it rests on.</summary>
+''' <summary>The start: the main window through the program's own path, and the rules it rests on.</summary>
 <Collection("Main window")>
 Public Class StartTests
 

@@ -3,7 +3,7 @@ Imports NORLANIA.MAP.Licensing
 Imports NORLANIA.dMAP110.Common
 Imports System.Drawing
 
-''' <summary>Main-window tools (issue 14): result files, command log, result tools, options,
+''' <summary>Main-window tools: result files, command log, result tools, options,
 ''' continuous execution, licence and user group, generators.</summary>
 <Collection("Main window")>
 Public Class ToolsTests

@@ -1,7 +1,7 @@
 Imports NORLANIA.MAP.Client.GUILayer.Windows.TimeOfUse
 Imports NORLANIA.MAP.Licensing
 
-''' <summary>Time-of-use, tariff tables and the billing-reset schedule (issue 5).</summary>
+''' <summary>Time-of-use, tariff tables and the billing-reset schedule.</summary>
 <Collection("Main window")>
 Public Class TouTests
 

@@ -3,7 +3,7 @@ Imports NORLANIA.MAP.Common
 Imports NORLANIA.MAP.Licensing
 
 ''' <summary>
-''' WPF feature commands A-F (issue 11): from the main window they read the meter's objects as a
+''' WPF feature commands A-F: from the main window they read the meter's objects as a
 ''' device description, choose their feature as their code says, and end where the WPF view would
 ''' open, with the error in the command log; the program goes on.
 ''' </summary>

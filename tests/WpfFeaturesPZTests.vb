@@ -3,7 +3,7 @@ Imports NORLANIA.MAP.Common
 Imports NORLANIA.MAP.Licensing
 
 ''' <summary>
-''' WPF feature commands P-Z (issue 13): from the main window they read the meter's objects as a
+''' WPF feature commands P-Z: from the main window they read the meter's objects as a
 ''' device description, choose their feature as their code says, and end where the WPF view would
 ''' open, with the error in the command log; the program goes on.
 ''' </summary>

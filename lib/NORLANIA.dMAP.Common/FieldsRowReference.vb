@@ -79,7 +79,7 @@ Namespace NORLANIA.dMAP.Common
             Return m_FieldName
         End Function
 
-        ' Member added for the WPF feature commands (issue 11): their code accepts the edits of a
+        ' Member added for the WPF feature commands: their code accepts the edits of a
         ' referenced model row through ModelRow.
 
         ''' <summary>The referenced model row (the field row of the device description).</summary>
