@@ -1,23 +1,61 @@
 Imports NORLANIA.dMAP110.Common
-Imports NORLANIA.dMAP.Common
+Imports NORLANIA.MAP.Common
+''' <summary>
+''' Shows a meter's IPT status and redirect address. The dialog is read-only, so nothing is written
+''' back.
+''' </summary>
+Public Class GuiCmdIptStatus
+    Inherits GuiCmdBaseReadWrite
 
-''' <summary>MAP GuiCmd class for the IptStatus feature which exists for WPF.</summary>
-Public Class GuiCmdIptStatusWpf
-    Inherits GuiCmdWpfFeatureDialogBaseClass
-
-    ''' <summary>Initializes the class instance.</summary>
-    ''' <param name="aMainFrame">Instance of the dMAP frame window.</param>
-    ''' <param name="aCommandName">Name of the corresponding command.</param>
+    ''' <summary>
+    ''' One dialog instance is created with the command, and every CreateDlg call returns that same
+    ''' instance.
+    ''' </summary>
+    Private m_dlg As New dlgItpStatus
     Public Sub New(ByRef aMainFrame As dMAP110, ByVal aCommandName As String, ByVal aCommandType As CommandTypes)
         MyBase.New(aMainFrame, aCommandName, aCommandType)
-        m_CommandType = aCommandType
-        UseScrollView = False
     End Sub
 
-    Protected Overrides Function InitFeature(ByVal aFeatureTitle As String) As Boolean
-        ' The full name selects the IptStatusFeature from NORLANIA.dMAP110.WPF, which this file
-        ' does not import.
-        Feature = New NORLANIA.dMAP110.WPF.IptStatusFeature(aFeatureTitle, WpfDeviceInformation, MAP110Client, GetModelReferences(CmdHeader.ModelMapping, Nothing), GetCommandParameters)
+    Protected Overrides Function CreateDlg(ByRef values As Collections.Specialized.NameValueCollection) As System.Windows.Forms.Form
+        Return m_dlg
+    End Function
+
+    ''' <summary>
+    ''' Returns True only when dlg is a dlgItpStatus. No values are read back from it.
+    ''' </summary>
+    Protected Overrides Function GetDlgData(ByRef dlg As System.Windows.Forms.Form, ByRef values As Collections.Specialized.NameValueCollection) As Boolean
+        Dim lDlg As dlgItpStatus = Nothing
+        Try
+            lDlg = DirectCast(dlg, dlgItpStatus)
+            Return True
+        Catch ex As System.Exception
+        End Try
+        Return False
+    End Function
+
+    Protected Overrides Function SetDlgData(ByRef dlg As System.Windows.Forms.Form, ByRef values As Collections.Specialized.NameValueCollection) As Boolean
+        Dim lDlg As dlgItpStatus = Nothing
+        Try
+            lDlg = DirectCast(dlg, dlgItpStatus)
+            ' The raw Status code is replaced by its text from the CU_IPTStatus key-value list.
+            ' Any failure here returns False before the address is filled in.
+            Dim kvals = TranslationManager.GetCommandKeyValuesCollection("CU_IPTStatus", Nothing)
+            Dim status = values.Item("Status")
+            Dim statusstring = DirectCast(kvals.Item(status), KeyValueItem).Value
+            lDlg.IptStatusTextBox.Text = statusstring
+            lDlg.IptRedirectTextBox.Text = values.Item("Address")
+            Return True
+        Catch ex As System.Exception
+        End Try
+        Return False
+    End Function
+
+
+    ''' <summary>
+    ''' Always True because the dialog holds no user input.
+    ''' </summary>
+    Protected Overrides Function ValidateDlgData(ByRef dlg As System.Windows.Forms.Form) As Boolean
         Return True
     End Function
+
 End Class
