@@ -385,6 +385,8 @@ Public Class TouTests
                                     CurrentPrices(dlg).Rows(1)("Block1") = 99.5
                                     dlg.mtbCurrentTariffName.Text = "Saved"
                                     ClickToolBarButton(dlg, dlg.TariffSaveToolBarButton)
+                                    ' Saved again by an XML editor, which writes the declaration first.
+                                    XDocument.Load(file).Save(file)
                                     firstSeen.Clear()
                                     CurrentPrices(dlg).Rows(1)("Block1") = 1.0
                                     dlg.mtbCurrentTariffName.Text = "Changed"
@@ -401,44 +403,10 @@ Public Class TouTests
                 Dim messagesBefore As Integer = watcher.Messages.Count
                 RunCommand(main, "TariffTableDS", GuiCmdBase.CommandTypes.WriteCmd)
                 Assert.Equal(messagesBefore, watcher.Messages.Count)
+                Assert.StartsWith("<?xml", IO.File.ReadAllText(file))
                 Assert.Contains("<TariffName>Saved", IO.File.ReadAllText(file))
                 Assert.Equal(99.5, loaded)
                 Assert.Equal("Saved", loadedName.Trim())
-            Finally
-                CloseMainWindow(main)
-                IO.File.Delete(file)
-            End Try
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub ATariffFileThatBeginsWithAnXmlDeclarationLoadsInTheDialog()
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "tarifftests_" & Guid.NewGuid().ToString("N") & ".xml")
-        Dim firstSeen As New Dictionary(Of Form, DateTime)
-        Dim loaded As Double = 0
-        Dim answer As Func(Of Form, Boolean) =
-            Function(f As Form)
-                Dim dlg As dlgTariffTableDS = TryCast(f, dlgTariffTableDS)
-                If dlg Is Nothing Then Return AnswerFileDialog(f, file, firstSeen)
-                dlg.BeginInvoke(Sub()
-                                    CurrentPrices(dlg).Rows(1)("Block1") = 99.5
-                                    ClickToolBarButton(dlg, dlg.TariffSaveToolBarButton)
-                                    ' Saved again by an XML editor, which writes the declaration first.
-                                    XDocument.Load(file).Save(file)
-                                    firstSeen.Clear()
-                                    CurrentPrices(dlg).Rows(1)("Block1") = 1.0
-                                    ClickToolBarButton(dlg, dlg.TariffOpenToolBarButton)
-                                    loaded = CDbl(CurrentPrices(dlg).Rows(1)("Block1"))
-                                    dlg.DialogResult = DialogResult.Cancel
-                                End Sub)
-                Return True
-            End Function
-        Using watcher As New ModalFormWatcher(answer)
-            Dim main As dMAP110 = Professional(watcher)
-            Try
-                RunCommand(main, "TariffTableDS", GuiCmdBase.CommandTypes.WriteCmd)
-                Assert.StartsWith("<?xml", IO.File.ReadAllText(file))
-                Assert.Equal(99.5, loaded)
             Finally
                 CloseMainWindow(main)
                 IO.File.Delete(file)
