@@ -33,7 +33,9 @@ Public Class GuiCmdPaymentMode
     Protected Overrides Sub ExecuteCommand()
         Dim bSuccess As Boolean = True
         Tracer.Trace("Execute")
-        ' Opens the session. Only the execute in ExceuteClearTamperCondition closes it.
+        ' Opens the session. The execute in ExceuteClearTamperCondition closes it; a failed read or
+        ' data that is not a key-value set closes it below, and the main window closes it when
+        ' this method throws.
         DoExecute(ExecutionManager.SessionActions.Open, CmdDataSet.CmdTypes.ReadCmd)
         Tracer.Trace("Execute: read")
         If (Not String.IsNullOrEmpty(CommandErrorMessage)) Then
@@ -58,6 +60,8 @@ Public Class GuiCmdPaymentMode
                 ExceuteClearTamperCondition()
             End If
 
+        Else
+            CloseSession()
         End If
     End Sub
 
