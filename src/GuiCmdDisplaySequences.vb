@@ -75,14 +75,14 @@ Public Class GuiCmdDisplaySequences
             m_Dlg.CmdData = CType(Me.CmdData, CmdDisplaySequencesDataSet)
 
             ' The extra OBIS and Register columns are added once per data set. Adding an
-            ' existing column name again would throw. The grid columns are bound only when the
-            ' columns are added.
+            ' existing column name again would throw. The grid columns of each new dialog are
+            ' bound to them.
             If Not m_Dlg.CmdData.Tables("DisplaySequencesInMeter").Columns.Contains("OBIS") Then
                 m_Dlg.CmdData.Tables("DisplaySequencesInMeter").Columns.Add("OBIS", GetType(String))
                 m_Dlg.CmdData.Tables("DisplaySequencesInMeter").Columns.Add("Register", GetType(String))
-                m_Dlg.OBIS.DataPropertyName = "OBIS"
-                m_Dlg.Register.DataPropertyName = "Register"
             End If
+            m_Dlg.OBIS.DataPropertyName = "OBIS"
+            m_Dlg.Register.DataPropertyName = "Register"
 
             ' Both binding sources share the same data set, so edits through either one show
             ' in the other.
