@@ -170,13 +170,15 @@ Public Class GuiCmdSMSTest
         Catch ex As Exception
 
             Dim gipEx As GUIException = TryCast(ex, GUIException)
-            ' Only a GUIException is rethrown; other exception types end the command without
-            ' an error message.
+            ' Every exception ends the command with an error, rethrown as a GUIException: a
+            ' GUIException gives its sErrorMsg, any other exception its Message.
+            Me.HasGuiLayerError = True
             If Not IsNothing(gipEx) Then
-                Me.HasGuiLayerError = True
                 Me.CommandErrorMessage = gipEx.sErrorMsg
-                Throw New GUIException(Me, CommandErrorMessage)
+            Else
+                Me.CommandErrorMessage = ex.Message
             End If
+            Throw New GUIException(Me, CommandErrorMessage)
         End Try
     End Sub
 

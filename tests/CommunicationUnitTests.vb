@@ -168,6 +168,22 @@ Public Class CommunicationUnitTests
     End Sub
 
     <Fact>
+    Public Sub SmsTestLogsTheErrorWhenTheControlValueCannotBeConverted()
+        Using watcher As New ModalFormWatcher()
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                ' 80000001: bit 0 (SMS enabled) is set, but the value is too large for an Int32.
+                CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter.SetValue("SMSTest", "SmsControl", "80000001")
+                Dim logged As String = RunCommand(main, "SMSTest", GuiCmdBase.CommandTypes.ExecuteCmd)
+                ' The conversion fails while the control value is read: the log shows the error.
+                Assert.Contains(main.CommandAndTreeTextManager.GetCommandText("SMSTest", GuiCmdBase.CommandTypes.ExecuteCmd, dMAP110CommandAndTreeTextManager.TextTypes.ERROR_TEXT), logged)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ProtocolConverterTellsTheProtocolOfAChannelFromClassAndLogicalName()
         Dim device As New DeviceInformation("NLA0012345678901", "D12", "D12.03", "0102030405")
         Dim channel1 As New clsProtocolConverter("CHANNEL1", device)
