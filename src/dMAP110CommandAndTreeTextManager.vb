@@ -305,12 +305,16 @@ Public Class dMAP110CommandAndTreeTextManager
 
     ''' <summary>
     ''' Each pass takes the tag at the first % and replaces all of its occurrences. The loop ends
-    ''' only when no % remains, so every tag has to resolve to a non-empty value from aCollection.
+    ''' when no % remains or when a pass leaves the text unchanged: a tag that does not resolve to a
+    ''' non-empty value from aCollection, or a literal %, then stays in the text, and so does every
+    ''' tag after it. A value that holds the tag it replaces changes the text on every pass, so the
+    ''' loop does not end.
     ''' </summary>
     Public Function GetCommandText(ByVal aCommand As String, ByVal aCommandType As GuiCmdBase.CommandTypes, ByVal aTextType As TextTypes, ByVal aCollection As Collection) As String
         Dim lText As String = GetCommandText(aCommand, aCommandType, aTextType)
 
         While HasTag(lText)
+            Dim lPassText As String = lText
             Dim lTag As String = GetTag(lText)
 
             If Not String.IsNullOrEmpty(lTag) Then
@@ -329,6 +333,10 @@ Public Class dMAP110CommandAndTreeTextManager
                 If Not String.IsNullOrEmpty(lValue) Then
                     lText = lText.Replace(lTag, lValue)
                 End If
+            End If
+
+            If lPassText = lText Then
+                Exit While
             End If
         End While
 

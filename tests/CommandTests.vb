@@ -111,6 +111,24 @@ Public Class CommandTests
     End Sub
 
     <Fact>
+    Public Sub OutputTextKeepsAPercentSignThatNoReadValueResolves()
+        Using watcher As New ModalFormWatcher()
+            Dim main As dMAP110 = StartMainWindow(watcher)
+            Try
+                ' A read answering the identification "Load 50%" and one more value: after %MyValue
+                ' is filled, the literal % matches no value. The text is built aside, so a loop that
+                ' does not end fails the test instead of hanging the run.
+                Dim values As New Collection From {"MyValue", "Load 50%", "Owner", "Plant 2"}
+                Dim text As Threading.Tasks.Task(Of String) = Threading.Tasks.Task.Run(Function() main.CommandAndTreeTextManager.GetCommandText("Identification", GuiCmdBase.CommandTypes.ReadCmd, dMAP110CommandAndTreeTextManager.TextTypes.OUTPUT_TEXT, values))
+                Assert.True(text.Wait(TimeSpan.FromSeconds(10)))
+                Assert.Equal("Identification: Load 50%", text.Result)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RuleCheckerReturnsTheFirstBrokenRulesMessage()
         Dim rules As New Collection From {New KeyValueItem("minchars", "2"), New KeyValueItem("maxchars", "4"), New KeyValueItem("ishex", "")}
         Assert.Equal("messageok", New RuleChecker().Check(rules, "A1F"))
