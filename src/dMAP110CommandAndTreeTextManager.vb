@@ -307,8 +307,8 @@ Public Class dMAP110CommandAndTreeTextManager
     ''' Each pass takes the tag at the first % and replaces all of its occurrences. The loop ends
     ''' when no % remains or when a pass leaves the text unchanged: a tag that does not resolve to a
     ''' non-empty value from aCollection, or a literal %, then stays in the text, and so does every
-    ''' tag after it. A value that holds the tag it replaces changes the text on every pass, so the
-    ''' loop does not end.
+    ''' tag after it. A value that holds the tag it would replace, such as "50%" for a literal %,
+    ''' is not put in, since the tag would come back on every pass.
     ''' </summary>
     Public Function GetCommandText(ByVal aCommand As String, ByVal aCommandType As GuiCmdBase.CommandTypes, ByVal aTextType As TextTypes, ByVal aCollection As Collection) As String
         Dim lText As String = GetCommandText(aCommand, aCommandType, aTextType)
@@ -330,7 +330,7 @@ Public Class dMAP110CommandAndTreeTextManager
                     End If
                 End If
 
-                If Not String.IsNullOrEmpty(lValue) Then
+                If Not String.IsNullOrEmpty(lValue) AndAlso Not lValue.Contains(lTag) Then
                     lText = lText.Replace(lTag, lValue)
                 End If
             End If

@@ -122,6 +122,12 @@ Public Class CommandTests
                 Dim text As Threading.Tasks.Task(Of String) = Threading.Tasks.Task.Run(Function() main.CommandAndTreeTextManager.GetCommandText("Identification", GuiCmdBase.CommandTypes.ReadCmd, dMAP110CommandAndTreeTextManager.TextTypes.OUTPUT_TEXT, values))
                 Assert.True(text.Wait(TimeSpan.FromSeconds(10)))
                 Assert.Equal("Identification: Load 50%", text.Result)
+                ' With the identification alone, the last value stands in for an unknown tag; it is
+                ' not put in for the % it holds itself.
+                values = New Collection From {"MyValue", "Load 50%"}
+                text = Threading.Tasks.Task.Run(Function() main.CommandAndTreeTextManager.GetCommandText("Identification", GuiCmdBase.CommandTypes.ReadCmd, dMAP110CommandAndTreeTextManager.TextTypes.OUTPUT_TEXT, values))
+                Assert.True(text.Wait(TimeSpan.FromSeconds(10)))
+                Assert.Equal("Identification: Load 50%", text.Result)
             Finally
                 CloseMainWindow(main)
             End Try
