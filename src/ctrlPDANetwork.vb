@@ -326,8 +326,7 @@ Public Class ctrlPDANetwork
         CheckCurrent = True
         Dim lCurrentValue As Double = 0
         If Double.TryParse(TextBoxPrimaryCurrent.Text, lCurrentValue) Then
-            ' A value equal to BasicCurrent skips the range check and leaves any existing error in
-            ' place.
+            ' A value equal to BasicCurrent skips the range check and clears any earlier error.
             If Not lCurrentValue = CmdHeader.BasicCurrent Then
 
                 ' With a basic current of 0.3 the allowed range is 0..6500 A, inclusive, so zero
@@ -355,6 +354,8 @@ Public Class ctrlPDANetwork
 
                 End If
 
+            Else
+                RemoveError(TextBoxPrimaryCurrent)
             End If
         Else
             AddError(TextBoxPrimaryCurrent, MessageCenter.GetMessage("IDS_ERR_INVALID_FORMAT"))

@@ -225,6 +225,29 @@ Public Class PrimaryDataTests
     End Sub
 
     <Fact>
+    Public Sub PrimaryDataClearsTheRangeErrorOfACurrentCorrectedToTheBasicCurrent()
+        Dim shown As String = Nothing
+        Using watcher As New ModalFormWatcher(Answer(Of dlgPrimaryDataAdaption)(
+            Sub(d)
+                ' A direct connection: the primary current equals the basic current (5 A).
+                Dim network As ctrlPDANetwork = d.ctrlNetwork
+                For Each entry As String In {"0", "5"}
+                    network.TextBoxPrimaryCurrent.Text = entry
+                    PressEnter(network.TextBoxPrimaryCurrent)
+                Next
+                ' The network tab shows no error image (-1) once its entries are valid.
+                shown = network.ErrorProviderNetwork.GetError(network.TextBoxPrimaryCurrent) & "|" & d.TabPageNetwork.ImageIndex
+                d.ButtonCancel.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main, meter)
+                                        meter.Firmware = "E650.02"
+                                        RunCommand(main, PDA, GuiCmdBase.CommandTypes.WriteCmd)
+                                    End Sub)
+        End Using
+        Assert.Equal("|-1", shown)
+    End Sub
+
+    <Fact>
     Public Sub PrimaryDataRegisterFormatsFollowTheEnergyScaler()
         Dim shown As New List(Of String)
         Using watcher As New ModalFormWatcher(Answer(Of dlgPrimaryDataAdaption)(
