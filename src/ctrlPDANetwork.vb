@@ -304,8 +304,8 @@ Public Class ctrlPDANetwork
 
         Dim lCurrentValue As Integer = 0
         If Integer.TryParse(TextBoxVoltage.Text, lCurrentValue) Then
-            ' A value equal to SecondaryVoltage skips the range check. No error is set or cleared,
-            ' and True is returned.
+            ' A value equal to SecondaryVoltage skips the range check. Any earlier error is
+            ' cleared, and True is returned.
             If lCurrentValue <> CmdHeader.SecondaryVoltage Then
                 If (lCurrentValue) < cMinVoltage OrElse (lCurrentValue > cMaxVoltage) Then
                     AddError(TextBoxVoltage, MessageCenter.GetMessage("IDS_PVA_RANGE_ERR"))
@@ -313,6 +313,8 @@ Public Class ctrlPDANetwork
                 Else
                     RemoveError(TextBoxVoltage)
                 End If
+            Else
+                RemoveError(TextBoxVoltage)
             End If
         Else
             AddError(TextBoxVoltage, MessageCenter.GetMessage("IDS_ERR_INVALID_FORMAT"))

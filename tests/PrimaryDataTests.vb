@@ -225,18 +225,20 @@ Public Class PrimaryDataTests
     End Sub
 
     <Fact>
-    Public Sub PrimaryDataClearsTheRangeErrorOfACurrentCorrectedToTheBasicCurrent()
+    Public Sub PrimaryDataClearsTheRangeErrorsOfAVoltageAndCurrentCorrectedToTheSecondaryValues()
         Dim shown As String = Nothing
         Using watcher As New ModalFormWatcher(Answer(Of dlgPrimaryDataAdaption)(
             Sub(d)
-                ' A direct connection: the primary current equals the basic current (5 A).
+                ' A direct connection: the primary voltage equals the secondary voltage (100 V), the primary current the basic current (5 A).
                 Dim network As ctrlPDANetwork = d.ctrlNetwork
-                For Each entry As String In {"0", "5"}
-                    network.TextBoxPrimaryCurrent.Text = entry
+                For Each entry As String() In {New String() {"0", "0"}, New String() {"100", "5"}}
+                    network.TextBoxVoltage.Text = entry(0)
+                    PressEnter(network.TextBoxVoltage)
+                    network.TextBoxPrimaryCurrent.Text = entry(1)
                     PressEnter(network.TextBoxPrimaryCurrent)
                 Next
                 ' The network tab shows no error image (-1) once its entries are valid.
-                shown = network.ErrorProviderNetwork.GetError(network.TextBoxPrimaryCurrent) & "|" & d.TabPageNetwork.ImageIndex
+                shown = network.ErrorProviderNetwork.GetError(network.TextBoxVoltage) & "|" & network.ErrorProviderNetwork.GetError(network.TextBoxPrimaryCurrent) & "|" & d.TabPageNetwork.ImageIndex
                 d.ButtonCancel.PerformClick()
             End Sub))
             WithMainWindow(watcher, Sub(main, meter)
@@ -244,7 +246,7 @@ Public Class PrimaryDataTests
                                         RunCommand(main, PDA, GuiCmdBase.CommandTypes.WriteCmd)
                                     End Sub)
         End Using
-        Assert.Equal("|-1", shown)
+        Assert.Equal("||-1", shown)
     End Sub
 
     <Fact>
