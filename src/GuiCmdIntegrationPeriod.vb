@@ -129,6 +129,15 @@ Public Class GuiCmdIntegrationPeriod
       ' ----- get settings
       m_Dlg.GetData(m_dsIntegrationPeriod)
 
+      ' Written only where the dialog shows them. The trigger must be set before
+      ' IntegrationPeriodTrigger is read below; the dataset's 0/1 is the device's "1"/"2".
+      If DeviceInfos.checkFirmware("B31+") Then
+        SetBoolVal(csROLLING_BUFFER_RESET_AT_EOI, IntegrationPeriodTableRow.RollingBufferResetAtEOI)
+      End If
+      If DeviceInfos.has2ndLoadProfile() Then
+        SetValue(csEOF_PERIOD_TRIGGER, CStr(IntegrationPeriodTableRow.EOFPeriodTrigger + 1))
+      End If
+
       ' ----- derived values
       Dim periodLengthS As Long = IntegrationPeriodTableRow.PeriodLength
       Dim numOfSubIntervals As Long = IntegrationPeriodTableRow.NumberOfSubintervals

@@ -458,6 +458,8 @@ Public Class dlgIntegrationPeriod
             curr_row.RestartPowerFail = PowerFailCheck.Checked
             curr_row.RestartAfterReset = CummulationCheck.Checked
             curr_row.RestartAfterRateSwitch = RateSwitchingCheck.Checked
+            curr_row.RollingBufferResetAtEOI = RollingBufferResetAtEOICheck.Checked
+            curr_row.EOFPeriodTrigger = If(rbCaptureLP1.Checked, GuiCmdIntegrationPeriodDataSet.LoadProfiles.LoadProfile_1stOrder, GuiCmdIntegrationPeriodDataSet.LoadProfiles.LoadProfile_2ndOrder)
             curr_row = Nothing
         End With
     End Sub

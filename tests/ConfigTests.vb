@@ -105,6 +105,34 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
+    Public Sub IntegrationPeriodRollingBufferResetAndPeriodTriggerChangedWithOkAreReadBack()
+        Dim shown As New List(Of String)
+        Using watcher As New ModalFormWatcher(Answer(Of dlgIntegrationPeriod)(
+            Sub(d)
+                shown.Add(d.RollingBufferResetAtEOICheck.Checked & "|" & d.rbCaptureLP2.Checked)
+                d.RollingBufferResetAtEOICheck.Checked = True
+                d.rbCaptureLP2.Checked = True
+                d.cmdOk.PerformClick()
+            End Sub,
+            Sub(d)
+                shown.Add(d.RollingBufferResetAtEOICheck.Checked & "|" & d.rbCaptureLP2.Checked)
+                d.cmdCancel.PerformClick()
+            End Sub))
+            WithMainWindow(watcher, Sub(main)
+                                        Dim meter As NORLANIA.dMAP110.Server.SimulatedMeter = CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter
+                                        ' Firmware B31 has the rolling buffer reset, a Picasso model (E360) the second load profile.
+                                        meter.ModelId = "E360G04"
+                                        meter.Firmware = "B31.01"
+                                        Assert.Contains("Integration period written.", RunCommand(main, "IntegrationPeriod", GuiCmdBase.CommandTypes.WriteCmd))
+                                        RunCommand(main, "IntegrationPeriod", GuiCmdBase.CommandTypes.WriteCmd)
+                                        ' The device takes "1" for a set flag and "2" for the second load profile.
+                                        Assert.Equal({"1", "2"}, {"RollingBufferResetAtEOI", "EOFPeriodTrigger"}.Select(Function(k) meter.GetValue("IntegrationPeriod", k)).ToArray())
+                                    End Sub)
+        End Using
+        Assert.Equal({"False|False", "True|True"}, shown)
+    End Sub
+
+    <Fact>
     Public Sub CapturePeriodWrittenWithOkIsReadBack()
         Using watcher As New ModalFormWatcher(Answer(Of dlgCapturePeriods)(
             Sub(d)
