@@ -304,8 +304,8 @@ Public Class ctrlPDANetwork
 
         Dim lCurrentValue As Integer = 0
         If Integer.TryParse(TextBoxVoltage.Text, lCurrentValue) Then
-            ' A value equal to SecondaryVoltage skips the range check. No error is set or cleared,
-            ' and True is returned.
+            ' A value equal to SecondaryVoltage skips the range check. Any earlier error is
+            ' cleared, and True is returned.
             If lCurrentValue <> CmdHeader.SecondaryVoltage Then
                 If (lCurrentValue) < cMinVoltage OrElse (lCurrentValue > cMaxVoltage) Then
                     AddError(TextBoxVoltage, MessageCenter.GetMessage("IDS_PVA_RANGE_ERR"))
@@ -313,6 +313,8 @@ Public Class ctrlPDANetwork
                 Else
                     RemoveError(TextBoxVoltage)
                 End If
+            Else
+                RemoveError(TextBoxVoltage)
             End If
         Else
             AddError(TextBoxVoltage, MessageCenter.GetMessage("IDS_ERR_INVALID_FORMAT"))
@@ -326,8 +328,7 @@ Public Class ctrlPDANetwork
         CheckCurrent = True
         Dim lCurrentValue As Double = 0
         If Double.TryParse(TextBoxPrimaryCurrent.Text, lCurrentValue) Then
-            ' A value equal to BasicCurrent skips the range check and leaves any existing error in
-            ' place.
+            ' A value equal to BasicCurrent skips the range check and clears any earlier error.
             If Not lCurrentValue = CmdHeader.BasicCurrent Then
 
                 ' With a basic current of 0.3 the allowed range is 0..6500 A, inclusive, so zero
@@ -355,6 +356,8 @@ Public Class ctrlPDANetwork
 
                 End If
 
+            Else
+                RemoveError(TextBoxPrimaryCurrent)
             End If
         Else
             AddError(TextBoxPrimaryCurrent, MessageCenter.GetMessage("IDS_ERR_INVALID_FORMAT"))
