@@ -608,7 +608,8 @@ Public Class DayTablesCtrl
 
                 If previousDayTables = 0 Then
                     For Each row As TOUData.DAYRow In Table.Rows
-                        If row.RowState <> DataRowState.Detached AndAlso Not row.IsValid_fromNull() Then
+                        If row.RowState <> DataRowState.Detached AndAlso (row.Number = m_CurrentDayNum And row.ActivePassive = m_TOUtype.ToString) _
+                            AndAlso Not row.IsValid_fromNull() Then
                             row.SetColumnError(Table.Valid_fromColumn, "Previous day table has no switching points.")
                             setDayTableErrors = False
                         End If
