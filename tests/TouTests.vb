@@ -547,6 +547,50 @@ Public Class TouTests
         Assert.Equal({copied(0), copied(2)}, readBack)
     End Sub
 
+    ''' <summary>Presses the left mouse button on a grid (its MouseDown), above the rows.</summary>
+    Private Shared Sub ClickInto(ByVal aGrid As DataGrid)
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(aGrid, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+    End Sub
+
+    ''' <summary>
+    ''' The meter's day table 4 follows the empty day table 3: clicked into, it is refused and OK
+    ''' goes off. Day table 1 pasted into day table 3 fills the gap; day table 4 clicked into again
+    ''' is accepted, and OK is on again.
+    ''' </summary>
+    <Fact>
+    Public Sub ADayTableAfterAnEmptyOneIsRefusedUntilTheEmptyOneIsFilled()
+        Dim okEnabled As New List(Of Boolean)
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim dlg As TouDlg = TryCast(f, TouDlg)
+                If dlg Is Nothing Then Return False
+                Dim days As DayTablesCtrl = dlg.DayTablesCtrl
+                okEnabled.Add(dlg.cmdOk.Enabled)
+                days.DayTableTC.SelectedIndex = 3
+                ClickInto(days.DayTableDG)
+                okEnabled.Add(dlg.cmdOk.Enabled)
+                days.DayTableTC.SelectedIndex = 0
+                days.MenuItemCopy.PerformClick()
+                days.DayTableTC.SelectedIndex = 2
+                days.MenuItemPaste.PerformClick()
+                days.DayTableTC.SelectedIndex = 3
+                ClickInto(days.DayTableDG)
+                okEnabled.Add(dlg.cmdOk.Enabled)
+                f.DialogResult = DialogResult.Cancel
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter.SetValue("TimeOfUseDS", "ACTIVE.DayTable.4", "00:00=1;08:00=2")
+                RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd)
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+        Assert.Equal({True, False, True}, okEnabled)
+    End Sub
+
     ''' <summary>
     ''' The meter's special days have no year; copied and pasted through the context menu, they are
     ''' all kept.
