@@ -663,7 +663,7 @@ Public Class DayTablesCtrl
                 End If
                 m_ProcessingDayTableAllowed = True
             End If
-            RaiseEvent ValueChanged(Me, setDayTableErrors())
+            setDayTableErrors()
         Catch ex As Exception
             m_ProcessingDayTableAllowed = True
             Trace.WriteLine("Exception in DayTablesCtrl.DayTableDG_MouseDown()")
