@@ -231,7 +231,7 @@ Public Class DayTablesCtrl
                     m_CheckingDayDataAllowed = False
                     ' Removes tabs from the highest index down so the remaining indices do not
                     ' shift during the loop. Tabs are only removed here, never added back.
-                    For g As Integer = MAX_NUM_OF_DAY_TAB_PAGES - 1 To m_DayTableCount Step -1
+                    For g As Integer = DayTableTC.TabPages.Count - 1 To m_DayTableCount Step -1
                         DayTableTC.TabPages.Remove(DayTableTC.GetControl(g))
                     Next
                     ' The previously selected tab may have just been removed.
