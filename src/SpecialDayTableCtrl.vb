@@ -27,11 +27,11 @@ Public Class SpecialDayTableCtrl
 
     ''' <summary>
     ''' These bounds are in m_Cal's year numbering. With the Gregorian default they are 2200, 1950
-    ''' and 1900.
+    ''' and 1904.
     ''' </summary>
     Private MAX_YEAR As Integer = m_Cal.GetYear(New DateTime(2200, 1, 1))
     Private MIN_YEAR As Integer = m_Cal.GetYear(New DateTime(1950, 1, 1))
-    Private ORDER_YEAR As Integer = m_Cal.GetYear(New DateTime(1900, 1, 1))
+    Private ORDER_YEAR As Integer = m_Cal.GetYear(New DateTime(1904, 1, 1))
 
     Private m_ProcessingSpecialDayTableAllowed As Boolean = True
     Private m_CheckingSpecialDayDataAllowed As Boolean = True
@@ -98,7 +98,7 @@ Public Class SpecialDayTableCtrl
 
             MAX_YEAR = m_Cal.GetYear(New DateTime(2200, 1, 1))
             MIN_YEAR = m_Cal.GetYear(New DateTime(1950, 1, 1))
-            ORDER_YEAR = m_Cal.GetYear(New DateTime(1900, 1, 1))
+            ORDER_YEAR = m_Cal.GetYear(New DateTime(1904, 1, 1))
 
             Try
                 ' Existing date column styles hold their own calendar reference, so it is replaced
