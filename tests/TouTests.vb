@@ -592,8 +592,8 @@ Public Class TouTests
     End Sub
 
     ''' <summary>
-    ''' The meter's special days have no year; copied and pasted through the context menu, they are
-    ''' all kept.
+    ''' The meter's special days have no year, one of them is 29 February; copied and pasted through
+    ''' the context menu, they are all kept.
     ''' </summary>
     <Fact>
     Public Sub SpecialDaysWithoutAYearCopiedAndPastedAreKept()
@@ -614,12 +614,14 @@ Public Class TouTests
         Using watcher As New ModalFormWatcher(answer)
             Dim main As dMAP110 = Professional(watcher)
             Try
+                CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter.SetValue("TimeOfUseDS", "SpecialDay.2", "02-29;1")
                 RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd)
             Finally
                 CloseMainWindow(main)
             End Try
         End Using
         Assert.Equal(2, shown.Count)
+        Assert.Contains("02-29|1|True", shown(0))
         Assert.Contains("|True", shown(0))
         Assert.DoesNotContain("|False", shown(0))
         Assert.Equal(shown(0), shown(1))
