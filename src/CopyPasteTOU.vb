@@ -115,8 +115,8 @@ Public Class CopyPasteTOU
     End Sub
 
     ''' <summary>
-    ''' Replaces the matching target rows with the clipboard rows. Any exception is traced, and the
-    ''' rows already removed or added stay as they are.
+    ''' Replaces the matching target rows with the clipboard rows. Any exception is traced and shown,
+    ''' and the rows already removed or added stay as they are.
     ''' </summary>
     Public Shared Sub s_PasteTableFromClipboard(ByVal PasteToDS As TOUData, ByVal TableName As String, ByVal AType As TOUGlobal.TOUTypes, ByVal DayTableNumber As Integer)
 
@@ -254,8 +254,10 @@ Public Class CopyPasteTOU
             End If
 
         Catch ex As Exception
+            ' Errors are traced and shown, so the user knows that the paste failed.
             Trace.WriteLine("Exception in CopyPasteTOU.pasteTableFromClipboard()")
             Trace.WriteLine(ex.Message)
+            NORLANIA.MAP.Client.GUILayer.Windows.MAPInteraction.MsgBox(ex.Message, MsgBoxStyle.Critical, Nothing)
         Finally
             'close the reader
             If sr IsNot Nothing Then sr.Close()
