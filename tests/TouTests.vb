@@ -628,6 +628,39 @@ Public Class TouTests
     End Sub
 
     ''' <summary>
+    ''' Special days edited by hand on the clipboard, with a date that does not exist (30 February):
+    ''' paste is offered, the pasted rows cannot be added, and a message says so.
+    ''' </summary>
+    <Fact>
+    Public Sub APasteOfRowsThatCannotBeAddedIsReported()
+        Dim offered As Boolean = False
+        Dim answer As Func(Of Form, Boolean) =
+            Function(f As Form)
+                Dim dlg As TouDlg = TryCast(f, TouDlg)
+                If dlg Is Nothing Then Return False
+                dlg.BeginInvoke(Sub()
+                                    Clipboard.SetDataObject("<SPECIAL_DAY><SPECIAL_DAY><DayMonth>2026-02-30T00:00:00</DayMonth><DayTable>1</DayTable></SPECIAL_DAY></SPECIAL_DAY>")
+                                    Popup(dlg.SpecialDayTableCtrl.ContextMenuSpecialDayTable)
+                                    offered = dlg.SpecialDayTableCtrl.MenuItemPaste.Enabled
+                                    dlg.SpecialDayTableCtrl.MenuItemPaste.PerformClick()
+                                    dlg.DialogResult = DialogResult.Cancel
+                                End Sub)
+                Return True
+            End Function
+        Using watcher As New ModalFormWatcher(answer)
+            Dim main As dMAP110 = Professional(watcher)
+            Try
+                Dim messagesBefore As Integer = watcher.Messages.Count
+                RunCommand(main, "TimeOfUse", GuiCmdBase.CommandTypes.WriteCmd)
+                Assert.True(offered)
+                Assert.Contains("2026-02-30", Assert.Single(watcher.Messages.Skip(messagesBefore)))
+            Finally
+                CloseMainWindow(main)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' An emptied standing charge of the tariff dialog is refused on leaving the field: it is marked
     ''' with the error, and the charge written and read back is the one before.
     ''' </summary>
