@@ -231,7 +231,7 @@ Public Class DayTablesCtrl
                     m_CheckingDayDataAllowed = False
                     ' Removes tabs from the highest index down so the remaining indices do not
                     ' shift during the loop. Tabs are only removed here, never added back.
-                    For g As Integer = MAX_NUM_OF_DAY_TAB_PAGES - 1 To m_DayTableCount Step -1
+                    For g As Integer = DayTableTC.TabPages.Count - 1 To m_DayTableCount Step -1
                         DayTableTC.TabPages.Remove(DayTableTC.GetControl(g))
                     Next
                     ' The previously selected tab may have just been removed.
@@ -608,7 +608,8 @@ Public Class DayTablesCtrl
 
                 If previousDayTables = 0 Then
                     For Each row As TOUData.DAYRow In Table.Rows
-                        If row.RowState <> DataRowState.Detached AndAlso Not row.IsValid_fromNull() Then
+                        If row.RowState <> DataRowState.Detached AndAlso (row.Number = m_CurrentDayNum And row.ActivePassive = m_TOUtype.ToString) _
+                            AndAlso Not row.IsValid_fromNull() Then
                             row.SetColumnError(Table.Valid_fromColumn, "Previous day table has no switching points.")
                             setDayTableErrors = False
                         End If
@@ -662,7 +663,7 @@ Public Class DayTablesCtrl
                 End If
                 m_ProcessingDayTableAllowed = True
             End If
-            RaiseEvent ValueChanged(Me, setDayTableErrors())
+            setDayTableErrors()
         Catch ex As Exception
             m_ProcessingDayTableAllowed = True
             Trace.WriteLine("Exception in DayTablesCtrl.DayTableDG_MouseDown()")
