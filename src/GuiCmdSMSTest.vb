@@ -170,7 +170,12 @@ Public Class GuiCmdSMSTest
         Catch ex As Exception
 
             Dim gipEx As GUIException = TryCast(ex, GUIException)
-            ' Every exception ends the command with an error, rethrown as a GUIException: a
+            ' Once the user has closed the dialog, its window is gone, and an exception that is no
+            ' GUIException comes from calling it; the command then ends without an error.
+            If IsNothing(gipEx) AndAlso Not CType(Me.m_dlg, Control).IsHandleCreated Then
+                Exit Sub
+            End If
+            ' Every other exception ends the command with an error, rethrown as a GUIException: a
             ' GUIException gives its sErrorMsg, any other exception its Message.
             Me.HasGuiLayerError = True
             If Not IsNothing(gipEx) Then
@@ -317,7 +322,8 @@ Public Class GuiCmdSMSTest
             If TypeOf ex Is GuiCmdCancelledException AndAlso IsNothing(ex.InnerException) Then Throw
 
             ' The inner exception takes precedence: its MAPMessage, then its sErrorMsg, then
-            ' its Message. The outer message is used only when there is no inner exception.
+            ' its Message. The outer message, the sErrorMsg of a GUIException, is used only when
+            ' there is no inner exception.
             Dim gipMAPException As MAPException = TryCast(ex.InnerException, MAPException)
             Dim gipEx As GUIException = TryCast(ex.InnerException, GUIException)
             If Not IsNothing(ex.InnerException) Then
@@ -328,6 +334,8 @@ Public Class GuiCmdSMSTest
                 Else
                     Me.CommandErrorMessage = ex.InnerException.Message
                 End If
+            ElseIf TypeOf ex Is GUIException Then
+                Me.CommandErrorMessage = CType(ex, GUIException).sErrorMsg
             Else
                 Me.CommandErrorMessage = ex.Message
             End If

@@ -175,8 +175,9 @@ Public Class CommunicationUnitTests
                 ' 80000001: bit 0 (SMS enabled) is set, but the value is too large for an Int32.
                 CType(main.BlCommandManager, NORLANIA.dMAP110.Server.BlController).Meter.SetValue("SMSTest", "SmsControl", "80000001")
                 Dim logged As String = RunCommand(main, "SMSTest", GuiCmdBase.CommandTypes.ExecuteCmd)
-                ' The conversion fails while the control value is read: the log shows the error.
+                ' The conversion fails while the control value is read: the log shows the error and its message.
                 Assert.Contains(main.CommandAndTreeTextManager.GetCommandText("SMSTest", GuiCmdBase.CommandTypes.ExecuteCmd, dMAP110CommandAndTreeTextManager.TextTypes.ERROR_TEXT), logged)
+                Assert.Contains(Assert.Throws(Of OverflowException)(Function() Convert.ToInt32(&H80000001UI)).Message.TrimEnd("."c), logged)
             Finally
                 CloseMainWindow(main)
             End Try
