@@ -118,16 +118,13 @@ Public Class CommandTests
                 ' A read answering the identification "Load 50%" and one more value: after %MyValue
                 ' is filled, the literal % matches no value. The text is built aside, so a loop that
                 ' does not end fails the test instead of hanging the run.
-                Dim values As New Collection From {"MyValue", "Load 50%", "Owner", "Plant 2"}
-                Dim text As Threading.Tasks.Task(Of String) = Threading.Tasks.Task.Run(Function() main.CommandAndTreeTextManager.GetCommandText("Identification", GuiCmdBase.CommandTypes.ReadCmd, dMAP110CommandAndTreeTextManager.TextTypes.OUTPUT_TEXT, values))
-                Assert.True(text.Wait(TimeSpan.FromSeconds(10)))
-                Assert.Equal("Identification: Load 50%", text.Result)
                 ' With the identification alone, the last value stands in for an unknown tag; it is
                 ' not put in for the % it holds itself.
-                values = New Collection From {"MyValue", "Load 50%"}
-                text = Threading.Tasks.Task.Run(Function() main.CommandAndTreeTextManager.GetCommandText("Identification", GuiCmdBase.CommandTypes.ReadCmd, dMAP110CommandAndTreeTextManager.TextTypes.OUTPUT_TEXT, values))
-                Assert.True(text.Wait(TimeSpan.FromSeconds(10)))
-                Assert.Equal("Identification: Load 50%", text.Result)
+                For Each values As Collection In {New Collection From {"MyValue", "Load 50%", "Owner", "Plant 2"}, New Collection From {"MyValue", "Load 50%"}}
+                    Dim text As Threading.Tasks.Task(Of String) = Threading.Tasks.Task.Run(Function() main.CommandAndTreeTextManager.GetCommandText("Identification", GuiCmdBase.CommandTypes.ReadCmd, dMAP110CommandAndTreeTextManager.TextTypes.OUTPUT_TEXT, values))
+                    Assert.True(text.Wait(TimeSpan.FromSeconds(10)))
+                    Assert.Equal("Identification: Load 50%", text.Result)
+                Next
             Finally
                 CloseMainWindow(main)
             End Try
