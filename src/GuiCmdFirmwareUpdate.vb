@@ -1377,7 +1377,7 @@ Public Class GuiCmdFirmwareUpdate
     ''' not). Disposed or already hidden dialogs are skipped, and exceptions while hiding are
     ''' traced and swallowed.
     ''' </summary>
-    Private Sub CloseDialog(ByRef aDialog As dlgFirmwareUpdateBase)
+    Private Sub CloseDialog(ByVal aDialog As dlgFirmwareUpdateBase)
         If Not IsNothing(aDialog) Then
             ' The lock is taken on the dialog itself, so concurrent close calls for the same page
             ' run one after another.
